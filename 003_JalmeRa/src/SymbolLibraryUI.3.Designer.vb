@@ -1,0 +1,55 @@
+Partial Class SymbolLibraryUI
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents tbsSaveData As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents tbsSaveDataDropDown As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbsSaveAsNewModel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Panel8 As System.Windows.Forms.Panel
+    Friend WithEvents ContextMenuFolder As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmAddNewFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmRenameFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmDeleteFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuSymbols As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmAddNewSymbol As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmBuildNewSymbol As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmConfigureAddDCValeSymbol As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmEditSymbol As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmEditSymbolProperties As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmDeleteSymbol As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuLinkedModels As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmLinkExistingModel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmCreateNewModelLink As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmDeleteLink As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmEditComponentType As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmMoveUp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmMoveDown As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblResultStatus As System.Windows.Forms.Label
+    Friend WithEvents ImportModelDataLinkToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportModelDataLinkToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents butManageLibrary As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents PanelManageSymbolNote As System.Windows.Forms.Panel
+    Friend WithEvents Panel9 As System.Windows.Forms.Panel
+    Friend WithEvents lblVersionSupportNote As Windows.Forms.Label
+    Friend WithEvents AddVisioSymbolToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AddVisioSymbolToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents tsmCopyAllLink As ToolStripMenuItem
+    Friend WithEvents tsmPastAllLink As ToolStripMenuItem
+    Friend WithEvents SplitContainerSearchOptions As SplitContainer
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents TxtModelCode As TextBox
+    Friend WithEvents cmbComponentType As ComboBox
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents btnSearch As Button
+    Friend WithEvents btnClear As Button
+    Friend WithEvents Panel4 As Panel
+    Friend WithEvents MonthCalendar1 As MonthCalendar
+End Class
