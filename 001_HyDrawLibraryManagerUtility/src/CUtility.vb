@@ -353,26 +353,26 @@ Partial Public Class CUtility
 
     Public ReadOnly Property PartsLsitSettingsFile() As String
         Get
-            PartsLsitSettingsFile = LocalSettingsPath & " \PartsListSettings.xml"
+            PartsLsitSettingsFile = LocalSettingsPath & "\PartsListSettings.xml"
         End Get
     End Property
 
 
     Public ReadOnly Property PortsLsitSettingsFile() As String
         Get
-            PortsLsitSettingsFile = LocalSettingsPath & " \PortListSettings.xml"
+            PortsLsitSettingsFile = LocalSettingsPath & "\PortListSettings.xml"
         End Get
     End Property
 
     Public ReadOnly Property ConfigFile() As String
         Get
-            ConfigFile = LocalSettingsPath & " \Config.xml"
+            ConfigFile = LocalSettingsPath & "\Config.xml"
         End Get
     End Property
 
     Public ReadOnly Property SettingsFile() As String
         Get
-            SettingsFile = LocalSettingsPath & " \Settings.xml"
+            SettingsFile = LocalSettingsPath & "\Settings.xml"
         End Get
     End Property
     Dim PathConfiguration As PathConfig
