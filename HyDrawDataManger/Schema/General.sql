@@ -1,0 +1,36 @@
+-- General database: <DataPath>\HyDrawData.mdb
+CREATE TABLE BasLibrary (
+  ID INTEGER PRIMARY KEY AUTOINCREMENT,
+  LibraryName TEXT NOT NULL UNIQUE COLLATE NOCASE,
+  DatabaseName TEXT NOT NULL,
+  SymbolLibraryPath TEXT NOT NULL,
+  IsUserData BIT NOT NULL DEFAULT 0,
+  IsDefaultData BIT NOT NULL DEFAULT 0,
+  IsSubSystem BIT NOT NULL DEFAULT 0,
+  DataLibrary TEXT NOT NULL DEFAULT '',
+  ParentLibraryID INT NOT NULL DEFAULT 0);
+CREATE TABLE Applications (ApplicationID INT PRIMARY KEY, ApplicationName TEXT NOT NULL);
+CREATE TABLE ComponentTypes (
+  ComponentTypeID INTEGER PRIMARY KEY AUTOINCREMENT,
+  ComponentType TEXT NOT NULL,
+  ApplicationID INT NOT NULL DEFAULT 1,
+  IsSubSystem BIT NOT NULL DEFAULT 0);
+CREATE TABLE Manufacturers (ManufacturerID INTEGER PRIMARY KEY AUTOINCREMENT, ManufacturerName TEXT NOT NULL UNIQUE COLLATE NOCASE);
+CREATE TABLE ModelCodes (
+  ModelCodeID INTEGER PRIMARY KEY AUTOINCREMENT,
+  ModelCode TEXT NOT NULL UNIQUE COLLATE NOCASE,
+  Description TEXT NOT NULL DEFAULT '',
+  ManufacturerID INT NOT NULL DEFAULT 0,
+  ComponentTypeID INT NOT NULL DEFAULT 0,
+  ApplicationID INT NOT NULL DEFAULT 1,
+  IsSubSystem BIT NOT NULL DEFAULT 0);
+CREATE TABLE ModelProperties (ModelCodeID INT NOT NULL, PropertyName TEXT NOT NULL, Value TEXT, PRIMARY KEY (ModelCodeID, PropertyName));
+CREATE TABLE SymbolModelLinks (ModelCodeID INT NOT NULL, DrawingName TEXT NOT NULL COLLATE NOCASE, LibraryID INT NOT NULL, PRIMARY KEY (ModelCodeID, DrawingName, LibraryID));
+CREATE TABLE Settings (Name TEXT PRIMARY KEY, Value TEXT);
+
+INSERT INTO Applications VALUES (1, 'Hydraulic'), (2, 'Pneumatic'), (3, 'Electrical');
+INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, ApplicationID) VALUES (1, 'Valve', 1), (2, 'Pump', 1), (3, 'Cylinder', 1);
+INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, ApplicationID, IsSubSystem) VALUES (4, 'Power Unit', 1, 1);
+INSERT INTO BasLibrary (LibraryName, DatabaseName, SymbolLibraryPath, IsDefaultData) VALUES ('Miscellaneous Symbols', 'Miscellaneous Symbols.mdb', 'Miscellaneous Symbols', 1);
+INSERT INTO BasLibrary (LibraryName, DatabaseName, SymbolLibraryPath, IsSubSystem) VALUES ('SubSystems', 'SubsystemData.mdb', 'SubSystems', 1);
+INSERT INTO Settings VALUES ('CurrentUnitType', '0'), ('DataMigrated', '1'), ('DataMigratedIn700', '1'), ('DataMigratedInCAD2018', '1');
