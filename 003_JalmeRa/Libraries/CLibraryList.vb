@@ -51,9 +51,10 @@ Public Class CLibraryList
         Dim SysSymbolLibraryPath As String = String.Empty
         Dim DatabaseName, DatabasePath, LibraryID, SymbolLibraryPath, DataLibrary As String
 
+        Dim oUtility As New HyDrawLibraryManager_Utility.CUtility
         ' Root folder for libraries that are not sub-systems; their symbol and menu-data paths are
         ' built under it.
-        Dim SystemSymbolLibraryPath As String = MExplorer.oUtility.UnqualifyPath(MExplorer.oUtility.SymbolLibraryPath)
+        Dim SystemSymbolLibraryPath As String = oUtility.UnqualifyPath(oUtility.SymbolLibraryPath)
 
         Dim oHyDrawGenData As New HyDrawDataManger.HyDrawGenData("")
 
@@ -132,7 +133,7 @@ Public Class CLibraryList
                 ' folder is always SubSystemDataPath\Symbols; if the read fails, both are empty.
                 Try
                     SysSymbolLibraryPath = DT.Rows(i).Item("SymbolLibraryPath")
-                    SymbolLibraryPath = MExplorer.oUtility.SubSystemDataPath & "\Symbols"
+                    SymbolLibraryPath = oUtility.SubSystemDataPath & "\Symbols"
                 Catch ex As Exception
                     SysSymbolLibraryPath = ""
                     SymbolLibraryPath = ""
@@ -140,7 +141,7 @@ Public Class CLibraryList
 
                 ' For example, with SubSystemDataPath "D:\Sub" and DatabaseName "M.mdb", the path
                 ' becomes "D:\Sub\MenuData\M.mdb".
-                DatabasePath = MExplorer.oUtility.SubSystemDataPath & "\MenuData\" & DatabaseName
+                DatabasePath = oUtility.SubSystemDataPath & "\MenuData\" & DatabaseName
             Else
                 Try
                     SysSymbolLibraryPath = DT.Rows(i).Item("SymbolLibraryPath")

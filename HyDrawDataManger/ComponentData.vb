@@ -1,0 +1,121 @@
+''' <summary>
+''' Component data in the general database HyDrawData.mdb: component types, manufacturers, models
+''' (ModelCodes), the links between models and symbols (SymbolModelLinks, kept under the library's
+''' ID, the parent's for a child library) and the data folder's migration flags.
+''' </summary>
+Public Class ComponentData
+    Implements IDisposable
+
+    Friend ReadOnly db As Db
+
+    ''' <param name="dataFolder">Folder of HyDrawData.mdb; "" = the folder configured in CUtility.</param>
+    Public Sub New(ByVal dataFolder As String)
+        db = Db.General(dataFolder)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
+
+#Region "Migration flags"
+    Public ReadOnly Property isDataAlreadyMigrated As Boolean
+        Get
+            Return Flag("DataMigrated")
+        End Get
+    End Property
+
+    Public ReadOnly Property isDataAlreadyMigratedIn700 As Boolean
+        Get
+            Return Flag("DataMigratedIn700")
+        End Get
+    End Property
+
+    Public ReadOnly Property IsDataAlreadyMigratedInCAD2018 As Boolean
+        Get
+            Return Flag("DataMigratedInCAD2018")
+        End Get
+    End Property
+
+    Friend Function Flag(ByVal name As String) As Boolean
+        Return If(db.Scalar("SELECT Value FROM Settings WHERE Name = @p0", name), "0").ToString() = "1"
+    End Function
+
+    Friend Sub SetFlag(ByVal name As String)
+        db.Execute("INSERT OR REPLACE INTO Settings (Name, Value) VALUES (@p0, '1')", name)
+    End Sub
+#End Region
+
+#Region "Component types and manufacturers"
+    Public Function GetCompTypeIDFromCompType(ByVal componentType As String, ByVal applicationID As Integer) As Integer
+        Return CInt(If(db.Scalar("SELECT ComponentTypeID FROM ComponentTypes WHERE ComponentType = @p0 COLLATE NOCASE AND ApplicationID = @p1", componentType, applicationID), 0))
+    End Function
+
+    Public Function GetCompTypeFromCompTypeID(ByVal componentTypeID As Integer) As String
+        Return If(db.Scalar("SELECT ComponentType FROM ComponentTypes WHERE ComponentTypeID = @p0", componentTypeID), "").ToString()
+    End Function
+
+    ''' <summary>Names (column 0) and IDs (column 1) of the component types in the ComponentTypeID column of the table.</summary>
+    Public Function GetComponentTypeNames(ByVal componentTypeIDs As DataTable) As DataTable
+        Dim ids As New List(Of String)
+        Dim args As New List(Of Object)
+        For Each row As DataRow In componentTypeIDs.Rows
+            ids.Add("@p" & args.Count)
+            args.Add(row("ComponentTypeID"))
+        Next
+        Return db.Table("SELECT ComponentType, ComponentTypeID FROM ComponentTypes WHERE ComponentTypeID IN (" & If(ids.Count = 0, "NULL", String.Join(", ", ids)) & ") ORDER BY ComponentType", args.ToArray())
+    End Function
+
+    ''' <summary>ID (column 0) and name (column 1) of each manufacturer that has models.</summary>
+    Public ReadOnly Property GetManufacturersWithComponentData As DataTable
+        Get
+            Return db.Table("SELECT ManufacturerID, ManufacturerName FROM Manufacturers WHERE ManufacturerID IN (SELECT ManufacturerID FROM ModelCodes) ORDER BY ManufacturerName")
+        End Get
+    End Property
+#End Region
+
+#Region "Models and links"
+    Public Function getModelCodeIDbyModelCode(ByVal modelCode As String) As Integer
+        Return CInt(If(db.Scalar("SELECT ModelCodeID FROM ModelCodes WHERE ModelCode = @p0", modelCode), 0))
+    End Function
+
+    ''' <summary>The models linked to a symbol: ModelCodeID, ModelCode, Description, Manufacturer.</summary>
+    Public Function GetModelDataLinkedToSymbol(ByVal drawingName As String, ByVal libraryID As Integer) As DataTable
+        Dim dt As DataTable = db.Table("SELECT m.ModelCodeID, m.ModelCode, m.Description, IFNULL(f.ManufacturerName, '') AS Manufacturer FROM SymbolModelLinks l JOIN ModelCodes m ON m.ModelCodeID = l.ModelCodeID LEFT JOIN Manufacturers f ON f.ManufacturerID = m.ManufacturerID WHERE l.DrawingName = @p0 AND l.LibraryID = @p1 ORDER BY m.ModelCode", drawingName, libraryID)
+        dt.TableName = "LinkedModels"
+        Return dt
+    End Function
+
+    Public Sub LinkComponentToSymbol(ByVal drawingName As String, ByVal modelCodeID As Integer, ByVal libraryID As Integer)
+        db.Execute("INSERT OR IGNORE INTO SymbolModelLinks (ModelCodeID, DrawingName, LibraryID) VALUES (@p0, @p1, @p2)", modelCodeID, drawingName, libraryID)
+    End Sub
+
+    Public Function DeleteModelCodeSymbolLink(ByVal modelCodeID As Integer, ByVal drawingName As String, ByVal libraryID As Integer) As Boolean
+        Return db.Execute("DELETE FROM SymbolModelLinks WHERE ModelCodeID = @p0 AND DrawingName = @p1 AND LibraryID = @p2", modelCodeID, drawingName, libraryID) > 0
+    End Function
+
+    ''' <summary>Deletes every link of the symbol in the library.</summary>
+    Public Function DeleteModelCodeSymbolLink(ByVal drawingName As String, ByVal libraryID As Integer) As Boolean
+        Return db.Execute("DELETE FROM SymbolModelLinks WHERE DrawingName = @p0 AND LibraryID = @p1", drawingName, libraryID) > 0
+    End Function
+
+    ''' <summary>DrawingName of the symbols of the library linked to a model of the manufacturer.</summary>
+    Public Function GetSymbolsLinkedToManufacturer(ByVal manufacturerName As String, ByVal libraryID As Integer) As DataTable
+        Return db.Table("SELECT DISTINCT l.DrawingName FROM SymbolModelLinks l JOIN ModelCodes m ON m.ModelCodeID = l.ModelCodeID JOIN Manufacturers f ON f.ManufacturerID = m.ManufacturerID WHERE f.ManufacturerName = @p0 AND l.LibraryID = @p1", manufacturerName, libraryID)
+    End Function
+
+    ''' <summary>
+    ''' DrawingName of the symbols linked to models whose code and description contain the given
+    ''' texts ("" = any) and whose component type is given (-1 = any). A child library's links are
+    ''' kept under its parent library, so the parent's links count too.
+    ''' </summary>
+    Public Function GetSymbolsLinkedToModelCode(ByVal modelCode As String, ByVal description As String, ByVal componentTypeID As Integer, ByVal libraryID As Integer) As DataTable
+        Return db.Table("SELECT DISTINCT l.DrawingName FROM SymbolModelLinks l JOIN ModelCodes m ON m.ModelCodeID = l.ModelCodeID " &
+                        "WHERE (l.LibraryID = @p3 OR l.LibraryID = (SELECT ParentLibraryID FROM BasLibrary WHERE ID = @p3)) " &
+                        "AND m.ModelCode LIKE '%' || @p0 || '%' AND m.Description LIKE '%' || @p1 || '%' AND (@p2 = -1 OR m.ComponentTypeID = @p2)",
+                        modelCode, description, componentTypeID, libraryID)
+    End Function
+
+    Public Sub UpdatePropertyValue(ByVal propertyName As String, ByVal modelCodeID As Integer, ByVal value As Object)
+        db.Execute("INSERT OR REPLACE INTO ModelProperties (ModelCodeID, PropertyName, Value) VALUES (@p0, @p1, @p2)", modelCodeID, propertyName, value)
+    End Sub
+#End Region
+End Class
