@@ -322,7 +322,7 @@ Module MExplorer
     Public Function GetLibraryIDByLibraryName(strLibraryName As String) As String
         For Idx As Integer = 0 To myLibrary.GetCount - 1
             If UCase(strLibraryName) = UCase(myLibrary.GetLibraryName(Idx)) Then
-                Return myLibrary.Item(Idx)
+                Return myLibrary(Idx)
             End If
         Next
 

@@ -3,7 +3,7 @@ Imports System.Data.OleDb
 Imports System.ComponentModel
 Imports System.Text
 Imports System.Resources
-Imports JalnoVikDataManger
+Imports HyDrawDataManger
 Imports JalnoVikDataManger.clsExcavationFields
 Imports JalnoVikDataManger.JalnoVikBLLayer
 Imports VB = Microsoft.VisualBasic
@@ -202,7 +202,7 @@ Partial Public Class SymbolLibraryUI
 
         ' The two lookup objects are created before the query so that each row's IDs can be turned
         ' into names inside the loop.
-        Dim oSysLib As New JalnoVikGenData("")
+        Dim oSysLib As New HyDrawGenData("")
         Dim oComp As New ComponentData("")
 
         Dim oLibData As New LibrariesData(strDatabasePath, String.Empty)
@@ -357,7 +357,7 @@ Partial Public Class SymbolLibraryUI
         End If
 
         Dim iApp As Integer
-        Dim oJalnoVikGenData As JalnoVikGenData
+        Dim oJalnoVikGenData As HyDrawGenData
 
         Dim strSymbolType As String = String.Empty
         Dim strcompType As String = String.Empty
@@ -369,7 +369,7 @@ Partial Public Class SymbolLibraryUI
 
         GetSymbolDetailsByDrawingName(strDatabasePath, CType(dgvLinkedModels.Tag, String), strPath, strSymbolType, strcompType)
 
-        oJalnoVikGenData = New JalnoVikGenData("")
+        oJalnoVikGenData = New HyDrawGenData("")
 
         ' The symbol type read from the database is a name. GetApplicationID converts it back to
         ' the ID the new-model dialog expects.
@@ -418,7 +418,7 @@ Partial Public Class SymbolLibraryUI
 
     Private Sub SaveselectedLibrary(SelectedLibrary As String)
 
-        Dim oHydrawgendata As New JalnoVikGenData("")
+        Dim oHydrawgendata As New HyDrawGenData("")
 
         ' ReadDefaultLibrary is evaluated before either write. The library read as the current
         ' default is written with flag 0, then the new selection with flag 1.
@@ -431,7 +431,7 @@ Partial Public Class SymbolLibraryUI
 
     Private Function ReadDefaultLibrary() As String
 
-        Dim oHydrawgendata As New JalnoVikGenData("")
+        Dim oHydrawgendata As New HyDrawGenData("")
         ' A fresh data object is created for each read.
         Return oHydrawgendata.GetDefaultLibrary
 

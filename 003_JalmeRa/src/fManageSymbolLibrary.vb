@@ -1,10 +1,10 @@
 Imports VestLocalization
-Imports JalnoVikDataManger
-Imports JalnoVikLibraryManager_Utility
+Imports HyDrawDataManger
+Imports HyDrawLibraryManager_Utility
 Imports System.IO
 
 Public Class fManageSymbolLibrary
-    Private oJalnoVikGenData As JalnoVikGenData
+    Private oJalnoVikGenData As HyDrawGenData
     ''' <summary>
     ''' Supplies SymbolLibraryPath, the root folder. Each library lives in a subfolder there named
     ''' after the library, with its database at Name\MenuData\Name.mdb.
@@ -43,7 +43,7 @@ Public Class fManageSymbolLibrary
     Private Sub fManageSymbolLibrary_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Must be created before any handler calls isLibraryExist, AddLibrary, UpdateLibrary or
         ' DeleteLibrary; all of them use this single instance for the life of the dialog.
-        oJalnoVikGenData = New JalnoVikGenData("")
+        oJalnoVikGenData = New HyDrawGenData("")
         Call PopulateLibrary()
 
         ' TextChanged calls Tag.ToString, so Tag has to hold a string before the first keystroke.
