@@ -1,5 +1,8 @@
 Imports System.IO
 
+' HOME is one for the whole process: tests that point it elsewhere must not run side by side.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>Points HOME (and so CUtility's settings folder) at a new temporary folder for one test.</summary>
 Public Class TestHome
     Implements IDisposable
