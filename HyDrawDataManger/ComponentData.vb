@@ -114,6 +114,54 @@ Public Class ComponentData
                         modelCode, description, componentTypeID, libraryID)
     End Function
 
+    ''' <summary>Models of the application and component type (0 = any): ModelCodeID, ModelCode, Description, Manufacturer.</summary>
+    Public Function GetModelCodes(ByVal applicationID As Integer, ByVal componentTypeID As Integer, ByVal isSubSystem As Boolean) As DataTable
+        Return db.Table("SELECT m.ModelCodeID, m.ModelCode, m.Description, IFNULL(f.ManufacturerName, '') AS Manufacturer FROM ModelCodes m LEFT JOIN Manufacturers f ON f.ManufacturerID = m.ManufacturerID " &
+                        "WHERE (@p0 = 0 OR m.ApplicationID = @p0) AND (@p1 = 0 OR m.ComponentTypeID = @p1) AND m.IsSubSystem = @p2 ORDER BY m.ModelCode", applicationID, componentTypeID, isSubSystem)
+    End Function
+
+    ''' <summary>The model of that code: ModelCodeID, ModelCode, Description, Manufacturer, ComponentTypeID, ApplicationID, IsSubSystem (no row when there is none).</summary>
+    Public Function GetModelData(ByVal modelCode As String) As DataTable
+        Return db.Table("SELECT m.ModelCodeID, m.ModelCode, m.Description, IFNULL(f.ManufacturerName, '') AS Manufacturer, m.ComponentTypeID, m.ApplicationID, m.IsSubSystem FROM ModelCodes m LEFT JOIN Manufacturers f ON f.ManufacturerID = m.ManufacturerID WHERE m.ModelCode = @p0", modelCode)
+    End Function
+
+    ''' <summary>
+    ''' A model's property values (PropertyName, Value, IsRequired, IsTypeProperty): first the properties
+    ''' its component type defines, in their order, then the other values kept for the model.
+    ''' Model 0 gives the component type's properties without values.
+    ''' </summary>
+    Public Function GetModelProperties(ByVal modelCodeID As Integer, ByVal componentTypeID As Integer) As DataTable
+        Return db.Table("SELECT d.PropertyName, IFNULL(p.Value, '') AS Value, d.IsRequired, 1 AS IsTypeProperty, d.DisplayOrder FROM ComponentTypeProperties d LEFT JOIN ModelProperties p ON p.ModelCodeID = @p0 AND p.PropertyName = d.PropertyName WHERE d.ComponentTypeID = @p1 " &
+                        "UNION ALL SELECT p.PropertyName, IFNULL(p.Value, ''), 0, 0, 0 FROM ModelProperties p WHERE p.ModelCodeID = @p0 AND p.PropertyName NOT IN (SELECT PropertyName FROM ComponentTypeProperties WHERE ComponentTypeID = @p1) " &
+                        "ORDER BY 4 DESC, 5, 1", modelCodeID, componentTypeID)
+    End Function
+
+    ''' <summary>Adds a model and gives its new ModelCodeID; the manufacturer is added when it is new.</summary>
+    Public Function AddModelCode(ByVal modelCode As String, ByVal description As String, ByVal manufacturer As String, ByVal componentTypeID As Integer, ByVal applicationID As Integer, ByVal isSubSystem As Boolean) As Integer
+        db.Execute("INSERT INTO ModelCodes (ModelCode, Description, ManufacturerID, ComponentTypeID, ApplicationID, IsSubSystem) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)",
+                   modelCode, description, GetManufacturerID(manufacturer), componentTypeID, applicationID, isSubSystem)
+        Return getModelCodeIDbyModelCode(modelCode)
+    End Function
+
+    Public Sub UpdateModelCode(ByVal modelCodeID As Integer, ByVal modelCode As String, ByVal description As String, ByVal manufacturer As String)
+        db.Execute("UPDATE ModelCodes SET ModelCode = @p1, Description = @p2, ManufacturerID = @p3 WHERE ModelCodeID = @p0", modelCodeID, modelCode, description, GetManufacturerID(manufacturer))
+    End Sub
+
+    ''' <summary>Replaces a model's property values with the given ones; empty values are not kept.</summary>
+    Public Sub SaveModelProperties(ByVal modelCodeID As Integer, ByVal values As HyDrawSystem.Properties)
+        db.Execute("DELETE FROM ModelProperties WHERE ModelCodeID = @p0", modelCodeID)
+        For Each p As HyDrawSystem.Property In values
+            If If(p.Value, "").ToString().Trim <> "" Then UpdatePropertyValue(p.Name, modelCodeID, p.Value.ToString().Trim)
+        Next
+    End Sub
+
+    ''' <summary>The manufacturer's ID, added when it is new; 0 for no name.</summary>
+    Private Function GetManufacturerID(ByVal manufacturer As String) As Integer
+        If If(manufacturer, "").Trim = "" Then Return 0
+        db.Execute("INSERT OR IGNORE INTO Manufacturers (ManufacturerName) VALUES (@p0)", manufacturer.Trim)
+        Return CInt(db.Scalar("SELECT ManufacturerID FROM Manufacturers WHERE ManufacturerName = @p0", manufacturer.Trim))
+    End Function
+
     Public Sub UpdatePropertyValue(ByVal propertyName As String, ByVal modelCodeID As Integer, ByVal value As Object)
         db.Execute("INSERT OR REPLACE INTO ModelProperties (ModelCodeID, PropertyName, Value) VALUES (@p0, @p1, @p2)", modelCodeID, propertyName, value)
     End Sub

@@ -34,3 +34,14 @@ INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, ApplicationID, IsSub
 INSERT INTO BasLibrary (LibraryName, DatabaseName, SymbolLibraryPath, IsDefaultData) VALUES ('Miscellaneous Symbols', 'Miscellaneous Symbols.mdb', 'Miscellaneous Symbols', 1);
 INSERT INTO BasLibrary (LibraryName, DatabaseName, SymbolLibraryPath, IsSubSystem) VALUES ('SubSystems', 'SubsystemData.mdb', 'SubSystems', 1);
 INSERT INTO Settings VALUES ('CurrentUnitType', '0'), ('DataMigrated', '1'), ('DataMigratedIn700', '1'), ('DataMigratedInCAD2018', '1');
+
+-- The properties each component type's models carry; a model is not complete until its required ones have values.
+CREATE TABLE ComponentTypeProperties (
+  ComponentTypeID INT NOT NULL,
+  PropertyName TEXT NOT NULL COLLATE NOCASE,
+  IsRequired BIT NOT NULL DEFAULT 0,
+  DisplayOrder INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (ComponentTypeID, PropertyName));
+INSERT INTO ComponentTypeProperties VALUES (1, 'Nominal Size', 1, 1), (1, 'Max Pressure', 1, 2), (1, 'Max Flow', 0, 3),
+  (2, 'Displacement', 1, 1), (2, 'Max Pressure', 1, 2), (2, 'Speed', 0, 3),
+  (3, 'Bore', 1, 1), (3, 'Rod', 0, 2), (3, 'Stroke', 1, 3), (4, 'Tank Volume', 1, 1);
