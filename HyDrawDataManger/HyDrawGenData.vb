@@ -78,7 +78,9 @@ Public Class HyDrawGenData
         db.Execute("DELETE FROM BasLibrary WHERE LibraryName = @p0", libraryName)
     End Sub
 
+    ''' <summary>Renames a library by ID; the libraries whose symbol folder was named after it follow the renamed folder.</summary>
     Public Function EditLibrary(ByVal libraryID As Integer, ByVal newLibraryName As String) As Boolean
+        db.Execute("UPDATE BasLibrary SET SymbolLibraryPath = @p1 WHERE SymbolLibraryPath = (SELECT LibraryName FROM BasLibrary WHERE ID = @p0)", libraryID, newLibraryName)
         Return db.Execute("UPDATE BasLibrary SET LibraryName = @p1 WHERE ID = @p0", libraryID, newLibraryName) = 1
     End Function
 #End Region
@@ -100,6 +102,31 @@ Public Class HyDrawGenData
 
     Public Sub SetCurrentUnit(ByVal unitType As Utilities.EnumUnitType)
         db.Execute("INSERT OR REPLACE INTO Settings (Name, Value) VALUES ('CurrentUnitType', @p0)", CInt(unitType).ToString())
+    End Sub
+
+    ''' <summary>UnitCategory and Unit: the unit chosen for each category of the unit system.</summary>
+    Public Function GetUnitCategories(ByVal unitType As Utilities.EnumUnitType) As DataTable
+        Return db.Table("SELECT UnitCategory, Unit FROM UnitCategories WHERE UnitType = @p0 ORDER BY UnitCategory", CInt(unitType))
+    End Function
+
+    ''' <summary>The units a category may be given in the unit system.</summary>
+    Friend Function GetUnits(ByVal unitCategory As String, ByVal unitType As Utilities.EnumUnitType) As DataTable
+        Return db.Table("SELECT Unit FROM Units WHERE UnitCategory = @p0 AND UnitType = @p1 ORDER BY rowid", unitCategory, CInt(unitType))
+    End Function
+
+    Friend Sub SetUnit(ByVal unitCategory As String, ByVal unitType As Utilities.EnumUnitType, ByVal unit As String)
+        db.Execute("INSERT OR REPLACE INTO UnitCategories (UnitCategory, UnitType, Unit) VALUES (@p0, @p1, @p2)", unitCategory, CInt(unitType), unit)
+    End Sub
+
+    ''' <summary>
+    ''' Gives the connection lines of the data folder's HyDrawData.mdb their ISO line patterns, once:
+    ''' the ConnectionLinesISO setting records it. A folder without connection lines throws.
+    ''' </summary>
+    Public Sub UpdateConnectionLineAsperISO(ByVal dataPath As String)
+        Dim data As Db = Db.General(dataPath)
+        If If(data.Scalar("SELECT Value FROM Settings WHERE Name = 'ConnectionLinesISO'"), "0").ToString() = "1" Then Exit Sub
+        data.Execute("UPDATE ConnectionLines SET LinePattern = IsoLinePattern WHERE IsoLinePattern IS NOT NULL")
+        data.Execute("INSERT OR REPLACE INTO Settings (Name, Value) VALUES ('ConnectionLinesISO', '1')")
     End Sub
 #End Region
 End Class

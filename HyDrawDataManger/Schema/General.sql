@@ -34,3 +34,32 @@ INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, ApplicationID, IsSub
 INSERT INTO BasLibrary (LibraryName, DatabaseName, SymbolLibraryPath, IsDefaultData) VALUES ('Miscellaneous Symbols', 'Miscellaneous Symbols.mdb', 'Miscellaneous Symbols', 1);
 INSERT INTO BasLibrary (LibraryName, DatabaseName, SymbolLibraryPath, IsSubSystem) VALUES ('SubSystems', 'SubsystemData.mdb', 'SubSystems', 1);
 INSERT INTO Settings VALUES ('CurrentUnitType', '0'), ('DataMigrated', '1'), ('DataMigratedIn700', '1'), ('DataMigratedInCAD2018', '1');
+-- Units: the unit chosen for each category in each unit system (UnitType 0 = Metric, 1 = English),
+-- and the units a category may be given.
+CREATE TABLE UnitCategories (UnitCategory TEXT NOT NULL, UnitType INT NOT NULL, Unit TEXT NOT NULL, PRIMARY KEY (UnitCategory, UnitType));
+CREATE TABLE Units (UnitCategory TEXT NOT NULL, UnitType INT NOT NULL, Unit TEXT NOT NULL, PRIMARY KEY (UnitCategory, UnitType, Unit));
+INSERT INTO Units VALUES ('Pressure', 0, 'bar'), ('Pressure', 0, 'MPa'), ('Pressure', 0, 'kPa'), ('Pressure', 1, 'psi'), ('Pressure', 1, 'ksi'),
+  ('Flow', 0, 'l/min'), ('Flow', 0, 'm3/h'), ('Flow', 1, 'gpm'), ('Flow', 1, 'cfm'),
+  ('Length', 0, 'mm'), ('Length', 0, 'cm'), ('Length', 0, 'm'), ('Length', 1, 'in'), ('Length', 1, 'ft'),
+  ('Force', 0, 'N'), ('Force', 0, 'kN'), ('Force', 1, 'lbf'), ('Force', 1, 'kip'),
+  ('Temperature', 0, 'degC'), ('Temperature', 1, 'degF'),
+  ('Volume', 0, 'l'), ('Volume', 0, 'cm3'), ('Volume', 1, 'gal'), ('Volume', 1, 'in3');
+INSERT INTO UnitCategories VALUES ('Pressure', 0, 'bar'), ('Pressure', 1, 'psi'), ('Flow', 0, 'l/min'), ('Flow', 1, 'gpm'),
+  ('Length', 0, 'mm'), ('Length', 1, 'in'), ('Force', 0, 'kN'), ('Force', 1, 'lbf'),
+  ('Temperature', 0, 'degC'), ('Temperature', 1, 'degF'), ('Volume', 0, 'l'), ('Volume', 1, 'gal');
+-- Connection lines: LineWeight is in the unit system of Settings' CurrentUnitType (mm for Metric,
+-- inches for English). IsoLinePattern is the pattern a line takes when the data is updated to ISO
+-- (1 solid, 2 dashed, 4 dash-dot); the ConnectionLinesISO setting records that update.
+CREATE TABLE ConnectionLines (
+  InternalName TEXT PRIMARY KEY,
+  ConnectionType TEXT NOT NULL,
+  Color TEXT NOT NULL,
+  LinePattern TEXT NOT NULL,
+  LineWeight REAL NOT NULL,
+  ApplicationID INT NOT NULL,
+  IsoLinePattern TEXT);
+INSERT INTO ConnectionLines VALUES ('HydPressure', 'Pressure line', 'Black', '1', 0.5, 1, '1'), ('HydReturn', 'Return line', 'Blue', '1', 0.5, 1, '1'),
+  ('HydPilot', 'Pilot line', 'Black', '2', 0.35, 1, '2'), ('HydDrain', 'Drain line', 'Black', '2', 0.35, 1, '2'),
+  ('HydEnclosure', 'Enclosure line', 'Black', '4', 0.25, 1, '4'),
+  ('PneSupply', 'Supply line', 'Black', '1', 0.5, 2, '1'), ('PnePilot', 'Pilot line', 'Black', '2', 0.35, 2, '2');
+INSERT INTO Settings VALUES ('ConnectionLinesISO', '1');

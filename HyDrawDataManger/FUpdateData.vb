@@ -1,0 +1,69 @@
+Imports System.IO
+Imports VestLocalization
+
+''' <summary>
+''' Updates a data folder's HyDrawData.mdb for this version: the tables of the shipped schema
+''' (Schema\General.sql) that it lacks are created, those left empty get the shipped rows (units,
+''' unit categories, connection lines), then the folder is marked as updated. It localizes itself.
+''' </summary>
+Public Class FUpdateData
+    Inherits System.Windows.Forms.Form
+
+    Private ReadOnly mvarDataPath As String
+    Friend WithEvents LabelMessage As New Label
+    Friend WithEvents ButtonUpdate As New Button
+    Friend WithEvents ButtonCancel As New Button
+
+    ''' <param name="dataPath">Folder of HyDrawData.mdb; "" = the folder configured in CUtility.</param>
+    Public Sub New(ByVal dataPath As String)
+        mvarDataPath = dataPath
+        Name = "FUpdateData"
+        Text = "Update Data Library"
+        FormBorderStyle = FormBorderStyle.FixedDialog
+        ClientSize = New Size(420, 120)
+        LabelMessage.Name = "LabelMessage"
+        LabelMessage.SetBounds(12, 12, 396, 60)
+        LabelMessage.Text = "The data library must be updated with the units and connection lines of this version."
+        ButtonUpdate.Name = "ButtonUpdate"
+        ButtonUpdate.Text = "Update"
+        ButtonUpdate.SetBounds(252, 84, 75, 25)
+        ButtonCancel.Name = "ButtonCancel"
+        ButtonCancel.Text = "Cancel"
+        ButtonCancel.DialogResult = DialogResult.Cancel
+        ButtonCancel.SetBounds(333, 84, 75, 25)
+        Controls.AddRange(New Control() {LabelMessage, ButtonUpdate, ButtonCancel})
+        AcceptButton = ButtonUpdate
+        CancelButton = ButtonCancel
+        Dim oResManager As New ResManager
+        oResManager.UpdateFromResourceFile(Me.Controls, Me.Text)
+    End Sub
+
+    Private Sub ButtonUpdate_Click(sender As Object, e As EventArgs) Handles ButtonUpdate.Click
+        Try
+            Dim data As New ComponentData(mvarDataPath)
+            Dim script As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Schema", "General.sql"))
+            Dim statements() As String = String.Join(vbLf, script.Split(CChar(vbLf)).Where(Function(line) Not line.StartsWith("--"))).Split(";"c)
+            ' Tables missing or empty before the update get the shipped rows.
+            Dim fill As New List(Of String)
+            For Each statement As String In statements
+                Dim words() As String = statement.Trim.Split(New Char() {" "c, "("c}, 4, StringSplitOptions.RemoveEmptyEntries)
+                If words.Length > 2 AndAlso words(0) = "CREATE" Then
+                    If CInt(data.db.Scalar("SELECT COUNT(*) FROM sqlite_master WHERE type = 'table' AND name = @p0", words(2))) = 0 Then
+                        data.db.Execute(statement)
+                        fill.Add(words(2))
+                    ElseIf CInt(data.db.Scalar("SELECT COUNT(*) FROM " & words(2))) = 0 Then
+                        fill.Add(words(2))
+                    End If
+                End If
+            Next
+            For Each statement As String In statements
+                Dim words() As String = statement.Trim.Split(New Char() {" "c, "("c}, 4, StringSplitOptions.RemoveEmptyEntries)
+                If words.Length > 2 AndAlso words(0) = "INSERT" AndAlso fill.Contains(words(2)) Then data.db.Execute(statement)
+            Next
+            data.SetFlag("DataMigratedInCAD2018")
+            DialogResult = DialogResult.OK
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Text)
+        End Try
+    End Sub
+End Class
