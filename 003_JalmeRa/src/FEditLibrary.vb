@@ -103,8 +103,9 @@ Public Class FEditLibrary
         ' move.
         Dim oLibMgr As HyDrawGenData = New HyDrawGenData("")
 
-        If Not oLibMgr.isLibraryExist(newLibraryName) Then
-            MsgBox(ErrorStr, MsgBoxStyle.OkOnly, Me.Text)
+        ' A library record with the new name (any case) refuses the rename.
+        If oLibMgr.isLibraryExist(newLibraryName) Then
+            MsgBox("Library name already exists. Enter different library name.", MsgBoxStyle.OkOnly, Me.Text)
             oLibMgr.Dispose()
             oLibMgr = Nothing
             Exit Sub

@@ -11,6 +11,8 @@ Public Class HyDrawLibraryManager
     Friend ReadOnly oResManager As New ResManager
     Friend WithEvents MainMenu As New MenuStrip
     Friend WithEvents mnuLibrary As New ToolStripMenuItem("Library")
+    Friend WithEvents mnuRenameLibrary As New ToolStripMenuItem("Rename Library")
+    Friend WithEvents mnuOptions As New ToolStripMenuItem("Options")
     Friend WithEvents mnuHelp As New ToolStripMenuItem("Help")
     Friend WithEvents mnuAbout As New ToolStripMenuItem("About HyDraw Library Manager")
 
@@ -23,11 +25,32 @@ Public Class HyDrawLibraryManager
         mnuLibrary.Name = "mnuLibrary"
         mnuHelp.Name = "mnuHelp"
         mnuAbout.Name = "mnuAbout"
+        mnuRenameLibrary.Name = "mnuRenameLibrary"
+        mnuOptions.Name = "mnuOptions"
+        mnuLibrary.DropDownItems.AddRange(New ToolStripItem() {mnuRenameLibrary, mnuOptions})
         mnuHelp.DropDownItems.Add(mnuAbout)
         MainMenu.Items.AddRange(New ToolStripItem() {mnuLibrary, mnuHelp})
         Controls.Add(MainMenu)
         MainMenuStrip = MainMenu
         oResManager.UpdateFromResourceFile(Controls, Text)
+    End Sub
+
+    ''' <summary>Options: the library list is read again when a library folder was changed.</summary>
+    Private Sub mnuOptions_Click(sender As Object, e As EventArgs) Handles mnuOptions.Click
+        JalmeRa.Settings.SetResourceManager(oResManager)
+        Using f As New JalmeRa.Settings
+            f.ShowDialog(Me)
+            If f.IsDatabaseChanged Then MExplorer.myLibrary = New CLibraryList
+        End Using
+    End Sub
+
+    Private Sub mnuRenameLibrary_Click(sender As Object, e As EventArgs) Handles mnuRenameLibrary.Click
+        If MExplorer.oUtility Is Nothing Then MExplorer.oUtility = New CUtility
+        If MExplorer.myLibrary Is Nothing Then MExplorer.myLibrary = New CLibraryList
+        Using f As New FEditLibrary
+            f.ShowDialog(Me)
+            If f.IsOKClicked Then MExplorer.myLibrary = New CLibraryList
+        End Using
     End Sub
 
     Private Sub mnuAbout_Click(sender As Object, e As EventArgs) Handles mnuAbout.Click

@@ -83,9 +83,10 @@ Public Class Settings
             End If
         End If
 
-        ' The update dialog's result is not checked, so closing it does not stop the save.
+        ' The update dialog's result is not checked, so closing it does not stop the save. It
+        ' updates the folder checked here, which is saved only below.
         If oComponentData.IsDataAlreadyMigratedInCAD2018 = False Then
-            Dim oFUpdate As New FUpdateData("")
+            Dim oFUpdate As New FUpdateData(TextCompDataPath.Text.Trim)
             oFUpdate.ShowDialog()
             oFUpdate = Nothing
         End If
@@ -442,10 +443,10 @@ Public Class Settings
 
         TextCompDataPath.Text = FolderBrowserDialog1.SelectedPath
         Dim sDBPath As String = FolderBrowserDialog1.SelectedPath
-        ' Keeps everything up to and including the last backslash. For example, C:\HyDraw
+        ' Keeps everything up to and including the last path separator. For example, C:\HyDraw
         ' Library\Data becomes C:\HyDraw Library\, so the code looks for C:\HyDraw Library\Symbol
         ' Library and C:\HyDraw Library\SubSystems.
-        sDBPath = sDBPath.Substring(0, sDBPath.LastIndexOf("\") + 1)
+        sDBPath = sDBPath.Substring(0, sDBPath.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         If IO.Directory.Exists(sDBPath & "Symbol Library") Then
             TextLibraryDataPath.Text = sDBPath & "Symbol Library"
         Else
