@@ -44,7 +44,7 @@ Public Class MigrateDatabase
     Private Sub ButtonMigrate_Click(sender As Object, e As EventArgs) Handles ButtonMigrate.Click
         Try
             Dim data As New ComponentData(mvarDataPath)
-            Dim script As String = File.ReadAllText(Path.Combine(Path.GetDirectoryName(GetType(Db).Assembly.Location), "Schema", "General.sql"))
+            Dim script As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Schema", "General.sql"))
             script = String.Join(vbLf, script.Split(CChar(vbLf)).Where(Function(line) Not line.StartsWith("--")))
             For Each statement As String In script.Split(";"c)
                 Dim words() As String = statement.Trim.Split(New Char() {" "c, "("c}, 4, StringSplitOptions.RemoveEmptyEntries)
