@@ -13,6 +13,9 @@ Public Class HyDrawLibraryManager
     Friend WithEvents mnuLibrary As New ToolStripMenuItem("Library")
     Friend WithEvents mnuHelp As New ToolStripMenuItem("Help")
     Friend WithEvents mnuAbout As New ToolStripMenuItem("About HyDraw Library Manager")
+    Friend WithEvents mnuLibraryManager As New ToolStripMenuItem("Library Manager")
+    Friend WithEvents mnuSubSystems As New ToolStripMenuItem("Sub-systems Library")
+    Friend WithEvents mnuSetLibraryPath As New ToolStripMenuItem("Set Library Path")
 
     Public Sub New()
         Name = "HyDrawLibraryManager"
@@ -24,10 +27,31 @@ Public Class HyDrawLibraryManager
         mnuHelp.Name = "mnuHelp"
         mnuAbout.Name = "mnuAbout"
         mnuHelp.DropDownItems.Add(mnuAbout)
+        mnuLibraryManager.Name = "mnuLibraryManager"
+        mnuSubSystems.Name = "mnuSubSystems"
+        mnuSetLibraryPath.Name = "mnuSetLibraryPath"
+        mnuLibrary.DropDownItems.AddRange(New ToolStripItem() {mnuLibraryManager, mnuSubSystems, mnuSetLibraryPath})
         MainMenu.Items.AddRange(New ToolStripItem() {mnuLibrary, mnuHelp})
         Controls.Add(MainMenu)
         MainMenuStrip = MainMenu
         oResManager.UpdateFromResourceFile(Controls, Text)
+    End Sub
+
+    ''' <summary>The Library Manager on the symbol libraries, or on the sub-systems library.</summary>
+    Private Sub mnuLibraryManager_Click(sender As Object, e As EventArgs) Handles mnuLibraryManager.Click, mnuSubSystems.Click
+        MExplorer.oUtility = New CUtility
+        MExplorer.myLibrary = New CLibraryList
+        ComponentLibraryManager.SetResourceManager(oResManager)
+        Using f As New ComponentLibraryManager(False, "", sender Is mnuSubSystems)
+            f.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Private Sub mnuSetLibraryPath_Click(sender As Object, e As EventArgs) Handles mnuSetLibraryPath.Click
+        fSetLibraryPath.SetResourceManager(oResManager)
+        Using f As New fSetLibraryPath
+            f.ShowDialog(Me)
+        End Using
     End Sub
 
     Private Sub mnuAbout_Click(sender As Object, e As EventArgs) Handles mnuAbout.Click

@@ -861,13 +861,14 @@ Partial Public Class SymbolLibraryUI
         ' The state is tested for an exact match with Selected, so a node whose state combines
         ' Selected with other flags gets the window colours. Both branches still let the control
         ' draw the node.
+        ' A colour is set only when it changes, since setting one repaints the node.
         If e.State = TreeNodeStates.Selected Then
             e.DrawDefault = True
-            e.Node.ForeColor = SystemColors.HighlightText
-            e.Node.BackColor = SystemColors.Highlight
+            If e.Node.ForeColor <> SystemColors.HighlightText Then e.Node.ForeColor = SystemColors.HighlightText
+            If e.Node.BackColor <> SystemColors.Highlight Then e.Node.BackColor = SystemColors.Highlight
         Else
-            e.Node.ForeColor = SystemColors.WindowText
-            e.Node.BackColor = SystemColors.Window
+            If e.Node.ForeColor <> SystemColors.WindowText Then e.Node.ForeColor = SystemColors.WindowText
+            If e.Node.BackColor <> SystemColors.Window Then e.Node.BackColor = SystemColors.Window
             e.DrawDefault = True
         End If
     End Sub
