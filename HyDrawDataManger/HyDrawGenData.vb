@@ -91,6 +91,14 @@ Public Class HyDrawGenData
     Public Function GetApplicationName(ByVal applicationID As Integer) As String
         Return If(db.Scalar("SELECT ApplicationName FROM Applications WHERE ApplicationID = @p0", applicationID), "").ToString()
     End Function
+
+    ''' <summary>
+    ''' Component types (ComponentType, ComponentTypeID) of an application (0 = every application),
+    ''' either the sub-system types or the others; the type alsoID is listed in any case.
+    ''' </summary>
+    Public Function GetComponentTypes(ByVal applicationID As Integer, ByVal isSubSystem As Boolean, ByVal alsoID As Integer) As DataTable
+        Return db.Table("SELECT ComponentType, ComponentTypeID FROM ComponentTypes WHERE (IsSubSystem = @p1 AND (@p0 = 0 OR ApplicationID = @p0)) OR ComponentTypeID = @p2 ORDER BY ComponentType", applicationID, isSubSystem, alsoID)
+    End Function
 #End Region
 
 #Region "Units"

@@ -167,6 +167,16 @@ Public Class LibrariesData
         db.Execute("UPDATE GN_PAGEDATA SET NodeID = @p0 WHERE DrawingName = @p1", nodeID, drawingName)
     End Sub
 
+    ''' <summary>Sets the component type (sub-system type) of a symbol.</summary>
+    Public Sub UpdateComponentTypeID(ByVal drawingName As String, ByVal componentTypeID As Integer)
+        db.Execute("UPDATE GN_PAGEDATA SET ComponentTypeID = @p0 WHERE DrawingName = @p1", componentTypeID, drawingName)
+    End Sub
+
+    ''' <summary>Sets the component type (sub-system type) of every symbol of a folder.</summary>
+    Public Sub UpdateFolderComponentTypeID(ByVal nodeID As Integer, ByVal componentTypeID As Integer)
+        db.Execute("UPDATE GN_PAGEDATA SET ComponentTypeID = @p0 WHERE NodeID = @p1", componentTypeID, nodeID)
+    End Sub
+
     ''' <summary>Deletes every symbol whose name is not in the DrawingName column of the table.</summary>
     Public Sub DeleteSymbolNamesExcept(ByVal keep As DataTable)
         Dim names As New List(Of String)
