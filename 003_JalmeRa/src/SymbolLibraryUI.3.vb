@@ -444,9 +444,9 @@ Partial Public Class SymbolLibraryUI
         If MsgBox(oResManager.GetString("AreYouSureYouWantToDeleteTheFolder") & " " & TreeViewHyDwExplorer.SelectedNode.Text & " " & oResManager.GetString("AndItsContents"), MsgBoxStyle.YesNo, DIALOUGEMESSAGE) = MsgBoxResult.Yes Then
             ' Database and file deletion run before the node leaves the tree, because
             ' DeleteFolderAndContents reads the folder IDs from this node and its children.
-            ' Removing the node then drops the whole subtree from view.
+            ' Removing the node, at whatever depth, then drops the whole subtree from view.
             DeleteFolderAndContents(TreeViewHyDwExplorer.SelectedNode)
-            TreeViewHyDwExplorer.Nodes.Remove(TreeViewHyDwExplorer.SelectedNode)
+            TreeViewHyDwExplorer.SelectedNode.Remove()
         End If
     End Sub
 
@@ -795,10 +795,9 @@ Partial Public Class SymbolLibraryUI
                             targetNode.Nodes.Add(treeview)
                             oLibData.ChangeParentFolder(strNodeID, CType(treeview.Tag, String))
                         Else
-                            ' Tags are compared as trimmed strings. If the target's immediate
-                            ' parent is the dragged folder, for example folder 5 dropped onto a
-                            ' child whose parent tag is 5, the move is refused.
-                            If CType(targetNode.Parent.Tag.ToString().Trim(), String) <> CType(treeview.Tag.ToString().Trim(), String) Then
+                            ' A target inside the dragged folder, at any depth, refuses the
+                            ' move: for example folder A dropped onto A\B or onto A\B\C.
+                            If Not (targetNode.FullPath & "\").StartsWith(treeview.FullPath & "\") Then
                                 treeview.Remove()
                                 targetNode.Nodes.Add(treeview)
                                 oLibData.ChangeParentFolder(strNodeID, CType(treeview.Tag, String))
