@@ -262,4 +262,146 @@ Public Class LibraryManagerTests
             Assert.Equal("Valves[Check Valves[Ball]] Pumps", Reopened(Misc))
         End Using
     End Sub
+
+    Private Shared Function Rows(ByVal dbFile As String) As String
+        Return CStr(StarterLibrary.Exec(dbFile, "SELECT group_concat(r, ' ') FROM (SELECT DrawingName || ':' || NodeID || ':' || ComponentTypeID || ':' || IFNULL(DisplayOrder, '-') AS r FROM GN_PAGEDATA ORDER BY DrawingName)"))
+    End Function
+
+    <Fact>
+    Public Sub SymbolChangesAreKeptInTheLibrary()
+        Using home As New TestHome(), m As New ModalAnswers()
+            Dim s As StarterLibrary = Library(home)
+            Using f As ComponentLibraryManager = OpenManager()
+                Dim ui As SymbolLibraryUI = f.SymbolLibraryUI1
+                Dim list As ListView = ui.ListViewHyDwExplorer
+                ui.TreeViewHyDwExplorer.SelectedNode = Node(ui, "Valves")
+                list.InsertionMark.Index = 0
+                list.InsertionMark.AppearsAfterItem = False
+                Drop(ui, list, Point.Empty, list.Items(2))
+                Assert.Equal("O'Ring,Valve A,Valve B", Shown(ui))
+                DropOnNode(ui, list.Items(2), Node(ui, "Pumps"))
+                list.Items(1).Selected = True
+                m.Then_(Of EditSymbolProperties)(Sub(d)
+                                                     d.ComboType.SelectedValue = 2
+                                                     d.ButtonOK.PerformClick()
+                                                 End Sub)
+                ui.tsbEditSymbolProp.PerformButtonClick()
+                list.Items(1).Selected = True
+                ui.tsbDeleteSymbol.PerformClick()
+                Assert.Equal("O'Ring", Shown(ui))
+                ui.TreeViewHyDwExplorer.SelectedNode = Node(ui, "Pumps")
+                m.Then_(Of EditComponentType)(Sub(d)
+                                                  d.ComboType.SelectedValue = 3
+                                                  d.ButtonOK.PerformClick()
+                                              End Sub)
+                ui.tsmEditComponentType.PerformClick()
+            End Using
+            Assert.Equal(New String() {"Are you sure you want to delete the selected symbol"}, m.Messages.ToArray())
+            Assert.Equal("Ball 1:4:1:0 Check 1:3:1:0 O'Ring:1:0:0 Pump A:2:3:0 Valve B:2:3:2", Rows(s.LibraryDatabase(Misc)))
+            Assert.Equal("Check 1", CStr(StarterLibrary.Exec(s.GeneralDatabase, "SELECT group_concat(DrawingName) FROM SymbolModelLinks")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SearchCombinesItsCriteriaAndSelectsTheFolderOfAResult()
+        Using home As New TestHome(), m As New ModalAnswers()
+            Library(home)
+            Using f As ComponentLibraryManager = OpenManager()
+                Dim ui As SymbolLibraryUI = f.SymbolLibraryUI1
+                Assert.Equal("None,Pump,Valve", String.Join(",", ui.cmbComponentType.Items.Cast(Of DataRowView).Select(Function(r) r(0))))
+                ui.ExColButtonDisplayProp.PerformClick()
+                ui.MonthCalendar1.SetSelectionRange(#1/1/2020#, #1/31/2020#)
+                ui.txtDate.Text = "1/1/2020 .. 1/31/2020"
+                ui.cmbComponentType.SelectedValue = 1
+                ui.TxtModelCode.Text = "v-1"
+                ui.btnSearch.PerformClick()
+                Assert.Equal("Valve A", Shown(ui))
+                ui.txtDate.Text = ""
+                ui.btnSearch.PerformClick()
+                Assert.Equal("Check 1,Valve A", Shown(ui))
+                ui.ListViewHyDwExplorer.Items(0).Selected = True
+                Assert.Equal("Valves\Check Valves", ui.TreeViewHyDwExplorer.SelectedNode.FullPath)
+                ui.txtModelDescription.Text = "large"
+                ui.btnSearch.PerformClick()
+                Assert.Equal("", Shown(ui))
+                ui.btnClear.PerformClick()
+                Assert.Equal(-1, ui.cmbComponentType.SelectedIndex)
+                Assert.Equal("", ui.txtDate.Text & ui.TxtModelCode.Text & ui.txtModelDescription.Text)
+                Assert.False(ui.btnSearch.Enabled)
+            End Using
+            Assert.Equal(New String() {"Search is complete. There is no result to display." & Environment.NewLine & "Change the search criteria and try again"}, m.Messages.ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MoreThan1000ResultsAreCutWithTheMessage()
+        Using home As New TestHome(), m As New ModalAnswers()
+            Dim s As StarterLibrary = Library(home)
+            StarterLibrary.Exec(s.LibraryDatabase(Misc), "WITH RECURSIVE n(i) AS (SELECT 1 UNION ALL SELECT i + 1 FROM n WHERE i < 1001) " &
+                                "INSERT INTO GN_PAGEDATA (DrawingName, NodeID, Path, ComponentTypeID, DateCreated, DateModified) SELECT 'Cyl ' || i, 2, 'Pumps', 3, '2020-01-01', '2020-01-01' FROM n")
+            Using f As ComponentLibraryManager = OpenManager()
+                Dim ui As SymbolLibraryUI = f.SymbolLibraryUI1
+                ui.ExColButtonDisplayProp.PerformClick()
+                ui.cmbComponentType.SelectedValue = 3
+                ui.btnSearch.PerformClick()
+                Assert.Equal(1000, ui.ListViewHyDwExplorer.Items.Count)
+            End Using
+            Assert.Equal(New String() {"There are 1001 Symbols matching to search criteria" & Environment.NewLine & "The first 1000 items are displayed. Refine the search criteria for a more accurate result."}, m.Messages.ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportAddsTheParentsSymbolsThatTheChildLacks()
+        Using home As New TestHome(), m As New ModalAnswers()
+            Dim s As StarterLibrary = Library(home)
+            Dim listed As String = Nothing
+            Using f As ComponentLibraryManager = OpenManager()
+                Dim ui As SymbolLibraryUI = f.SymbolLibraryUI1
+                ui.cmboLibrary.Text = "My Symbols"
+                ui.TreeViewHyDwExplorer.SelectedNode = Node(ui, "Mine")
+                m.Then_(Of ImportSymbol)(Sub(d)
+                                             d.ViewPageDetails(1)
+                                             listed = String.Join(",", d.ListViewHyDwExplorer.Items.Cast(Of ListViewItem).Select(Function(i) i.Tag))
+                                             d.tsbSelect.PerformClick()
+                                             d.tsbAddSymbols.PerformClick()
+                                             d.ButtonOK.PerformClick()
+                                         End Sub)
+                ui.tsImportSymbol.PerformClick()
+                Assert.Equal("Valve A,Valve B,O'Ring", Shown(ui))
+            End Using
+            Assert.Equal("Valve B,O'Ring", listed)
+            Assert.Equal("O'Ring:1:0:2 Valve A:1:0:- Valve B:1:1:1", Rows(s.LibraryDatabase("My Symbols")))
+            Assert.Equal("2020-02-10 00:00:00", CStr(StarterLibrary.Exec(s.LibraryDatabase("My Symbols"), "SELECT strftime('%Y-%m-%d %H:%M:%S', DateModified) FROM GN_PAGEDATA WHERE DrawingName = 'Valve B'")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SubSystemsEntryOpensTheSubSystemsLibrary()
+        Using home As New TestHome(), main As New HyDrawLibraryManager(), m As New ModalAnswers()
+            Dim s As StarterLibrary = Library(home)
+            Dim subSystems As String = Path.Combine(s.SubSystemDataPath, "MenuData", "SubsystemData.mdb")
+            StarterLibrary.Exec(subSystems, "INSERT INTO MenuData (NodeID, NodeName, ParentID, SortOrder) VALUES (1, 'Units', 0, 1);" &
+                                "INSERT INTO GN_PAGEDATA (DrawingName, NodeID, Path, DateCreated, DateModified) VALUES ('HPU 1', 1, 'Units', '2020-01-01', '2020-01-01')")
+            Dim seen As String = Nothing
+            m.Then_(Of ComponentLibraryManager)(Sub(f)
+                                                    Dim ui As SymbolLibraryUI = f.SymbolLibraryUI1
+                                                    ui.TreeViewHyDwExplorer.SelectedNode = Node(ui, "Units")
+                                                    ui.ListViewHyDwExplorer.Items(0).Selected = True
+                                                    seen = Shape(ui.TreeViewHyDwExplorer.Nodes) & ": " & Shown(ui) & "; " & ui.Label5.Text & "; " & ui.cmboLibrary.Enabled
+                                                    ui.tsbEditSymbolProp.PerformButtonClick()
+                                                    f.Close()
+                                                End Sub)
+            Dim edit As String = Nothing
+            m.Then_(Of EditSymbolProperties)(Sub(d)
+                                                 edit = d.Text & ": " & String.Join(",", d.ComboType.Items.Cast(Of DataRowView).Select(Function(r) r(0)))
+                                                 d.ComboType.SelectedValue = 4
+                                                 d.ButtonOK.PerformClick()
+                                             End Sub)
+            main.Show()
+            main.mnuSubSystems.PerformClick()
+            Assert.Equal("Units: HPU 1; Sub-System Type; False", seen)
+            Assert.Equal("Edit Sub-System Type: None,Power Unit", edit)
+            Assert.Equal("HPU 1:1:4:-", Rows(subSystems))
+        End Using
+    End Sub
 End Class

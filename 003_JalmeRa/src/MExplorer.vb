@@ -640,8 +640,8 @@ Module MExplorer
 
             Else
                 ' A missing GIF still gets a slot and an item showing the placeholder image at the
-                ' canvas origin, so the indices stay aligned. Its Tag always holds the expected
-                ' image path, whatever StorDrawingNameInTag says.
+                ' canvas origin, so the indices stay aligned. Its Tag follows StorDrawingNameInTag
+                ' as for a found image.
                 MissingSymbol = My.Resources.MissingSymbol
 
                 objimageout2 = New Bitmap(iListWidth, iListHeight)
@@ -652,8 +652,8 @@ Module MExplorer
                 imgList.Images.Add(objimageout2)
 
                 oLVItem = New ListViewItem("", idx)
-                'Store the symbol image path into Tag
-                oLVItem.Tag = strImagePath
+                'Store the symbol image path (or its drawing name) into Tag
+                oLVItem.Tag = If(StorDrawingNameInTag, strDrawingName, strImagePath)
                 oLVItem.Text = String.Empty
                 'Insert in the ListView
                 ListViewExplorer.Items.Add(oLVItem)

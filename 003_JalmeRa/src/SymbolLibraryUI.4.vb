@@ -513,6 +513,8 @@ Partial Public Class SymbolLibraryUI
         ' Resetting the four criteria raises their change handlers, which disable Search and Clear
         ' again.
         txtDate.Text = String.Empty
+        ' Set twice: under Mono a bound combo set to -1 once moves to its first row.
+        cmbComponentType.SelectedIndex = -1
         cmbComponentType.SelectedIndex = -1
         TxtModelCode.Text = String.Empty
         txtModelDescription.Text = String.Empty
