@@ -95,8 +95,14 @@ Public Class LibraryManagerTests
         Drop(ui, ui.TreeViewHyDwExplorer, New Point(target.Bounds.X + 5, target.Bounds.Y + target.Bounds.Height \ 2), data)
     End Sub
 
+    ''' <summary>Runs the program's start-up step, as the exe does before its main window.</summary>
+    Private Shared Sub Start()
+        Dim app As Object = Activator.CreateInstance(GetType(HyDrawLibraryManager).Assembly.GetType("JalmeRa.My.MyApplication"), True)
+        app.GetType().GetMethod("MyApplication_Startup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, New Object() {app, New ApplicationServices.StartupEventArgs(New ObjectModel.ReadOnlyCollection(Of String)(New String() {}))})
+    End Sub
+
     <Fact>
-    Public Sub SetLibraryPathChecksEachEntryInTurnMigratesAndSaves()
+    Public Sub FirstStartAsksForPathsChecksEachInTurnMigratesAndSaves()
         Using home As New TestHome(), m As New ModalAnswers()
             Dim s As StarterLibrary = Library(home)
             Dim u As New CUtility
@@ -117,20 +123,16 @@ Public Class LibraryManagerTests
                                             End Sub)
             Next
             m.Then_(Of MigrateDatabase)(Sub(d) d.ButtonMigrate.PerformClick())
-            fSetLibraryPath.SetResourceManager(New ResManager)
-            Dim result As DialogResult
-            Using f As New fSetLibraryPath
-                result = f.ShowDialog()
-            End Using
+            Start()
             Assert.Equal(New String() {"Data library path is empty", "Data library folder does not exist",
                          "Invalid data library folder: data file HyDrawData.mdb does not exist.",
                          "Invalid symbol library folder: the Miscellaneous Symbols folder does not exist.",
                          "Invalid sub-systems folder: MenuData\SubsystemData.mdb does not exist."}, m.Messages.ToArray())
-            Assert.Equal(DialogResult.OK, result)
             Assert.True(New ComponentData(s.DataPath).isDataAlreadyMigratedIn700)
             u = New CUtility
             Assert.Equal(s.DataPath & s.SymbolLibraryPath & s.SubSystemDataPath, u.DataPath & u.SymbolLibraryPath & u.SubSystemDataPath)
-            Assert.True(u.IsValidLibraryPaths())
+            Start()
+            Assert.Equal("", String.Join(",", m.Cancelled))
         End Using
     End Sub
 

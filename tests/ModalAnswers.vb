@@ -3,13 +3,16 @@ Imports System.Reflection
 ''' <summary>
 ''' Answers the modal windows a step opens, from Application.Idle: a message box is answered with the
 ''' next of the given results (Yes when none is left) and its text kept in Messages; any other modal
-''' dialog gets the next queued action, or Cancel when none is left.
+''' dialog gets the next queued action once its previous action has ended, or Cancel when none is
+''' left (its name kept in Cancelled).
 ''' </summary>
 Public Class ModalAnswers
     Implements IDisposable
     Public ReadOnly Messages As New List(Of String)
+    Public ReadOnly Cancelled As New List(Of String)
     Private ReadOnly answers As Queue(Of DialogResult)
     Private ReadOnly actions As New Queue(Of Action(Of Form))
+    Private ReadOnly busy As New List(Of Form)
 
     Public Sub New(ParamArray messageAnswers() As DialogResult)
         answers = New Queue(Of DialogResult)(messageAnswers)
@@ -27,9 +30,17 @@ Public Class ModalAnswers
         If top.GetType().Name = "MessageBoxForm" Then
             Messages.Add(CStr(top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(top)))
             top.DialogResult = If(answers.Count > 0, answers.Dequeue(), DialogResult.Yes)
+        ElseIf busy.Contains(top) Then
+            Return
         ElseIf actions.Count > 0 Then
-            actions.Dequeue()(top)
+            busy.Add(top)
+            Try
+                actions.Dequeue()(top)
+            Finally
+                busy.Remove(top)
+            End Try
         Else
+            Cancelled.Add(top.Name)
             top.DialogResult = DialogResult.Cancel
         End If
     End Sub
