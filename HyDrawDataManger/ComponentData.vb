@@ -1,3 +1,5 @@
+Imports System.IO
+
 ''' <summary>
 ''' Component data in the general database HyDrawData.mdb: component types, manufacturers, models
 ''' (ModelCodes), the links between models and symbols (SymbolModelLinks, kept under the library's
@@ -38,6 +40,31 @@ Public Class ComponentData
     Friend Function Flag(ByVal name As String) As Boolean
         Return If(db.Scalar("SELECT Value FROM Settings WHERE Name = @p0", name), "0").ToString() = "1"
     End Function
+
+    ''' <summary>
+    ''' Brings HyDrawData.mdb to the shipped schema (Schema\General.sql): the tables it lacks are
+    ''' created, and those missing or empty before get the shipped rows.
+    ''' </summary>
+    Friend Sub UpdateSchema()
+        Dim script As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Schema", "General.sql"))
+        Dim statements() As String = String.Join(vbLf, script.Split(CChar(vbLf)).Where(Function(line) Not line.StartsWith("--"))).Split(";"c)
+        Dim fill As New List(Of String)
+        For Each statement As String In statements
+            Dim words() As String = statement.Trim.Split(New Char() {" "c, "("c}, 4, StringSplitOptions.RemoveEmptyEntries)
+            If words.Length > 2 AndAlso words(0) = "CREATE" Then
+                If CInt(db.Scalar("SELECT COUNT(*) FROM sqlite_master WHERE type = 'table' AND name = @p0", words(2))) = 0 Then
+                    db.Execute(statement)
+                    fill.Add(words(2))
+                ElseIf CInt(db.Scalar("SELECT COUNT(*) FROM " & words(2))) = 0 Then
+                    fill.Add(words(2))
+                End If
+            End If
+        Next
+        For Each statement As String In statements
+            Dim words() As String = statement.Trim.Split(New Char() {" "c, "("c}, 4, StringSplitOptions.RemoveEmptyEntries)
+            If words.Length > 2 AndAlso words(0) = "INSERT" AndAlso fill.Contains(words(2)) Then db.Execute(statement)
+        Next
+    End Sub
 
     Friend Sub SetFlag(ByVal name As String)
         db.Execute("INSERT OR REPLACE INTO Settings (Name, Value) VALUES (@p0, '1')", name)

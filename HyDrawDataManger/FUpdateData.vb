@@ -1,4 +1,3 @@
-Imports System.IO
 Imports VestLocalization
 
 ''' <summary>
@@ -41,25 +40,7 @@ Public Class FUpdateData
     Private Sub ButtonUpdate_Click(sender As Object, e As EventArgs) Handles ButtonUpdate.Click
         Try
             Dim data As New ComponentData(mvarDataPath)
-            Dim script As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Schema", "General.sql"))
-            Dim statements() As String = String.Join(vbLf, script.Split(CChar(vbLf)).Where(Function(line) Not line.StartsWith("--"))).Split(";"c)
-            ' Tables missing or empty before the update get the shipped rows.
-            Dim fill As New List(Of String)
-            For Each statement As String In statements
-                Dim words() As String = statement.Trim.Split(New Char() {" "c, "("c}, 4, StringSplitOptions.RemoveEmptyEntries)
-                If words.Length > 2 AndAlso words(0) = "CREATE" Then
-                    If CInt(data.db.Scalar("SELECT COUNT(*) FROM sqlite_master WHERE type = 'table' AND name = @p0", words(2))) = 0 Then
-                        data.db.Execute(statement)
-                        fill.Add(words(2))
-                    ElseIf CInt(data.db.Scalar("SELECT COUNT(*) FROM " & words(2))) = 0 Then
-                        fill.Add(words(2))
-                    End If
-                End If
-            Next
-            For Each statement As String In statements
-                Dim words() As String = statement.Trim.Split(New Char() {" "c, "("c}, 4, StringSplitOptions.RemoveEmptyEntries)
-                If words.Length > 2 AndAlso words(0) = "INSERT" AndAlso fill.Contains(words(2)) Then data.db.Execute(statement)
-            Next
+            data.UpdateSchema()
             data.SetFlag("DataMigratedInCAD2018")
             DialogResult = DialogResult.OK
         Catch ex As Exception

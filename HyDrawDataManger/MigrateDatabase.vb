@@ -1,9 +1,8 @@
-Imports System.IO
 Imports VestLocalization
 
 ''' <summary>
-''' Migrates a data folder's HyDrawData.mdb to the current format: the tables of the shipped
-''' schema (Schema\General.sql) that it lacks are created, then it is marked as migrated.
+''' Migrates a data folder's HyDrawData.mdb to the current format (ComponentData.UpdateSchema),
+''' then marks it as migrated.
 ''' The dialog answers OK only after a successful migration.
 ''' </summary>
 Public Class MigrateDatabase
@@ -44,14 +43,7 @@ Public Class MigrateDatabase
     Private Sub ButtonMigrate_Click(sender As Object, e As EventArgs) Handles ButtonMigrate.Click
         Try
             Dim data As New ComponentData(mvarDataPath)
-            Dim script As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Schema", "General.sql"))
-            script = String.Join(vbLf, script.Split(CChar(vbLf)).Where(Function(line) Not line.StartsWith("--")))
-            For Each statement As String In script.Split(";"c)
-                Dim words() As String = statement.Trim.Split(New Char() {" "c, "("c}, 4, StringSplitOptions.RemoveEmptyEntries)
-                If words.Length > 2 AndAlso words(0) = "CREATE" AndAlso CInt(data.db.Scalar("SELECT COUNT(*) FROM sqlite_master WHERE type = 'table' AND name = @p0", words(2))) = 0 Then
-                    data.db.Execute(statement)
-                End If
-            Next
+            data.UpdateSchema()
             data.SetFlag("DataMigrated")
             data.SetFlag("DataMigratedIn700")
             DialogResult = DialogResult.OK
