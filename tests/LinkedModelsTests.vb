@@ -1,60 +1,59 @@
 Imports System.IO
 Imports Xunit
+Imports HyDrawLibraryManager_Utility
 Imports HyDrawDataManger
 Imports VestLocalization
+Imports JalmeRa
 
-''' <summary>Component models linked to symbols: the link and new-model dialogs, the model editor and the spreadsheet import.</summary>
+''' <summary>
+''' Component models linked to symbols, through the Library Manager as the program opens it, with the
+''' real link, new-model and import dialogs, on a starter library with the sample models (valves
+''' DV-16-A and CV-10, pumps GP-12 and AP-45): folder Valves of Miscellaneous Symbols holds Valve01
+''' (linked to CV-10) and Pump01, and its child library My Symbols holds the same symbols.
+''' </summary>
 Public Class LinkedModelsTests
+    Private Const Misc As String = "Miscellaneous Symbols"
 
-    ''' <summary>A starter library with the sample models: valves DV-16-A and CV-10, pumps GP-12 and AP-45.</summary>
     Private Shared Function StarterWithModels(ByVal home As TestHome) As StarterLibrary
-        Dim starter As New StarterLibrary(home)
-        StarterLibrary.Exec(starter.GeneralDatabase, File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ModelData", "SampleModels.sql")))
-        Return starter
+        Dim s As New StarterLibrary(home)
+        StarterLibrary.Exec(s.GeneralDatabase, File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ModelData", "SampleModels.sql")) &
+            "INSERT INTO BasLibrary (ID, LibraryName, DatabaseName, SymbolLibraryPath, IsUserData, ParentLibraryID) VALUES (3, 'My Symbols', 'My Symbols.mdb', @p0, 1, 1);" &
+            "INSERT INTO SymbolModelLinks VALUES (2, 'Valve01', 1)", Misc)
+        StarterLibrary.Run(s.LibraryDatabase("My Symbols"), "Library.sql")
+        For Each name As String In {Misc, "My Symbols"}
+            StarterLibrary.Exec(s.LibraryDatabase(name), "INSERT INTO MenuData (NodeID, NodeName, ParentID, SortOrder) VALUES (1, 'Valves', 0, 1);" &
+                "INSERT INTO GN_PAGEDATA (DrawingName, NodeID, Path, ComponentTypeID, DateCreated, DateModified) VALUES ('Valve01', 1, 'Valves', 1, '2020-01-01', '2020-01-01'), ('Pump01', 1, 'Valves', 2, '2020-01-01', '2020-01-01')")
+        Next
+        Return s
     End Function
 
-    ''' <summary>Until disposed, hands each form of type T that the code under test shows to the handler, once.</summary>
-    Private Class OnShown(Of T As Form)
-        Implements IDisposable
-        Private ReadOnly idle As EventHandler
+    ''' <summary>Opens the Library Manager on the library, as Library > Library Manager does, and selects the symbol in folder Valves.</summary>
+    Private Shared Function Manager(ByVal libraryName As String, ByVal symbol As String) As ComponentLibraryManager
+        MExplorer.oUtility = New CUtility
+        MExplorer.myLibrary = New CLibraryList
+        ComponentLibraryManager.SetResourceManager(New ResManager)
+        Dim f As New ComponentLibraryManager(False, "", False)
+        f.Show()
+        f.SymbolLibraryUI1.cmboLibrary.Text = libraryName
+        f.SymbolLibraryUI1.TreeViewHyDwExplorer.SelectedNode = f.SymbolLibraryUI1.TreeViewHyDwExplorer.Nodes(0)
+        PickSymbol(f.SymbolLibraryUI1, symbol)
+        Return f
+    End Function
 
-        Public Sub New(ByVal handler As Action(Of T))
-            Dim seen As New List(Of Form)
-            idle = Sub()
-                       For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                           If TypeOf f Is T AndAlso f.Visible AndAlso Not seen.Contains(f) Then
-                               seen.Add(f)
-                               handler(CType(f, T))
-                           End If
-                       Next
-                   End Sub
-            AddHandler Application.Idle, idle
-        End Sub
+    Private Shared Sub PickSymbol(ByVal ui As SymbolLibraryUI, ByVal symbol As String)
+        ui.ListViewHyDwExplorer.SelectedItems.Clear()
+        ui.ListViewHyDwExplorer.Items.Cast(Of ListViewItem).First(Function(i) Path.GetFileNameWithoutExtension(i.Tag.ToString().Replace("\"c, "/"c)) = symbol).Selected = True
+    End Sub
 
-        Public Sub Dispose() Implements IDisposable.Dispose
-            RemoveHandler Application.Idle, idle
-        End Sub
-    End Class
+    ''' <summary>Selects the row of the linked models list, as a click does.</summary>
+    Private Shared Sub PickModel(ByVal ui As SymbolLibraryUI, ByVal row As Integer)
+        ui.dgvLinkedModels.CurrentCell = ui.dgvLinkedModels.Rows(row).Cells(0)
+    End Sub
 
-    ''' <summary>Until disposed, closes every message box that shows, counting them.</summary>
-    Private Class MessageBoxes
-        Implements IDisposable
-        Public Count As Integer
-        Private ReadOnly closer As OnShown(Of Form)
-
-        Public Sub New()
-            closer = New OnShown(Of Form)(Sub(f)
-                                              If f.GetType().Name = "MessageBoxForm" Then
-                                                  Count += 1
-                                                  f.Close()
-                                              End If
-                                          End Sub)
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            closer.Dispose()
-        End Sub
-    End Class
+    ''' <summary>The model codes in the linked models list: "CV-10,DV-16-A".</summary>
+    Private Shared Function Linked(ByVal ui As SymbolLibraryUI) As String
+        Return String.Join(",", ui.dgvLinkedModels.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value))
+    End Function
 
     Private Shared Function ModelProperty(ByVal data As ComponentData, ByVal modelCode As String, ByVal name As String) As String
         Dim id As Integer = data.getModelCodeIDbyModelCode(modelCode)
@@ -62,87 +61,131 @@ Public Class LinkedModelsTests
     End Function
 
     <Fact>
-    Public Sub LinkExistingModelListsUnlinkedModelsOfTheTypeAndLinksTheChosenOne()
+    Public Sub SelectingASymbolListsItsLinkedModelsOrTheNoResultLabel()
         Using home As New TestHome()
             StarterWithModels(home)
-            Dim data As New ComponentData("")
-            data.LinkComponentToSymbol("Valve01", data.getModelCodeIDbyModelCode("CV-10"), 1)
-            JalmeRa.AddSymbolDataLink.SetResourceManager(New ResManager())
-            Dim listed As New List(Of String)
-            Dim result As DialogResult
-            Using messages As New MessageBoxes(), dialogs As New OnShown(Of JalmeRa.AddSymbolDataLink)(
-                    Sub(f)
-                        For Each row As DataGridViewRow In f.dgvModels.Rows
-                            listed.Add(row.Cells("ModelCode").Value.ToString())
-                        Next
-                        f.ButtonOK.PerformClick()      ' nothing chosen: a message, the dialog stays
-                        f.dgvModels.Rows(0).Selected = True
-                        f.ButtonOK.PerformClick()
-                    End Sub)
-                result = New JalmeRa.AddSymbolDataLink("Hydraulic", "Miscellaneous Symbols", "Valve", "Valve01", False).ShowDialog()
-                Assert.Equal(1, messages.Count)
+            Using f As ComponentLibraryManager = Manager(Misc, "Valve01")
+                Dim ui As SymbolLibraryUI = f.SymbolLibraryUI1
+                Assert.Equal({"CV-10", "Check valve NG10", "Fluidco"}, ui.dgvLinkedModels.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value))
+                Assert.False(ui.lblResultStatus.Visible)
+                PickSymbol(ui, "Pump01")
+                Assert.Equal("", Linked(ui))
+                Assert.True(ui.lblResultStatus.Visible)
+                ui.cmboLibrary.Text = "My Symbols"
+                ui.TreeViewHyDwExplorer.SelectedNode = ui.TreeViewHyDwExplorer.Nodes(0)
+                PickSymbol(ui, "Valve01")
+                Assert.Equal("CV-10", Linked(ui))
             End Using
-            Assert.Equal(DialogResult.OK, result)
-            Assert.Equal({"DV-16-A"}, listed.ToArray())
-            Assert.Equal({"CV-10", "DV-16-A"}, data.GetModelDataLinkedToSymbol("Valve01", 1).Rows.Cast(Of DataRow)().Select(Function(r) r("ModelCode").ToString()))
         End Using
     End Sub
 
     <Fact>
-    Public Sub NewModelIsSavedOnlyOnceItsRequiredDataIsEntered()
-        Using home As New TestHome()
+    Public Sub LinkingAnExistingOrNewModelAndDeletingALinkAfterTheQuestion()
+        Using home As New TestHome(), m As New ModalAnswers(DialogResult.OK, DialogResult.OK, DialogResult.Cancel, DialogResult.OK)
             StarterWithModels(home)
-            JalmeRa.fAddNewModelProperties.SetResourceManager(New ResManager())
-            Dim dialog As New JalmeRa.fAddNewModelProperties(1, "Pump", False)
-            Dim grid As DataGridView = dialog.EditModelProperties1.dgvProperties
-            Dim messagesBeforeRequiredData As Integer
-            Using messages As New MessageBoxes(), dialogs As New OnShown(Of JalmeRa.fAddNewModelProperties)(
-                    Sub(f)
-                        grid.Rows(0).Cells(1).Value = "GP-20"
-                        grid.Rows(2).Cells(1).Value = "Hydrex"
-                        f.ButtonOK.PerformClick()      ' Displacement and Max Pressure are required
-                        messagesBeforeRequiredData = messages.Count
-                        grid.Rows(3).Cells(1).Value = "20"
-                        grid.Rows(4).Cells(1).Value = "250"
-                        f.ButtonOK.PerformClick()
-                    End Sub)
-                Assert.Equal(DialogResult.OK, dialog.ShowDialog())
-                Assert.Equal(1, messagesBeforeRequiredData)
-                Assert.Equal(1, messages.Count)
+            Using f As ComponentLibraryManager = Manager(Misc, "Valve01")
+                Dim ui As SymbolLibraryUI = f.SymbolLibraryUI1
+                Dim listed As String = Nothing
+                m.Then_(Of AddSymbolDataLink)(Sub(d)
+                                                  listed = String.Join(",", d.dgvModels.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("ModelCode").Value))
+                                                  d.ButtonOK.PerformClick()      ' nothing chosen: a message, the dialog stays
+                                                  d.dgvModels.Rows(0).Selected = True
+                                                  d.ButtonOK.PerformClick()
+                                              End Sub)
+                ui.tsbLinkModel.PerformButtonClick()
+                Assert.Equal("DV-16-A", listed)
+                m.Then_(Of fAddNewModelProperties)(Sub(d)
+                                                       Dim grid As DataGridView = d.EditModelProperties1.dgvProperties
+                                                       grid.Rows(0).Cells(1).Value = "CV-06"
+                                                       grid.Rows(3).Cells(1).Value = "6"
+                                                       d.ButtonOK.PerformClick()  ' Max Pressure is required
+                                                       grid.Rows(4).Cells(1).Value = "400"
+                                                       d.ButtonOK.PerformClick()
+                                                   End Sub)
+                ui.tsbCreateNewModelAndLink.PerformClick()
+                Assert.Equal("CV-06,CV-10,DV-16-A", Linked(ui))
+                PickModel(ui, 1)
+                ui.tsbDeleteLink.PerformClick()
+                ui.tsbDeleteLink.PerformClick()
+                Assert.Equal("CV-06,DV-16-A", Linked(ui))
             End Using
-            Dim data As New ComponentData("")
-            Assert.Equal(data.getModelCodeIDbyModelCode("GP-20"), dialog.NewModelID)
-            Assert.Equal({"Displacement *", "Max Pressure *", "Speed"}, grid.Rows.Cast(Of DataGridViewRow)().Skip(3).Select(Function(r) r.Cells(0).Value.ToString()))
-            Dim model As DataRow = data.GetModelData("GP-20").Rows(0)
-            Assert.Equal("Hydrex", model("Manufacturer"))
-            Assert.Equal(2, model("ComponentTypeID"))
-            Assert.Equal("20", ModelProperty(data, "GP-20", "Displacement"))
+            Assert.Equal({"Select the models to link.", "Enter the required data: Max Pressure", "The model link will be deleted permanently. Click OK to continue.",
+                          "The model link will be deleted permanently. Click OK to continue."}, m.Messages.ToArray())
+            Assert.Equal("400", ModelProperty(New ComponentData(""), "CV-06", "Max Pressure"))
         End Using
     End Sub
 
     <Fact>
-    Public Sub EditorShowsAModelAndSavesItsChangesOrSavesThemAsANewModel()
-        Using home As New TestHome()
+    Public Sub SelectingAModelShowsItInTheEditorWhereItIsSavedOrSavedAsANewLinkedModel()
+        Using home As New TestHome(), m As New ModalAnswers(DialogResult.Yes, DialogResult.No)
             StarterWithModels(home)
             Dim data As New ComponentData("")
-            Using editor As New EditModelProperties()
-                editor.ShowModelProperties("DV-16-A")
-                Dim grid As DataGridView = editor.dgvProperties
-                Assert.Equal({"Model Code *", "Description", "Manufacturer", "Nominal Size *", "Max Pressure *", "Max Flow"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value.ToString()))
-                Assert.Equal("315", grid.Rows(4).Cells(1).Value)
-                grid.Rows(4).Cells(1).Value = "350"
-                Assert.True(editor.SaveModel(data.getModelCodeIDbyModelCode("DV-16-A"), True))
-                Assert.Equal("350", ModelProperty(data, "DV-16-A", "Max Pressure"))
+            Using f As ComponentLibraryManager = Manager(Misc, "Valve01")
+                Dim ui As SymbolLibraryUI = f.SymbolLibraryUI1
+                Dim grid As DataGridView = ui.EditModelProperties1.dgvProperties
+                PickModel(ui, 0)
+                Assert.Equal({"Model Code *=CV-10", "Description=Check valve NG10", "Manufacturer=Fluidco", "Nominal Size *=10", "Max Pressure *=350", "Max Flow="},
+                             grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value & "=" & r.Cells(1).Value))
+                grid.Rows(4).Cells(1).Value = "360"
+                ui.tbsSaveData.PerformButtonClick()
+                Assert.Equal("360", ModelProperty(data, "CV-10", "Max Pressure"))
+                PickModel(ui, 0)
+                grid.Rows(0).Cells(1).Value = "CV-12"
+                ui.tbsSaveAsNewModel.PerformClick()
+                Assert.Equal("CV-10,CV-12", Linked(ui))
+                Assert.Equal("360", ModelProperty(data, "CV-12", "Max Pressure"))
 
-                grid.Rows(0).Cells(1).Value = "DV-16-B"
-                grid.Rows(5).Cells(1).Value = "400"
-                Dim newID As Integer
-                Assert.True(editor.SaveAsNewModel(newID))
-                Assert.Equal(data.getModelCodeIDbyModelCode("DV-16-B"), newID)
-                Assert.Equal("400", ModelProperty(data, "DV-16-B", "Max Flow"))
-                Assert.Equal("300", ModelProperty(data, "DV-16-A", "Max Flow"))
-                Assert.Equal("DV-16-B", editor.oReturnModelData("ModelCode").Value)
+                PickModel(ui, 0)
+                grid.Rows(5).Cells(1).Value = "90"
+                PickModel(ui, 1)                ' asks; Yes saves
+                Assert.Equal("90", ModelProperty(data, "CV-10", "Max Flow"))
+                PickModel(ui, 0)
+                grid.Rows(5).Cells(1).Value = "95"
+                f.Close()                       ' asks; No leaves the model as it was
             End Using
+            Assert.Equal("90", ModelProperty(data, "CV-10", "Max Flow"))
+            Assert.Equal(Enumerable.Repeat("Do you want to save changes of Library Manager?", 2), m.Messages)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportLinksTheNewModelsOfTheSpreadsheetToTheSymbol()
+        Using home As New TestHome(), m As New ModalAnswers()
+            StarterWithModels(home)
+            Dim xlsx As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ModelData", "ModelData.xlsx")
+            Using f As ComponentLibraryManager = Manager(Misc, "Valve01")
+                Dim ui As SymbolLibraryUI = f.SymbolLibraryUI1
+                For i As Integer = 1 To 2                           ' the second time no row is new
+                    m.Then_(Of HyDraw_ImportModelData.ImportfromExcel)(Sub(d)
+                                                                           d.TextBoxFile.Text = xlsx
+                                                                           d.ButtonImport.PerformClick()
+                                                                       End Sub)
+                    ui.ImportModelDataLinkToolStripMenuItem1.PerformClick()
+                    Assert.Equal("CV-10,DV-06-B,DV-10-A,PV-25", Linked(ui))
+                Next
+            End Using
+            Assert.Equal({"The file has no new models."}, m.Messages.ToArray())
+            Dim data As New ComponentData("")
+            Assert.Equal(1, data.GetModelData("PV-25").Rows(0)("ComponentTypeID"))
+            Assert.Equal("250", ModelProperty(data, "PV-25", "Max Pressure"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LinksMadeOrDeletedInAChildLibraryAreThoseOfItsParent()
+        Using home As New TestHome(), m As New ModalAnswers(DialogResult.OK)
+            Dim s As StarterLibrary = StarterWithModels(home)
+            Using f As ComponentLibraryManager = Manager("My Symbols", "Valve01")
+                Dim ui As SymbolLibraryUI = f.SymbolLibraryUI1
+                m.Then_(Of AddSymbolDataLink)(Sub(d)
+                                                  d.dgvModels.Rows(0).Selected = True
+                                                  d.ButtonOK.PerformClick()
+                                              End Sub)
+                ui.tsbLinkModel.PerformButtonClick()
+                PickModel(ui, 0)
+                ui.tsbDeleteLink.PerformClick()
+            End Using
+            Assert.Equal("1:Valve01:1", CStr(StarterLibrary.Exec(s.GeneralDatabase, "SELECT group_concat(ModelCodeID || ':' || DrawingName || ':' || LibraryID) FROM SymbolModelLinks")))
         End Using
     End Sub
 
@@ -170,50 +213,16 @@ Public Class LinkedModelsTests
             StarterWithModels(home)
             Dim data As New ComponentData("")
             Dim id As Integer = data.getModelCodeIDbyModelCode("AP-45")
-            Using editor As New EditModelProperties(), messages As New MessageBoxes()
+            Using editor As New EditModelProperties(), m As New ModalAnswers()
                 editor.ShowModelProperties("AP-45")
                 editor.dgvProperties.Rows(3).Cells(1).Value = ""        ' Displacement, required
                 Assert.False(editor.SaveModel(id, True))
-                Application.DoEvents()
-                Assert.Equal(1, messages.Count)
+                Assert.Equal({"Enter the required data: Displacement"}, m.Messages.ToArray())
                 Assert.Equal("45", ModelProperty(data, "AP-45", "Displacement"))
                 Assert.True(editor.SaveModel(id, False))
-                Assert.Equal(1, messages.Count)
+                Assert.Equal(1, m.Messages.Count)
                 Assert.Equal(0, data.GetModelProperties(id, 0).Select("PropertyName = 'Displacement'").Length)
             End Using
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ImportMakesModelsFromTheSpreadsheetRowsNotYetKnown()
-        Using home As New TestHome()
-            StarterWithModels(home)
-            HyDraw_ImportModelData.ImportfromExcel.SetResourceManager(New ResManager())
-            Dim xlsx As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ModelData", "ModelData.xlsx")
-            Dim importer As New HyDraw_ImportModelData.ImportfromExcel(1, "Valve", True, True)
-            Using dialogs As New OnShown(Of HyDraw_ImportModelData.ImportfromExcel)(Sub(f)
-                                                                             f.TextBoxFile.Text = xlsx
-                                                                             f.ButtonImport.PerformClick()
-                                                                         End Sub)
-                Assert.Equal(DialogResult.OK, importer.ShowDialog())
-            End Using
-            Dim data As New ComponentData("")
-            Assert.Equal({"DV-10-A", "DV-06-B", "PV-25"}.Select(Function(code) data.getModelCodeIDbyModelCode(code)), importer.NewModelCodeIDArray)
-            Dim model As DataRow = data.GetModelData("PV-25").Rows(0)
-            Assert.Equal("Fluidco", model("Manufacturer"))
-            Assert.Equal(1, model("ComponentTypeID"))
-            Assert.Equal("250", ModelProperty(data, "PV-25", "Max Pressure"))
-
-            Dim again As New HyDraw_ImportModelData.ImportfromExcel(1, "Valve", True, True)
-            Using messages As New MessageBoxes(), dialogs As New OnShown(Of HyDraw_ImportModelData.ImportfromExcel)(Sub(f)
-                                                                                                                f.TextBoxFile.Text = xlsx
-                                                                                                                f.ButtonImport.PerformClick()
-                                                                                                                f.Close()
-                                                                                                            End Sub)
-                again.ShowDialog()
-                Assert.Equal(1, messages.Count)
-            End Using
-            Assert.Null(again.NewModelCodeIDArray)
         End Using
     End Sub
 End Class
