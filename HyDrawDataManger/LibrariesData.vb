@@ -236,9 +236,12 @@ Public Class LibrariesData
                    drawingName, nodeID, symbolPath, isStackable, componentTypeID, applicationID, dateCreated, dateModified, vestModified, modifiedBy)
     End Sub
 
-    ''' <summary>Every symbol row, DrawingName first, to compare with the server's.</summary>
+    ''' <summary>
+    ''' Every symbol row, DrawingName first, to compare column by column with the server's. The folder
+    ''' (NodeID) is left out: a server library numbers its folders its own way.
+    ''' </summary>
     Public Function GetNumberOfUpdates() As DataTable
-        Return db.Table("SELECT DrawingName, NodeID, Path, ApplicationID, ComponentTypeID, IsStackable, DateCreated, DateModified, DisplayOrder, ModifiedBy, VESTModified FROM GN_PAGEDATA")
+        Return db.Table("SELECT DrawingName, Path, ApplicationID, ComponentTypeID, IsStackable, DateCreated, DateModified, DisplayOrder, ModifiedBy, VESTModified FROM GN_PAGEDATA")
     End Function
 
     ''' <summary>Adds the ModifiedBy and VESTModified columns to a symbol table that lacks them.</summary>
@@ -286,8 +289,9 @@ Public Class LibrariesData
 #End Region
 
 #Region "Last update"
-    ''' <summary>The last online update of the Visio (True) or DWG (False) files; Date.MinValue = never.</summary>
+    ''' <summary>The last online update of the Visio (True) or DWG (False) files; Date.MinValue = never (also when the library has no database).</summary>
     Public Function GetLastUpdateDate(ByVal isVisio As Boolean) As DateTime
+        If Not File.Exists(db.FileName) Then Return DateTime.MinValue
         Dim dt As DataTable = db.Table("SELECT LastUpdate FROM LastUpdateInfo WHERE Name = @p0", If(isVisio, "Visio", "DWG"))
         If dt.Rows.Count = 0 OrElse IsDBNull(dt.Rows(0)(0)) Then Return DateTime.MinValue
         Return CDate(dt.Rows(0)(0))

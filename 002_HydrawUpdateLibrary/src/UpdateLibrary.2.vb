@@ -92,12 +92,12 @@ Partial Public Class UpdateLibrary
         'Clears the combo box items
         ComLibrary.Items.Clear()
 
-        ' Library indexes are 1-based; user-data libraries are skipped, so the combo lists only
+        ' Library indexes are 0-based; user-data libraries are skipped, so the combo lists only
         ' the other libraries.
-        For i As Int16 = 1 To oLibList.getCount()
-            If Not (oLibList.GetIsUserData(i)) Then
+        For i As Int16 = 0 To oLibList.getCount() - 1
+            If Not (oLibList.IsUserData(i)) Then
                 ComLibrary.Items.Add(oLibList.GetLibraryName(i))
-                If oLibList.GetIsDefaultData(i) Then
+                If oLibList.IsDefaultData(i) Then
                     Dim str As String = oLibList.GetLibraryName(i)
                 End If
             End If
@@ -135,16 +135,16 @@ Partial Public Class UpdateLibrary
 
     ''' <summary>
     ''' GetDatabaseNamebyLibraryName must run first, since it sets symbolLibPath as a side effect;
-    ''' both paths are then built by appending the library's relative paths to
-    ''' oUtility.SymbolLibraryPath, and a new LibrariesData replaces the previous one.
+    ''' both paths come whole from the library list, and a new LibrariesData replaces the previous
+    ''' one.
     ''' </summary>
     Private Sub LibraryPath(ByVal libraryName As String)
         Dim strDataBaseName As System.String = String.Empty
         Dim strDataBasePath As System.String = String.Empty
         Call GetDatabaseNamebyLibraryName(libraryName, strDataBaseName, strDataBasePath)
-        oLibraryPath = oUtility.SymbolLibraryPath & strDataBasePath
+        oLibraryPath = strDataBasePath
         oLibraryData = New HyDrawDataManger.LibrariesData(oLibraryPath, String.Empty)
-        strSymbolLibraryPath = oUtility.SymbolLibraryPath & symbolLibPath
+        strSymbolLibraryPath = symbolLibPath
     End Sub
     ''' <summary>
     ''' Matches names case-insensitively and stops at the first hit, so "hydraulic symbols" finds
@@ -159,7 +159,7 @@ Partial Public Class UpdateLibrary
         Dim strLibrary As String = String.Empty
         Dim strPath As String = String.Empty
 
-        For i = 1 To oLibList.getCount()
+        For i = 0 To oLibList.getCount() - 1
             If UCase(LibraryName) = UCase(oLibList.GetLibraryName(i)) Then
                 strDataBase = oLibList.GetDataBaseName(i)
                 strLibrary = oLibList.GetLibraryName(i)

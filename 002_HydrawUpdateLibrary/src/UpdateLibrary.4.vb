@@ -93,7 +93,7 @@ Partial Public Class UpdateLibrary
     ''' whole list is passed on to SaveFilesAndUpdateDatabaseModule. When OpenClient fails, the
     ''' method does nothing but close the client.
     ''' </summary>
-    Private Sub ReplaceDoWork(ByVal DrgNamesColl As List(Of String))
+    Friend Sub ReplaceDoWork(ByVal DrgNamesColl As List(Of String))
 
         Dim myPublicFunctions As PublicFunctions
         myPublicFunctions = New PublicFunctions

@@ -52,7 +52,7 @@ Partial Public Class UpdateLibrary
                 ' handler then decides from ExceptionOccurred and ServiceEx what to report.
                 If clsPublicFunction.OpenClient(ExceptionOccurred, ServiceEx) = False Then Exit Sub
 
-                clsPublicFunction.GetComponentTypes()
+                HydComponentTypes = clsPublicFunction.GetComponentTypes()
 
 
                 statuslbl.Text = ResMgr.GetString("CheckingForUpdates")
@@ -357,6 +357,7 @@ Partial Public Class UpdateLibrary
                         itemsToDwnLoad = itemsToDwnLoad + FetchItemsFromCol.Length
 
                         Dim VisioFilesDataCollction As New BindingList(Of VisioFilesData)
+                        VisioFilesDataCollction = clsPublicFunction.FetchNewVisioFilesService_new(ExceptionOccurred, ServiceEx, ComLibraryName, FetchItemsFromCol, False, IsVisioFile)
                         If ExceptionOccurred = True Then
                             statuslbl.Text = String.Empty
                             Application.DoEvents()
@@ -445,7 +446,7 @@ Partial Public Class UpdateLibrary
         Dim ct As Integer = ImageDataCollection.Count - 1
         For i As Integer = 0 To ct
             If ImageDataCollection(i).IsUserModify = True Then
-                Dim imgData As System.Drawing.Image = ImageDataCollection(i).Image
+                Dim imgData As Byte() = ImageDataCollection(i).Image
                 Dim NameOfSymbol As String = ImageDataCollection(i).DrawingName
                 For Each LstItem As ListViewItem In LstViewImages.Items
                     If LstItem.Name = NameOfSymbol Then

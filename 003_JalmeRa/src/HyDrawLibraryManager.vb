@@ -13,6 +13,7 @@ Public Class HyDrawLibraryManager
     Friend WithEvents mnuLibrary As New ToolStripMenuItem("Library")
     Friend WithEvents mnuHelp As New ToolStripMenuItem("Help")
     Friend WithEvents mnuAbout As New ToolStripMenuItem("About HyDraw Library Manager")
+    Friend WithEvents mnuUpdateLibrary As New ToolStripMenuItem("Update Library")
 
     Public Sub New()
         Name = "HyDrawLibraryManager"
@@ -23,11 +24,20 @@ Public Class HyDrawLibraryManager
         mnuLibrary.Name = "mnuLibrary"
         mnuHelp.Name = "mnuHelp"
         mnuAbout.Name = "mnuAbout"
+        mnuUpdateLibrary.Name = "mnuUpdateLibrary"
+        mnuLibrary.DropDownItems.Add(mnuUpdateLibrary)
         mnuHelp.DropDownItems.Add(mnuAbout)
         MainMenu.Items.AddRange(New ToolStripItem() {mnuLibrary, mnuHelp})
         Controls.Add(MainMenu)
         MainMenuStrip = MainMenu
         oResManager.UpdateFromResourceFile(Controls, Text)
+    End Sub
+
+    ''' <summary>Opens the online library update; while it is open, GetInstance gives Nothing and the item does nothing.</summary>
+    Private Sub mnuUpdateLibrary_Click(sender As Object, e As EventArgs) Handles mnuUpdateLibrary.Click
+        Hydraw_UpdateLibrary.UpdateLibrary.SetResourceManager(oResManager)
+        Dim updateDialog As Hydraw_UpdateLibrary.UpdateLibrary = Hydraw_UpdateLibrary.UpdateLibrary.GetInstance()
+        If updateDialog IsNot Nothing Then updateDialog.Show()
     End Sub
 
     Private Sub mnuAbout_Click(sender As Object, e As EventArgs) Handles mnuAbout.Click
