@@ -74,7 +74,11 @@ Friend Class UpdateScenario
 
     ''' <summary>Starts the stand-in server on a free port and points the dialog's setting at it.</summary>
     Public Sub StartServer()
-        host = HyDrawDataServer.Program.Start(ServerRoot, LibraryName, FreePort())
+        ' Mono's ServiceHost.Open leaves an ambient transaction on the opening thread (the database calls of
+        ' that thread would join it), so the server is opened on a thread of its own.
+        Dim opener As New Threading.Thread(Sub() host = HyDrawDataServer.Program.Start(ServerRoot, LibraryName, FreePort()))
+        opener.Start()
+        opener.Join()
         UseAddress(host.BaseAddresses(0).ToString())
     End Sub
 
@@ -90,8 +94,10 @@ Friend Class UpdateScenario
         Return port
     End Function
 
-    Public Function LocalValue(ByVal sql As String, ByVal ParamArray args() As Object) As Object
-        Return StarterLibrary.Exec(LocalDb, sql, args)
+    ''' <summary>A number from the local menu database; -1 when the query finds no row.</summary>
+    Public Function LocalNumber(ByVal sql As String, ByVal ParamArray args() As Object) As Long
+        Dim value As Object = StarterLibrary.Exec(LocalDb, sql, args)
+        Return If(value Is Nothing, -1, CLng(value))
     End Function
 
     Public Function LocalFile(ByVal symbolPath As String, ByVal ext As String, ByVal name As String) As String
@@ -113,11 +119,14 @@ Friend Class DialogDriver
 
     ''' <summary>What each modal dialog showed: its caption and, for a message box, its text.</summary>
     Public ReadOnly Seen As New List(Of String)
-    ''' <summary>Decides how a modal dialog is closed; the default answers Yes / OK.</summary>
-    Public Answer As Func(Of Form, DialogResult) = Function(f) If(IsMessageBox(f), DialogResult.Yes, DialogResult.OK)
+    ''' <summary>How message boxes are answered.</summary>
+    Public MessageAnswer As DialogResult = DialogResult.Yes
+    ''' <summary>Answers the other modal dialogs (after looking at or working them); the default closes them.</summary>
+    Public Answer As Func(Of Form, DialogResult) = Function(f) DialogResult.Cancel
     Public ReadOnly Main As New JalmeRa.HyDrawLibraryManager()
     Public Dialog As UpdateLibrary
     Private WithEvents closer As New Timer With {.Interval = 50}
+    Private ReadOnly oldContext As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
 
     Public Sub New()
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
@@ -127,16 +136,12 @@ Friend Class DialogDriver
         Dialog = Application.OpenForms.OfType(Of UpdateLibrary)().Single()
     End Sub
 
-    Public Shared Function IsMessageBox(ByVal f As Form) As Boolean
-        Return f.GetType().Name = "MessageBoxForm"
-    End Function
-
     Private Sub closer_Tick(sender As Object, e As EventArgs) Handles closer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If f.Modal AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
                 Dim text As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Seen.Add(f.Text & If(text Is Nothing, "", ": " & CStr(text.GetValue(f))))
-                f.DialogResult = Answer(f)
+                f.DialogResult = If(text Is Nothing, Answer(f), MessageAnswer)
             End If
         Next
     End Sub
@@ -146,17 +151,30 @@ Friend Class DialogDriver
         Dim until As Date = Date.Now.AddSeconds(60)
         Do
             Application.DoEvents()
-            Threading.Thread.Sleep(10)
+            Threading.Thread.Sleep(50)
         Loop Until Dialog.ComLibrary.Enabled OrElse Date.Now > until
         Application.DoEvents()
         Assert.True(Dialog.ComLibrary.Enabled, "the dialog's work did not end")
     End Sub
 
+    ''' <summary>Clicks a button or menu item, which must be enabled (Mono's PerformClick does not look).</summary>
+    Public Sub Click(ByVal item As Object)
+        Assert.True(CBool(CallByName(item, "Enabled", CallType.Get)), CStr(CallByName(item, "Name", CallType.Get)) & " is disabled")
+        CallByName(item, "PerformClick", CallType.Method)
+    End Sub
+
     ''' <summary>Chooses the library and checks for updates.</summary>
     Public Sub Check()
         Dialog.ComLibrary.SelectedItem = UpdateScenario.LibraryName
-        Dialog.butCheckUpdates.PerformClick()
+        Click(Dialog.butCheckUpdates)
         WaitForWork()
+    End Sub
+
+    ''' <summary>Clicks a tab: 0 Add (new symbols), 1 Replace (changed symbols).</summary>
+    Public Sub ClickTab(ByVal index As Integer)
+        Dialog.TabControl1.SelectedIndex = index
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Dialog.TabControl1, New Object() {EventArgs.Empty})
+        Application.DoEvents()
     End Sub
 
     Public Shared Function NodeNames(ByVal tree As TreeView) As String
@@ -169,21 +187,84 @@ Friend Class DialogDriver
 
     ''' <summary>Selects a folder of a tree, as a click does, and gives the names of the thumbnails shown.</summary>
     Public Function ShowFolder(ByVal tree As TreeView, ByVal node As TreeNode) As String
-        Dialog.TabControl1.SelectedIndex = If(tree Is Dialog.TVAdd, 0, 1)
+        If Dialog.TabControl1.SelectedIndex <> If(tree Is Dialog.TVAdd, 0, 1) Then ClickTab(If(tree Is Dialog.TVAdd, 0, 1))
         tree.SelectedNode = node
         Application.DoEvents()
+        Return Thumbnails()
+    End Function
+
+    ''' <summary>Selects the named thumbnails only; the last one named gets the focus.</summary>
+    Public Sub SelectOnly(ByVal ParamArray names() As String)
+        For Each item As ListViewItem In Dialog.LstViewImages.Items
+            item.Selected = names.Contains(item.Name)
+            If names.Last() = item.Name Then Dialog.LstViewImages.FocusedItem = item
+        Next
+        Application.DoEvents()
+    End Sub
+
+    Public Function Thumbnails() As String
         Return String.Join(",", Dialog.LstViewImages.Items.Cast(Of ListViewItem)().Select(Function(i) i.Name).OrderBy(Function(n) n))
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        closer.Stop()
         If Not Dialog.IsDisposed Then Dialog.Close()
+        If Not Dialog.IsDisposed Then Dialog.Dispose()
+        closer.Stop()
         Main.Close()
         Main.Dispose()
+        ' The test ran on a pool thread: a context left on it would catch the callbacks of later tests.
+        Threading.SynchronizationContext.SetSynchronizationContext(oldContext)
     End Sub
 End Class
 
 Public Class UpdateLibraryTests
+
+    <Fact>
+    Public Sub OpenFromMainWindowListsSharedLibrariesAndLastUpdate()
+        Using s As New UpdateScenario()
+            StarterLibrary.Exec(s.LocalDb, "INSERT INTO LastUpdateInfo (Name, LastUpdate) VALUES ('DWG', @p0)", UpdateScenario.D2)
+            Using d As New DialogDriver()
+                Assert.Equal({"Miscellaneous Symbols", "SubSystems", UpdateScenario.LibraryName}, d.Dialog.ComLibrary.Items.Cast(Of String)())
+                Assert.Equal(UpdateScenario.LibraryName, d.Dialog.ComLibrary.Text)
+                Assert.Equal("My last update: " & CStr(UpdateScenario.D2), d.Dialog.lblLasteUpdated.Text)
+                d.Dialog.ComLibrary.SelectedItem = "Miscellaneous Symbols"
+                Assert.Equal("Updating for the first time", d.Dialog.lblLasteUpdated.Text)
+                Assert.Empty(d.Seen)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddSelectedAndAddAllSaveFilesFoldersRowsAndDate()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            s.StartServer()
+            d.Check()
+            Assert.Equal("P1,P2", d.ShowFolder(d.Dialog.TVAdd, d.Dialog.TVAdd.Nodes(0)))
+            For Each item As ListViewItem In d.Dialog.LstViewImages.Items
+                item.Selected = item.Name = "P1"
+            Next
+            d.Click(d.Dialog.BtnUpSelectedSymbols)
+            d.WaitForWork()
+            Assert.Equal("server P1", File.ReadAllText(s.LocalFile("Pumps", "dwg", "P1")))
+            Assert.True(File.Exists(s.LocalFile("Pumps", "gif", "P1")))
+            Assert.False(File.Exists(s.LocalFile("Pumps", "dwg", "P2")))
+            Dim pumps As Long = s.LocalNumber("SELECT NodeID FROM MenuData WHERE FolderID = @p0 AND ParentID = 0", UpdateScenario.Pumps)
+            Dim gear As Long = s.LocalNumber("SELECT NodeID FROM MenuData WHERE FolderID = @p0 AND ParentID = @p1", UpdateScenario.Gear, pumps)
+            Assert.Equal(gear, s.LocalNumber("SELECT NodeID FROM GN_PAGEDATA WHERE DrawingName = 'P1'"))
+            Assert.Equal(-1, s.LocalNumber("SELECT NodeID FROM GN_PAGEDATA WHERE DrawingName = 'P2'"))
+            Assert.NotEqual(Date.MinValue, New HyDrawDataManger.LibrariesData(s.LocalDb, "").GetLastUpdateDate(False))
+
+            d.Click(d.Dialog.BtnWholeLib)
+            d.WaitForWork()
+            For Each name As String In {"P2", "V4"}
+                Assert.Equal("server " & name, File.ReadAllText(s.LocalFile(If(name = "V4", "Valves", "Pumps"), "dwg", name)))
+                Assert.Equal(1, s.LocalNumber("SELECT COUNT(*) FROM GN_PAGEDATA WHERE DrawingName = @p0", name))
+            Next
+            Assert.Equal(pumps, s.LocalNumber("SELECT NodeID FROM GN_PAGEDATA WHERE DrawingName = 'P2'"))
+            Assert.Equal("local V2", File.ReadAllText(s.LocalFile("Valves", "dwg", "V2")))
+            Assert.Equal({"HyDraw Update Symbol Library: Are you sure you want to add all the selected symbols"}, d.Seen)
+        End Using
+    End Sub
 
     <Fact>
     Public Sub CheckFindsNewSymbolsForAddAndChangedOnesForReplace()
@@ -195,6 +276,148 @@ Public Class UpdateLibraryTests
             Assert.Equal("Valves", DialogDriver.NodeNames(d.Dialog.TVModify))
             Assert.Equal("P1,P2", d.ShowFolder(d.Dialog.TVAdd, d.Dialog.TVAdd.Nodes(0)))
             Assert.Equal("V4", d.ShowFolder(d.Dialog.TVAdd, d.Dialog.TVAdd.Nodes(1)))
+        End Using
+    End Sub
+    <Fact>
+    Public Sub CheckWithNothingToUpdateSaysSo()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            File.Copy(s.LocalDb, s.ServerDb, True)
+            s.StartServer()
+            d.Check()
+            Assert.Equal({"HyDraw Update Symbol Library: There is no update available"}, d.Seen)
+            Assert.Equal(0, d.Dialog.TVAdd.Nodes.Count + d.Dialog.TVModify.Nodes.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CheckWithoutServerReportsTheErrorAndTheDialogStaysUsable()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            UpdateScenario.UseAddress("http://127.0.0.1:" & UpdateScenario.FreePort() & "/HyDrawDataService")
+            d.Check()
+            Assert.Single(d.Seen)
+            Assert.StartsWith("HyDraw Update Symbol Library: The symbol data service could not be reached.", d.Seen(0))
+            Assert.True(d.Dialog.butCheckUpdates.Enabled)
+            s.StartServer()
+            d.Check()
+            Assert.Equal("Pumps(Gear Pumps);Valves", DialogDriver.NodeNames(d.Dialog.TVAdd))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceSelectedLeavesUserModifiedSymbolsUntilTheBoxIsCleared()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            s.StartServer()
+            d.Check()
+            Assert.Equal("V2", d.ShowFolder(d.Dialog.TVModify, d.Dialog.TVModify.Nodes(0)))
+            Assert.True(d.Dialog.ChkExclude.Checked)
+            d.Click(d.Dialog.BtnUpSelectedSymbols)
+            d.WaitForWork()
+            Assert.Equal("server V2", File.ReadAllText(s.LocalFile("Valves", "dwg", "V2")))
+            Assert.Equal(1, s.LocalNumber("SELECT COUNT(*) FROM GN_PAGEDATA WHERE DrawingName = 'V2' AND DateModified = @p0 AND ModifiedBy = 'VEST' AND VESTModified > DateModified", UpdateScenario.D3))
+            Assert.Equal("local V3", File.ReadAllText(s.LocalFile("Valves", "dwg", "V3")))
+
+            Assert.Equal("", d.ShowFolder(d.Dialog.TVModify, d.Dialog.TVModify.Nodes(0)))
+            d.Dialog.ChkExclude.Checked = False
+            Assert.Equal("V3", d.Thumbnails())
+            d.SelectOnly("V3")
+            d.Click(d.Dialog.BtnUpSelectedSymbols)
+            d.WaitForWork()
+            Assert.Equal("server V3", File.ReadAllText(s.LocalFile("Valves", "dwg", "V3")))
+            Assert.Equal("VEST", StarterLibrary.Exec(s.LocalDb, "SELECT ModifiedBy FROM GN_PAGEDATA WHERE DrawingName = 'V3'"))
+            Assert.Equal(3, d.Seen.Count)
+            Assert.EndsWith("Are you sure you want to replace all the selected symbols", d.Seen(0))
+            Assert.EndsWith("If you replace symbols that you modified then you will permanently lose your modifications", d.Seen(1))
+            Assert.Contains("Are you sure you want to replace the symbols?", d.Seen(2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceAllReplacesEveryChangedSymbol()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            s.StartServer()
+            d.Check()
+            d.ClickTab(1)
+            d.Click(d.Dialog.BtnWholeLib)
+            d.WaitForWork()
+            For Each name As String In {"V2", "V3"}
+                Assert.Equal("server " & name, File.ReadAllText(s.LocalFile("Valves", "dwg", name)))
+                Assert.Equal(1, s.LocalNumber("SELECT COUNT(*) FROM GN_PAGEDATA WHERE DrawingName = @p0 AND DateModified = @p1", name, UpdateScenario.D3))
+            Next
+            Assert.Equal("local V1", File.ReadAllText(s.LocalFile("Valves", "dwg", "V1")))
+            Assert.Equal(0, d.Dialog.TVModify.Nodes.Count)
+            Assert.Empty(d.Seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnknownServerComponentTypeIsAssignedOnceAndWrittenIntoTheRows()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            StarterLibrary.Exec(Path.Combine(s.ServerRoot, "HyDrawData.mdb"), "INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, ApplicationID) VALUES (7, 'Manifold', 1)")
+            StarterLibrary.Exec(s.ServerDb, "UPDATE GN_PAGEDATA SET ComponentTypeID = 7 WHERE DrawingName IN ('P1', 'P2')")
+            Dim offered As String = Nothing
+            d.Answer = Function(f)
+                           Dim choice As ComboBox = CType(f.Controls.Find("Type0", True).Single(), ComboBox)
+                           offered = String.Join(",", f.Controls.Find("PanelTypes", True).Single().Controls.OfType(Of Label)().Select(Function(l) l.Text))
+                           choice.SelectedIndex = choice.FindStringExact("Pump")
+                           Return DialogResult.OK
+                       End Function
+            s.StartServer()
+            d.Check()
+            d.Click(d.Dialog.BtnWholeLib)
+            d.WaitForWork()
+            Assert.Equal({"Assign Component Types"}, d.Seen)
+            Assert.Equal("Manifold", offered)
+            Assert.Equal(2, s.LocalNumber("SELECT ComponentTypeID FROM GN_PAGEDATA WHERE DrawingName = 'P1'"))
+            Assert.Equal(2, s.LocalNumber("SELECT ComponentTypeID FROM GN_PAGEDATA WHERE DrawingName = 'P2'"))
+            Assert.Equal(1, s.LocalNumber("SELECT ComponentTypeID FROM GN_PAGEDATA WHERE DrawingName = 'V4'"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CancellingTheComponentTypeAssignmentSavesNothing()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            StarterLibrary.Exec(Path.Combine(s.ServerRoot, "HyDrawData.mdb"), "INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, ApplicationID) VALUES (7, 'Manifold', 1)")
+            StarterLibrary.Exec(s.ServerDb, "UPDATE GN_PAGEDATA SET ComponentTypeID = 7 WHERE DrawingName = 'P1'")
+            d.Answer = Function(f) DialogResult.Cancel
+            s.StartServer()
+            d.Check()
+            d.Click(d.Dialog.BtnWholeLib)
+            d.WaitForWork()
+            Assert.Equal({"Assign Component Types"}, d.Seen)
+            Assert.Equal(0, s.LocalNumber("SELECT COUNT(*) FROM GN_PAGEDATA WHERE DrawingName IN ('P1', 'P2', 'V4')"))
+            Assert.Equal(-1, s.LocalNumber("SELECT NodeID FROM MenuData WHERE FolderID = @p0", UpdateScenario.Pumps))
+            Assert.False(File.Exists(s.LocalFile("Pumps", "gif", "P1")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CompareShowsBothSymbolsAndReplacesAndDetailsShowLocalAndServerData()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            s.StartServer()
+            d.Check()
+            Dim shown As New List(Of String)
+            d.Answer = Function(f)
+                           If TypeOf f Is Compare Then
+                               Dim c As Compare = CType(f, Compare)
+                               shown.Add(c.ListSymbols.Text & " " & (c.PictureLocal.Image IsNot Nothing) & " " & (c.PictureServer.Image IsNot Nothing))
+                               c.ButtonReplace.PerformClick()
+                               Return DialogResult.Cancel
+                           End If
+                           Dim panel As Control = f.Controls.Find("PanelDetails", True).Single()
+                           shown.Add(String.Join("|", {0, 1, 3}.Select(Function(i) panel.Controls("Value" & i).Text)))
+                           Return DialogResult.Cancel
+                       End Function
+            Assert.Equal("V2", d.ShowFolder(d.Dialog.TVModify, d.Dialog.TVModify.Nodes(0)))
+            d.SelectOnly("V2")
+            d.Click(d.Dialog.DetailsOfSelectedSymbol)
+            d.Click(d.Dialog.CompareButton)
+            Assert.Equal("server V2", File.ReadAllText(s.LocalFile("Valves", "dwg", "V2")))
+            Assert.Equal("", d.Thumbnails())
+            Assert.Equal(1, RepCount)
+            d.ShowFolder(d.Dialog.TVAdd, d.Dialog.TVAdd.Nodes(1))
+            d.SelectOnly("V4")
+            d.Click(d.Dialog.DetailsOfSelectedSymbol)
+            Assert.Equal({"V2.dwg|Valve|" & UpdateScenario.D0.ToString(), "V2 True True", "V4.dwg|Valve|" & UpdateScenario.D0.ToString()}, shown)
         End Using
     End Sub
 End Class

@@ -59,6 +59,11 @@ Namespace HyDrawDataService
         <DataMember()> Public Property VisioFile As Byte()
     End Class
 
+    ''' <summary>
+    ''' The client of the service. Each call runs without the caller's SynchronizationContext: under Mono
+    ''' a call made on a window's thread otherwise waits on that thread's message queue, which the call
+    ''' itself blocks, until it times out.
+    ''' </summary>
     Public Class HyDrawDataServiceClient
         Inherits ClientBase(Of IHyDrawDataService)
         Implements IHyDrawDataService
@@ -68,83 +73,137 @@ Namespace HyDrawDataService
         End Sub
 
         Public Function GetComponentTypesWithSymbol(ByVal applicationID As Integer) As DataTable Implements IHyDrawDataService.GetComponentTypesWithSymbol
-            Return Channel.GetComponentTypesWithSymbol(applicationID)
+            Using New WithoutSynchronizationContext()
+                Return Channel.GetComponentTypesWithSymbol(applicationID)
+            End Using
         End Function
 
         Public Function TotalUpdatedSymbols(ByVal LibraryName As String, ByVal UpdatedServerDateStored As Date, ByRef LastModifiedDateOnServer As Date) As Integer Implements IHyDrawDataService.TotalUpdatedSymbols
-            Return Channel.TotalUpdatedSymbols(LibraryName, UpdatedServerDateStored, LastModifiedDateOnServer)
+            Using New WithoutSynchronizationContext()
+                Return Channel.TotalUpdatedSymbols(LibraryName, UpdatedServerDateStored, LastModifiedDateOnServer)
+            End Using
         End Function
 
         Public Function FetchMenuDataTable(ByVal HyDrawSerialNo As String, ByVal LibraryName As String, ByVal DiskID As String) As DataTable Implements IHyDrawDataService.FetchMenuDataTable
-            Return Channel.FetchMenuDataTable(HyDrawSerialNo, LibraryName, DiskID)
+            Using New WithoutSynchronizationContext()
+                Return Channel.FetchMenuDataTable(HyDrawSerialNo, LibraryName, DiskID)
+            End Using
         End Function
 
         Public Function FetchImages(ByVal LibraryName As String, ByVal UpdatedServerDate As Date) As ImageData() Implements IHyDrawDataService.FetchImages
-            Return Channel.FetchImages(LibraryName, UpdatedServerDate)
+            Using New WithoutSynchronizationContext()
+                Return Channel.FetchImages(LibraryName, UpdatedServerDate)
+            End Using
         End Function
 
         Public Function FetchUpdatedVisioFiles(ByVal Libraryname As String, ByVal CollArray As Object(), ByVal IsWholeLibUpdated As Boolean, ByVal UpdatedServerDate As Date, ByVal IsVisioFile As Boolean) As VisioFilesData() Implements IHyDrawDataService.FetchUpdatedVisioFiles
-            Return Channel.FetchUpdatedVisioFiles(Libraryname, CollArray, IsWholeLibUpdated, UpdatedServerDate, IsVisioFile)
+            Using New WithoutSynchronizationContext()
+                Return Channel.FetchUpdatedVisioFiles(Libraryname, CollArray, IsWholeLibUpdated, UpdatedServerDate, IsVisioFile)
+            End Using
         End Function
 
         Public Function FetchDatabaseForModifiedSymbolsAndServerDate(ByVal HyDrawSerialNo As String, ByVal librarayName As String, ByVal CollArray As Object, ByVal IsWholeLibUpdated As Boolean, ByRef UpdatedServerDate As Date, ByVal DiskID As String) As DataTable Implements IHyDrawDataService.FetchDatabaseForModifiedSymbolsAndServerDate
-            Return Channel.FetchDatabaseForModifiedSymbolsAndServerDate(HyDrawSerialNo, librarayName, CollArray, IsWholeLibUpdated, UpdatedServerDate, DiskID)
+            Using New WithoutSynchronizationContext()
+                Return Channel.FetchDatabaseForModifiedSymbolsAndServerDate(HyDrawSerialNo, librarayName, CollArray, IsWholeLibUpdated, UpdatedServerDate, DiskID)
+            End Using
         End Function
 
         Public Function FetchNewVisioFiles(ByVal libraryName As String, ByVal CollDrNamesArray As Object(), ByVal IsWholeLibUpdated As Boolean, ByVal UpdatedServerDate As Date, ByVal IsVisioFile As Boolean) As VisioFilesData() Implements IHyDrawDataService.FetchNewVisioFiles
-            Return Channel.FetchNewVisioFiles(libraryName, CollDrNamesArray, IsWholeLibUpdated, UpdatedServerDate, IsVisioFile)
+            Using New WithoutSynchronizationContext()
+                Return Channel.FetchNewVisioFiles(libraryName, CollDrNamesArray, IsWholeLibUpdated, UpdatedServerDate, IsVisioFile)
+            End Using
         End Function
 
         Public Function FetchDatabaseForNewSymbolsAndServerDate(ByVal HyDrawSerialNo As String, ByVal librarayName As String, ByVal CollArray As Object(), ByVal IsWholeLibUpdated As Boolean, ByRef UpdatedServerDate As Date, ByVal DiskID As String) As DataTable Implements IHyDrawDataService.FetchDatabaseForNewSymbolsAndServerDate
-            Return Channel.FetchDatabaseForNewSymbolsAndServerDate(HyDrawSerialNo, librarayName, CollArray, IsWholeLibUpdated, UpdatedServerDate, DiskID)
+            Using New WithoutSynchronizationContext()
+                Return Channel.FetchDatabaseForNewSymbolsAndServerDate(HyDrawSerialNo, librarayName, CollArray, IsWholeLibUpdated, UpdatedServerDate, DiskID)
+            End Using
         End Function
 
         Public Function FetchImages_new(ByVal LibraryName As String, ByVal NewDataTable As DataTable, ByVal ModifyDatatatble As DataTable) As ImageData() Implements IHyDrawDataService.FetchImages_new
-            Return Channel.FetchImages_new(LibraryName, NewDataTable, ModifyDatatatble)
+            Using New WithoutSynchronizationContext()
+                Return Channel.FetchImages_new(LibraryName, NewDataTable, ModifyDatatatble)
+            End Using
         End Function
 
         Public Function FetchUpdatedVisioFiles_new(ByVal Libraryname As String, ByVal CollArray As Object(), ByVal IsWholeLibUpdated As Boolean, ByVal ModifiedSymbolDT As DataTable, ByVal IsVisioFile As Boolean) As VisioFilesData() Implements IHyDrawDataService.FetchUpdatedVisioFiles_new
-            Return Channel.FetchUpdatedVisioFiles_new(Libraryname, CollArray, IsWholeLibUpdated, ModifiedSymbolDT, IsVisioFile)
+            Using New WithoutSynchronizationContext()
+                Return Channel.FetchUpdatedVisioFiles_new(Libraryname, CollArray, IsWholeLibUpdated, ModifiedSymbolDT, IsVisioFile)
+            End Using
         End Function
 
         Public Function FetchDatabaseForModifiedSymbolsAndServerDate_new(ByVal HyDrawSerialNo As String, ByVal librarayName As String, ByVal CollArray As Object(), ByVal IsWholeLibUpdated As Boolean, ByVal DiskID As String, ByVal ModifiedSymbolDT As DataTable) As DataTable Implements IHyDrawDataService.FetchDatabaseForModifiedSymbolsAndServerDate_new
-            Return Channel.FetchDatabaseForModifiedSymbolsAndServerDate_new(HyDrawSerialNo, librarayName, CollArray, IsWholeLibUpdated, DiskID, ModifiedSymbolDT)
+            Using New WithoutSynchronizationContext()
+                Return Channel.FetchDatabaseForModifiedSymbolsAndServerDate_new(HyDrawSerialNo, librarayName, CollArray, IsWholeLibUpdated, DiskID, ModifiedSymbolDT)
+            End Using
         End Function
 
         Public Function FetchNewVisioFiles_new(ByVal libraryName As String, ByVal CollDrNamesArray As Object(), ByVal IsWholeLibUpdated As Boolean, ByVal NewsymbolDT As DataTable, ByVal IsVisioFile As Boolean) As VisioFilesData() Implements IHyDrawDataService.FetchNewVisioFiles_new
-            Return Channel.FetchNewVisioFiles_new(libraryName, CollDrNamesArray, IsWholeLibUpdated, NewsymbolDT, IsVisioFile)
+            Using New WithoutSynchronizationContext()
+                Return Channel.FetchNewVisioFiles_new(libraryName, CollDrNamesArray, IsWholeLibUpdated, NewsymbolDT, IsVisioFile)
+            End Using
         End Function
 
         Public Function FetchDatabaseForNewSymbolsAndServerDate_new(ByVal HyDrawSerialNo As String, ByVal librarayName As String, ByVal CollArray As Object(), ByVal IsWholeLibUpdated As Boolean, ByVal DiskID As String, ByVal NewsymbolDT As DataTable) As DataTable Implements IHyDrawDataService.FetchDatabaseForNewSymbolsAndServerDate_new
-            Return Channel.FetchDatabaseForNewSymbolsAndServerDate_new(HyDrawSerialNo, librarayName, CollArray, IsWholeLibUpdated, DiskID, NewsymbolDT)
+            Using New WithoutSynchronizationContext()
+                Return Channel.FetchDatabaseForNewSymbolsAndServerDate_new(HyDrawSerialNo, librarayName, CollArray, IsWholeLibUpdated, DiskID, NewsymbolDT)
+            End Using
         End Function
 
         Public Function GetNumberOfUpdates_new() As DataTable Implements IHyDrawDataService.GetNumberOfUpdates_new
-            Return Channel.GetNumberOfUpdates_new()
+            Using New WithoutSynchronizationContext()
+                Return Channel.GetNumberOfUpdates_new()
+            End Using
         End Function
 
         Public Function GetDateModifiedOfSelectedItem(ByVal Dname As String) As Date Implements IHyDrawDataService.GetDateModifiedOfSelectedItem
-            Return Channel.GetDateModifiedOfSelectedItem(Dname)
+            Using New WithoutSynchronizationContext()
+                Return Channel.GetDateModifiedOfSelectedItem(Dname)
+            End Using
         End Function
 
         Public Function GetVESTModifiedOfSelectedItem(ByVal Dname As String) As Date Implements IHyDrawDataService.GetVESTModifiedOfSelectedItem
-            Return Channel.GetVESTModifiedOfSelectedItem(Dname)
+            Using New WithoutSynchronizationContext()
+                Return Channel.GetVESTModifiedOfSelectedItem(Dname)
+            End Using
         End Function
 
         Public Function GetCompTypeFromCompTypeID(ByVal compID As Integer) As String Implements IHyDrawDataService.GetCompTypeFromCompTypeID
-            Return Channel.GetCompTypeFromCompTypeID(compID)
+            Using New WithoutSynchronizationContext()
+                Return Channel.GetCompTypeFromCompTypeID(compID)
+            End Using
         End Function
 
         Public Function GetComponentTypeID(ByVal Dname As String) As String Implements IHyDrawDataService.GetComponentTypeID
-            Return Channel.GetComponentTypeID(Dname)
+            Using New WithoutSynchronizationContext()
+                Return Channel.GetComponentTypeID(Dname)
+            End Using
         End Function
 
         Public Function GetDateCreatedOfSelectedItem(ByVal Dname As String) As Date Implements IHyDrawDataService.GetDateCreatedOfSelectedItem
-            Return Channel.GetDateCreatedOfSelectedItem(Dname)
+            Using New WithoutSynchronizationContext()
+                Return Channel.GetDateCreatedOfSelectedItem(Dname)
+            End Using
         End Function
 
         Public Function GetPath(ByVal drawingName As String) As String Implements IHyDrawDataService.GetPath
-            Return Channel.GetPath(drawingName)
+            Using New WithoutSynchronizationContext()
+                Return Channel.GetPath(drawingName)
+            End Using
         End Function
+    End Class
+
+    ''' <summary>Takes the thread's SynchronizationContext away until disposed.</summary>
+    Friend Class WithoutSynchronizationContext
+        Implements IDisposable
+        Private ReadOnly saved As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+
+        Public Sub New()
+            Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Threading.SynchronizationContext.SetSynchronizationContext(saved)
+        End Sub
     End Class
 End Namespace
