@@ -82,6 +82,7 @@ Friend Class UpdateScenario
         UseAddress(host.BaseAddresses(0).ToString())
     End Sub
 
+
     Public Shared Sub UseAddress(ByVal address As String)
         Hydraw_UpdateLibrary.My.MySettings.Default.Item("HyDrawDataServiceAddress") = address
     End Sub
@@ -202,6 +203,10 @@ Friend Class DialogDriver
         Application.DoEvents()
     End Sub
 
+    Public Shared Function Folder(ByVal tree As TreeView, ByVal name As String) As TreeNode
+        Return tree.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = name)
+    End Function
+
     Public Function Thumbnails() As String
         Return String.Join(",", Dialog.LstViewImages.Items.Cast(Of ListViewItem)().Select(Function(i) i.Name).OrderBy(Function(n) n))
     End Function
@@ -239,7 +244,7 @@ Public Class UpdateLibraryTests
         Using s As New UpdateScenario(), d As New DialogDriver()
             s.StartServer()
             d.Check()
-            Assert.Equal("P1,P2", d.ShowFolder(d.Dialog.TVAdd, d.Dialog.TVAdd.Nodes(0)))
+            Assert.Equal("P1,P2", d.ShowFolder(d.Dialog.TVAdd, DialogDriver.Folder(d.Dialog.TVAdd, "Pumps")))
             For Each item As ListViewItem In d.Dialog.LstViewImages.Items
                 item.Selected = item.Name = "P1"
             Next
@@ -274,8 +279,8 @@ Public Class UpdateLibraryTests
             Assert.Empty(d.Seen)
             Assert.Equal("Pumps(Gear Pumps);Valves", DialogDriver.NodeNames(d.Dialog.TVAdd))
             Assert.Equal("Valves", DialogDriver.NodeNames(d.Dialog.TVModify))
-            Assert.Equal("P1,P2", d.ShowFolder(d.Dialog.TVAdd, d.Dialog.TVAdd.Nodes(0)))
-            Assert.Equal("V4", d.ShowFolder(d.Dialog.TVAdd, d.Dialog.TVAdd.Nodes(1)))
+            Assert.Equal("P1,P2", d.ShowFolder(d.Dialog.TVAdd, DialogDriver.Folder(d.Dialog.TVAdd, "Pumps")))
+            Assert.Equal("V4", d.ShowFolder(d.Dialog.TVAdd, DialogDriver.Folder(d.Dialog.TVAdd, "Valves")))
         End Using
     End Sub
     <Fact>
@@ -414,10 +419,65 @@ Public Class UpdateLibraryTests
             Assert.Equal("server V2", File.ReadAllText(s.LocalFile("Valves", "dwg", "V2")))
             Assert.Equal("", d.Thumbnails())
             Assert.Equal(1, RepCount)
-            d.ShowFolder(d.Dialog.TVAdd, d.Dialog.TVAdd.Nodes(1))
+            d.ShowFolder(d.Dialog.TVAdd, DialogDriver.Folder(d.Dialog.TVAdd, "Valves"))
             d.SelectOnly("V4")
             d.Click(d.Dialog.DetailsOfSelectedSymbol)
             Assert.Equal({"V2.dwg|Valve|" & UpdateScenario.D0.ToString(), "V2 True True", "V4.dwg|Valve|" & UpdateScenario.D0.ToString()}, shown)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChangedMeansDifferentNotUpdatedHereSinceAndUserModifiedOnesWaitForTheBox()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            s.Symbol(False, "V5", 1, "Valves", UpdateScenario.D1, "VEST", UpdateScenario.D3)
+            s.Symbol(True, "V5", 10, "Valves", UpdateScenario.D2, "VEST", UpdateScenario.D2)
+            s.StartServer()
+            d.Check()
+            Assert.Equal("V4", d.ShowFolder(d.Dialog.TVAdd, DialogDriver.Folder(d.Dialog.TVAdd, "Valves")))
+            Assert.Equal("V2", d.ShowFolder(d.Dialog.TVModify, d.Dialog.TVModify.Nodes(0)))
+            d.Dialog.ChkExclude.Checked = False
+            Assert.Equal("V2,V3", d.Thumbnails())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddAllFetchesDrawingFilesFiftyNamesAtATime()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            StarterLibrary.Exec(s.ServerDb, "DELETE FROM GN_PAGEDATA WHERE DrawingName IN ('V4', 'P1', 'P2')")
+            UpdateScenario.Folder(s.ServerDb, 20, "Bulk", 0, 3, Guid.NewGuid().ToString())
+            For i As Integer = 1 To 60
+                s.Symbol(True, "B" & i.ToString("000"), 20, "Bulk", UpdateScenario.D3, "VEST", UpdateScenario.D3)
+            Next
+            s.StartServer()
+            d.Check()
+            Dim remaining As New List(Of String)
+            AddHandler d.Dialog.statuslbl.TextChanged, Sub() If d.Dialog.statuslbl.Text.Contains("remaining") Then remaining.Add(d.Dialog.statuslbl.Text.Split(" "c).Last())
+            d.Click(d.Dialog.BtnWholeLib)
+            d.WaitForWork()
+            Assert.Equal(60, s.LocalNumber("SELECT COUNT(*) FROM GN_PAGEDATA WHERE DrawingName LIKE 'B%'"))
+            Assert.Equal(60, Directory.GetFiles(Path.Combine(s.LocalSymbols, "Bulk", "Bulkdwg")).Length)
+            Assert.Equal({"60", "10"}, remaining)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MissingFoldersAreAddedParentFirstUnderTheFolderThatExists()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            Dim checkValves As String = Guid.NewGuid().ToString(), pilot As String = Guid.NewGuid().ToString()
+            UpdateScenario.Folder(s.ServerDb, 13, "Check Valves", 10, 1, checkValves)
+            UpdateScenario.Folder(s.ServerDb, 14, "Pilot", 13, 1, pilot)
+            s.Symbol(True, "C1", 14, "Valves", UpdateScenario.D3, "VEST", UpdateScenario.D3)
+            s.StartServer()
+            d.Check()
+            Assert.Equal("C1,V4", d.ShowFolder(d.Dialog.TVAdd, DialogDriver.Folder(d.Dialog.TVAdd, "Valves")))
+            d.SelectOnly("C1")
+            d.Click(d.Dialog.BtnUpSelectedSymbols)
+            d.WaitForWork()
+            Dim checkNode As Long = s.LocalNumber("SELECT NodeID FROM MenuData WHERE FolderID = @p0 AND ParentID = 1", checkValves)
+            Dim pilotNode As Long = s.LocalNumber("SELECT NodeID FROM MenuData WHERE FolderID = @p0 AND ParentID = @p1", pilot, checkNode)
+            Assert.InRange(checkNode, 2, pilotNode - 1)
+            Assert.Equal(pilotNode, s.LocalNumber("SELECT NodeID FROM GN_PAGEDATA WHERE DrawingName = 'C1'"))
+            Assert.Equal(1, s.LocalNumber("SELECT COUNT(*) FROM MenuData WHERE FolderID = @p0", UpdateScenario.Valves))
         End Using
     End Sub
 End Class
