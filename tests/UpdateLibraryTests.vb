@@ -240,6 +240,17 @@ Public Class UpdateLibraryTests
     End Sub
 
     <Fact>
+    Public Sub OpensOnTheStarterLibraryThatHasNoHydraulicSymbols()
+        Using home As New TestHome()
+            Dim starter As New StarterLibrary(home)
+            Using d As New DialogDriver()
+                Assert.Equal({"Miscellaneous Symbols", "SubSystems"}, d.Dialog.ComLibrary.Items.Cast(Of String)())
+                Assert.Equal("Updating for the first time", d.Dialog.lblLasteUpdated.Text)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AddSelectedAndAddAllSaveFilesFoldersRowsAndDate()
         Using s As New UpdateScenario(), d As New DialogDriver()
             s.StartServer()
