@@ -18,6 +18,7 @@ Public Class HyDrawLibraryManager
     Friend WithEvents mnuLibraryManager As New ToolStripMenuItem("Library Manager")
     Friend WithEvents mnuSubSystems As New ToolStripMenuItem("Sub-systems Library")
     Friend WithEvents mnuSetLibraryPath As New ToolStripMenuItem("Set Library Path")
+    Friend WithEvents mnuUpdateLibrary As New ToolStripMenuItem("Update Library")
 
     Public Sub New()
         Name = "HyDrawLibraryManager"
@@ -30,11 +31,12 @@ Public Class HyDrawLibraryManager
         mnuAbout.Name = "mnuAbout"
         mnuRenameLibrary.Name = "mnuRenameLibrary"
         mnuOptions.Name = "mnuOptions"
+        mnuUpdateLibrary.Name = "mnuUpdateLibrary"
         mnuHelp.DropDownItems.Add(mnuAbout)
         mnuLibraryManager.Name = "mnuLibraryManager"
         mnuSubSystems.Name = "mnuSubSystems"
         mnuSetLibraryPath.Name = "mnuSetLibraryPath"
-        mnuLibrary.DropDownItems.AddRange(New ToolStripItem() {mnuLibraryManager, mnuSubSystems, mnuSetLibraryPath, mnuRenameLibrary, mnuOptions})
+        mnuLibrary.DropDownItems.AddRange(New ToolStripItem() {mnuLibraryManager, mnuSubSystems, mnuSetLibraryPath, mnuRenameLibrary, mnuOptions, mnuUpdateLibrary})
         MainMenu.Items.AddRange(New ToolStripItem() {mnuLibrary, mnuHelp})
         Controls.Add(MainMenu)
         MainMenuStrip = MainMenu
@@ -74,6 +76,13 @@ Public Class HyDrawLibraryManager
         Using f As New fSetLibraryPath
             f.ShowDialog(Me)
         End Using
+    End Sub
+
+    ''' <summary>Opens the online library update; while it is open, GetInstance gives Nothing and the item does nothing.</summary>
+    Private Sub mnuUpdateLibrary_Click(sender As Object, e As EventArgs) Handles mnuUpdateLibrary.Click
+        Hydraw_UpdateLibrary.UpdateLibrary.SetResourceManager(oResManager)
+        Dim updateDialog As Hydraw_UpdateLibrary.UpdateLibrary = Hydraw_UpdateLibrary.UpdateLibrary.GetInstance()
+        If updateDialog IsNot Nothing Then updateDialog.Show()
     End Sub
 
     Private Sub mnuAbout_Click(sender As Object, e As EventArgs) Handles mnuAbout.Click
