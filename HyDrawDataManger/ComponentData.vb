@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' Component data in the general database HyDrawData.mdb: component types, manufacturers, models
 ''' (ModelCodes), the links between models and symbols (SymbolModelLinks, kept under the library's

@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' One library's menu database: its folders (MenuData), its symbols (GN_PAGEDATA) and the dates of
 ''' its last online update (LastUpdateInfo). The sub-systems database has the same tables.

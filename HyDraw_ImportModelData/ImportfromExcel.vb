@@ -1,5 +1,3 @@
-Imports System.IO
-Imports System.Globalization
 Imports VestLocalization
 Imports HyDrawDataManger
 Imports ExcelDataReader

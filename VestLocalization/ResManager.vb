@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' Gives the text of a key from the English string table, Localization\English.txt beside the program,
 ''' and applies the table to a form: a control's entry is "FormName.ControlName", a tool tip's

@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' Writes a form's designer texts into the string table in the format ResManager reads:
 ''' one "key=text" line an entry, an existing key replaced.

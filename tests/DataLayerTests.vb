@@ -1,5 +1,3 @@
-Imports System.IO
-Imports Xunit
 Imports HyDrawDataManger
 
 Public Class DataLayerTests

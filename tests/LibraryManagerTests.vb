@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports Xunit
 Imports HyDrawLibraryManager_Utility
 Imports HyDrawDataManger
 Imports VestLocalization

@@ -1,5 +1,3 @@
-Imports System.IO
-Imports Xunit
 Imports HyDrawLibraryManager_Utility
 Imports HyDrawDataManger
 Imports VestLocalization

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Answers the modal windows a step opens, from Application.Idle: a message box is answered with the
 ''' next of the given results (Yes when none is left) and its text kept in Messages; any other modal

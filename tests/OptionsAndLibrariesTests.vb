@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports Xunit
 Imports VestLocalization
 Imports HyDrawDataManger
 Imports HyDrawLibraryManager_Utility

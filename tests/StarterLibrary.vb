@@ -1,4 +1,3 @@
-Imports System.IO
 Imports Mono.Data.Sqlite
 Imports HyDrawLibraryManager_Utility
 

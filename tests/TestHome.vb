@@ -1,5 +1,3 @@
-Imports System.IO
-
 ' HOME is one for the whole process: tests that point it elsewhere must not run side by side.
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 

@@ -1,5 +1,3 @@
-Imports System.Xml.Serialization
-Imports System.IO
 Imports Visio = Microsoft.Office.Interop.Visio
 
 Partial Public Class CUtility

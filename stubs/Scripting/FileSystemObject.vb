@@ -1,7 +1,6 @@
 ' Stand-in for the COM class Scripting.FileSystemObject of the Windows Script Runtime (no COM here).
 ' CreateObject("Scripting.FileSystemObject") finds this class by its ProgId once its assembly is loaded.
 ' It holds the calls the update dialog makes, on real folders.
-Imports System.IO
 Imports System.Runtime.InteropServices
 
 <ComVisible(True), ProgId("Scripting.FileSystemObject")>

@@ -1,7 +1,6 @@
 ' Stand-in for System.Management's ManagementObjectSearcher (WMI), whose Get() throws NotImplementedException
 ' under Mono. It answers the one query the update dialog makes, Win32_PhysicalMedia, from this machine's
 ' disks in /sys/block: one object per disk, in name order, with its SerialNumber (Nothing when the disk has none).
-Imports System.IO
 
 Public Class ManagementObjectSearcher
     Private ReadOnly query As String
