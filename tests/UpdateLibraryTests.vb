@@ -128,6 +128,7 @@ Friend Class DialogDriver
     Public Dialog As UpdateLibrary
     Private WithEvents closer As New Timer With {.Interval = 50}
     Private ReadOnly oldContext As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+    Private ReadOnly workDone As New Threading.ManualResetEventSlim(False)
 
     Public Sub New()
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
@@ -135,6 +136,8 @@ Friend Class DialogDriver
         closer.Start()
         Main.mnuUpdateLibrary.PerformClick()
         Dialog = Application.OpenForms.OfType(Of UpdateLibrary)().Single()
+        Dim worker As Object = GetType(UpdateLibrary).GetProperty("backgrndWorker", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dialog)
+        AddHandler CType(worker, ComponentModel.BackgroundWorker).DoWork, Sub() workDone.Set()
     End Sub
 
     Private Sub closer_Tick(sender As Object, e As EventArgs) Handles closer.Tick
@@ -147,8 +150,15 @@ Friend Class DialogDriver
         Next
     End Sub
 
-    ''' <summary>Pumps messages until the dialog's work is over (the library list is enabled again).</summary>
+    ''' <summary>
+    ''' Waits for the dialog's background work, then pumps messages until its results are shown (the
+    ''' library list is enabled again). No messages are pumped while the work runs: it sets controls from
+    ''' its own thread, and under Mono that races with this thread's painting. (Work that ends in an
+    ''' error does not reach the handler that tells; the wait then gives up after 10 seconds.)
+    ''' </summary>
     Public Sub WaitForWork()
+        workDone.Wait(TimeSpan.FromSeconds(10))
+        workDone.Reset()
         Dim until As Date = Date.Now.AddSeconds(60)
         Do
             Application.DoEvents()
