@@ -1,9 +1,7 @@
 Imports System.Drawing.Imaging
-Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.ServiceModel
-Imports Xunit
 Imports Hydraw_UpdateLibrary
 
 ''' <summary>

@@ -4,7 +4,6 @@
 '   <root>\<LibraryName>\MenuData\<DatabaseName>       the library's folders and symbol rows
 '   <root>\<SymbolLibraryPath>\Symbols\<Path>\<Path>gif|dwg|vss\<DrawingName>.gif|dwg|vss
 ' Calls that name a library read that library; the others read the library the server was started for.
-Imports System.IO
 Imports System.ServiceModel
 Imports Mono.Data.Sqlite
 Imports HyDrawDataManger
