@@ -78,20 +78,11 @@ Public Class ComponentData
         Return If(db.Scalar("SELECT ComponentType FROM ComponentTypes WHERE ComponentTypeID = @p0", componentTypeID), "").ToString()
     End Function
 
-    ''' <summary>The component types symbols of an application can have (sub-system types left out): ComponentTypeID, ComponentType.</summary>
-    Public Function GetComponentTypesWithSymbol(ByVal applicationID As Integer) As DataTable
-        Return db.Table("SELECT ComponentTypeID, ComponentType FROM ComponentTypes WHERE ApplicationID = @p0 AND IsSubSystem = 0 ORDER BY ComponentType", applicationID)
-    End Function
-
     ''' <summary>Names (column 0) and IDs (column 1) of the component types in the ComponentTypeID column of the table.</summary>
     Public Function GetComponentTypeNames(ByVal componentTypeIDs As DataTable) As DataTable
-        Dim ids As New List(Of String)
         Dim args As New List(Of Object)
-        For Each row As DataRow In componentTypeIDs.Rows
-            ids.Add("@p" & args.Count)
-            args.Add(row("ComponentTypeID"))
-        Next
-        Return db.Table("SELECT ComponentType, ComponentTypeID FROM ComponentTypes WHERE ComponentTypeID IN (" & If(ids.Count = 0, "NULL", String.Join(", ", ids)) & ") ORDER BY ComponentType", args.ToArray())
+        Dim ids As String = Db.InList(componentTypeIDs.Rows.Cast(Of DataRow)().Select(Function(row) row("ComponentTypeID")), args)
+        Return db.Table("SELECT ComponentType, ComponentTypeID FROM ComponentTypes WHERE ComponentTypeID IN (" & ids & ") ORDER BY ComponentType", args.ToArray())
     End Function
 
     ''' <summary>ID (column 0) and name (column 1) of each manufacturer that has models.</summary>

@@ -69,4 +69,17 @@ Friend Class Db
             Return cmd.ExecuteNonQuery()
         End Using
     End Function
+
+    ''' <summary>
+    ''' The parameters "@pN, @pN+1, ..." of an IN list, their values added to args; "NULL" when there
+    ''' are none, so the list matches nothing.
+    ''' </summary>
+    Public Shared Function InList(ByVal values As IEnumerable(Of Object), ByVal args As List(Of Object)) As String
+        Dim slots As New List(Of String)
+        For Each value As Object In values
+            slots.Add("@p" & args.Count)
+            args.Add(value)
+        Next
+        Return If(slots.Count = 0, "NULL", String.Join(", ", slots))
+    End Function
 End Class

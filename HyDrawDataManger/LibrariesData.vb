@@ -204,12 +204,7 @@ Public Class LibrariesData
             args.Add(componentTypeID)
         End If
         If linkTable IsNot Nothing Then
-            Dim names As New List(Of String)
-            For Each row As DataRow In linkTable.Rows
-                names.Add("@p" & args.Count)
-                args.Add(row("DrawingName").ToString())
-            Next
-            sql &= " AND DrawingName IN (" & If(names.Count = 0, "NULL", String.Join(", ", names)) & ")"
+            sql &= " AND DrawingName IN (" & Db.InList(linkTable.Rows.Cast(Of DataRow)().Select(Function(row) row("DrawingName").ToString()), args) & ")"
         End If
         Dim dt As DataTable = db.Table(sql & " ORDER BY DrawingName", args.ToArray())
         Return If(dt.Rows.Count = 0, Nothing, dt)
@@ -220,13 +215,9 @@ Public Class LibrariesData
     End Function
 
     Public Function FetchDataTablebyDrawingNames(ByVal drawingNames As Collection) As DataTable
-        Dim names As New List(Of String)
         Dim args As New List(Of Object)
-        For Each name As Object In drawingNames
-            names.Add("@p" & args.Count)
-            args.Add(name.ToString())
-        Next
-        Return db.Table("SELECT DrawingName, Path, IsStackable, ComponentTypeID, ApplicationID, DateCreated, DateModified, DisplayOrder FROM GN_PAGEDATA WHERE DrawingName IN (" & If(names.Count = 0, "NULL", String.Join(", ", names)) & ")", args.ToArray())
+        Dim names As String = Db.InList(drawingNames.Cast(Of Object)().Select(Function(name) name.ToString()), args)
+        Return db.Table("SELECT DrawingName, Path, IsStackable, ComponentTypeID, ApplicationID, DateCreated, DateModified, DisplayOrder FROM GN_PAGEDATA WHERE DrawingName IN (" & names & ")", args.ToArray())
     End Function
 
     Public Sub AddNewSymbolData(ByVal drawingName As String, ByVal nodeID As Integer, ByVal symbolPath As String, ByVal applicationID As Integer, ByVal componentTypeID As Integer, ByVal isStackable As Boolean, ByVal dateCreated As Date, ByVal dateModified As Date, ByVal displayOrder As Integer)

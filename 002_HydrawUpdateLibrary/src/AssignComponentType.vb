@@ -56,8 +56,8 @@ Public Class AssignComponentType
     ''' <returns>False when the user cancels; nothing is assigned then.</returns>
     Public Function AssignComponentTypes(ByVal assignedTypes As Collection, ByVal applicationID As Integer, ByVal serverTypeNames As Collection) As Boolean
         Dim localTypes As DataTable
-        Using data As New HyDrawDataManger.ComponentData("")
-            localTypes = data.GetComponentTypesWithSymbol(applicationID)
+        Using data As New HyDrawDataManger.HyDrawGenData("")
+            localTypes = data.GetComponentTypes(applicationID, False, 0)
         End Using
         Dim choices As New Dictionary(Of String, ComboBox)
         For Each serverType As String In serverTypeNames

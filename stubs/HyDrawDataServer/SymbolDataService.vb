@@ -234,8 +234,8 @@ Public Class SymbolDataService
 
 #Region "Component types"
     Public Function GetComponentTypesWithSymbol(ByVal applicationID As Integer) As DataTable Implements IHyDrawDataService.GetComponentTypesWithSymbol
-        Using data As New ComponentData(root)
-            Dim dt As DataTable = data.GetComponentTypesWithSymbol(applicationID)
+        Using data As New HyDrawGenData(root)
+            Dim dt As DataTable = data.GetComponentTypes(applicationID, False, 0)
             dt.TableName = "ComponentTypes"
             Return dt
         End Using
