@@ -43,12 +43,13 @@ Friend Class Db
             For i As Integer = 0 To r.FieldCount - 1
                 Dim t As Type = r.GetFieldType(i)
                 If t Is GetType(Long) Then t = GetType(Integer)
+                If t Is GetType(Single) Then t = GetType(Double)
                 dt.Columns.Add(r.GetName(i), t)
             Next
             While r.Read()
                 Dim row As DataRow = dt.NewRow()
                 For i As Integer = 0 To r.FieldCount - 1
-                    Dim v As Object = r.GetValue(i)
+                    Dim v As Object = If(dt.Columns(i).DataType Is GetType(Double) AndAlso Not r.IsDBNull(i), r.GetDouble(i), r.GetValue(i))
                     If v IsNot DBNull.Value AndAlso v.GetType() IsNot dt.Columns(i).DataType Then v = Convert.ChangeType(v, dt.Columns(i).DataType)
                     row(i) = v
                 Next

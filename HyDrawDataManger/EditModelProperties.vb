@@ -184,7 +184,7 @@ Public Class EditModelProperties
             message = oResManager.GetString("EnterTheRequiredData") & ": " & String.Join(", ", missing)
         End If
         If message = "" Then Return True
-        If showPrompt Then MsgBox(message, MsgBoxStyle.Exclamation)
+        MsgBox(message, MsgBoxStyle.Exclamation)
         Return False
     End Function
 

@@ -60,7 +60,17 @@ Public Class LibrariesData
     Public Sub ChangeNodeOrder(ByVal sourceNodeID As Integer, ByVal targetNodeID As Integer)
         Dim sourceOrder As Integer = GetMenuSortOrder(sourceNodeID)
         Dim targetOrder As Integer = GetMenuSortOrder(targetNodeID)
-        If sourceOrder = targetOrder Then targetOrder = sourceOrder + 1
+        If sourceOrder = targetOrder Then
+            ' Siblings that share an order are first numbered in the order the tree shows them.
+            Dim parentID As Object = db.Scalar("SELECT ParentID FROM MenuData WHERE NodeID = @p0", sourceNodeID)
+            Dim order As Integer = 0
+            For Each row As DataRow In db.Table("SELECT NodeID FROM MenuData WHERE ParentID = @p0 ORDER BY SortOrder, NodeID", parentID).Rows
+                db.Execute("UPDATE MenuData SET SortOrder = @p0 WHERE NodeID = @p1", order, row("NodeID"))
+                order += 1
+            Next
+            sourceOrder = GetMenuSortOrder(sourceNodeID)
+            targetOrder = GetMenuSortOrder(targetNodeID)
+        End If
         db.Execute("UPDATE MenuData SET SortOrder = @p0 WHERE NodeID = @p1", targetOrder, sourceNodeID)
         db.Execute("UPDATE MenuData SET SortOrder = @p0 WHERE NodeID = @p1", sourceOrder, targetNodeID)
     End Sub

@@ -92,11 +92,13 @@ Public Class LibraryManagerTests
         Drop(ui, ui.TreeViewHyDwExplorer, New Point(target.Bounds.X + 5, target.Bounds.Y + target.Bounds.Height \ 2), data)
     End Sub
 
-    ''' <summary>Runs the program's start-up step, as the exe does before its main window.</summary>
-    Private Shared Sub Start()
+    ''' <summary>Runs the program's start-up step, as the exe does before its main window; False when it stops the program.</summary>
+    Private Shared Function Start() As Boolean
         Dim app As Object = Activator.CreateInstance(GetType(HyDrawLibraryManager).Assembly.GetType("JalmeRa.My.MyApplication"), True)
-        app.GetType().GetMethod("MyApplication_Startup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, New Object() {app, New ApplicationServices.StartupEventArgs(New ObjectModel.ReadOnlyCollection(Of String)(New String() {}))})
-    End Sub
+        Dim e As New ApplicationServices.StartupEventArgs(New ObjectModel.ReadOnlyCollection(Of String)(New String() {}))
+        app.GetType().GetMethod("MyApplication_Startup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(app, New Object() {app, e})
+        Return Not e.Cancel
+    End Function
 
     <Fact>
     Public Sub FirstStartAsksForPathsChecksEachInTurnMigratesAndSaves()
@@ -128,8 +130,36 @@ Public Class LibraryManagerTests
             Assert.True(New ComponentData(s.DataPath).isDataAlreadyMigratedIn700)
             u = New CUtility
             Assert.Equal(s.DataPath & s.SymbolLibraryPath & s.SubSystemDataPath, u.DataPath & u.SymbolLibraryPath & u.SubSystemDataPath)
-            Start()
+            Assert.True(Start())
             Assert.Equal("", String.Join(",", m.Cancelled))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CancelAtFirstStartEndsTheProgram()
+        Using home As New TestHome(), m As New ModalAnswers()
+            Assert.False(Start())
+            Assert.Equal("fSetLibraryPath", String.Join(",", m.Cancelled))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SetLibraryPathBrowseProposesTheSiblingFolders()
+        Using home As New TestHome()
+            Dim folders() As String = {"Data", "Symbol Library", "SubSystems"}.Select(Function(n) Path.Combine(home.Folder, n)).ToArray()
+            Array.ForEach(folders, Sub(folder) Directory.CreateDirectory(folder))
+            fSetLibraryPath.SetResourceManager(New ResManager)
+            Using f As New fSetLibraryPath
+                f.Show()
+                ' The folder browser's window is answered when it is shown.
+                Dim browser As Form = CType(GetType(FolderBrowserDialog).GetField("form", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f.FolderBrowserDialog1), Form)
+                AddHandler browser.Shown, Sub()
+                                              f.FolderBrowserDialog1.SelectedPath = folders(0)
+                                              browser.DialogResult = DialogResult.OK
+                                          End Sub
+                f.CommandCompDataPathBrowse.PerformClick()
+                Assert.Equal(folders, {f.TextCompDataPath.Text, f.TextLibraryDataPath.Text, f.TextStackDataPath.Text})
+            End Using
         End Using
     End Sub
 
@@ -214,6 +244,22 @@ Public Class LibraryManagerTests
             Assert.Equal(0L, StarterLibrary.Exec(s.LibraryDatabase(Misc), "SELECT COUNT(*) FROM GN_PAGEDATA WHERE NodeID IN (3, 4)"))
             Assert.StartsWith("Are you sure you want to delete the folder Check Valves", m.Messages(0))
             Assert.StartsWith("Are you sure you want to move the Bob's", m.Messages(1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MovingFoldersThatShareAnOrderKeepsTheOrderShown()
+        Using home As New TestHome()
+            Dim s As StarterLibrary = Library(home)
+            StarterLibrary.Exec(s.LibraryDatabase(Misc), "UPDATE MenuData SET SortOrder = 0")
+            Using f As ComponentLibraryManager = OpenManager()
+                Dim ui As SymbolLibraryUI = f.SymbolLibraryUI1
+                ui.TreeViewHyDwExplorer.SelectedNode = Node(ui, "Pumps")
+                ui.tsbMoveUp.PerformClick()
+                Assert.Equal("Pumps Valves[Check Valves[Ball]]", Reopened(Misc))
+                ui.tsbMoveDown.PerformClick()
+                Assert.Equal("Valves[Check Valves[Ball]] Pumps", Reopened(Misc))
+            End Using
         End Using
     End Sub
 
@@ -367,8 +413,14 @@ Public Class LibraryManagerTests
                                          End Sub)
                 ui.tsImportSymbol.PerformClick()
                 Assert.Equal("Valve A,Valve B,O'Ring", Shown(ui))
+                ' A second import offers nothing: the child has every symbol now.
+                m.Then_(Of ImportSymbol)(Sub(d)
+                                             d.ViewPageDetails(1)
+                                             listed &= ";" & String.Join(",", d.ListViewHyDwExplorer.Items.Cast(Of ListViewItem).Select(Function(i) i.Tag))
+                                         End Sub)
+                ui.tsImportSymbol.PerformClick()
             End Using
-            Assert.Equal("Valve B,O'Ring", listed)
+            Assert.Equal("Valve B,O'Ring;", listed)
             Assert.Equal("O'Ring:1:0:2 Valve A:1:0:- Valve B:1:1:1", Rows(s.LibraryDatabase("My Symbols")))
             Assert.Equal("2020-02-10 00:00:00", CStr(StarterLibrary.Exec(s.LibraryDatabase("My Symbols"), "SELECT strftime('%Y-%m-%d %H:%M:%S', DateModified) FROM GN_PAGEDATA WHERE DrawingName = 'Valve B'")))
         End Using

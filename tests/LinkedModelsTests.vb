@@ -188,6 +188,35 @@ Public Class LinkedModelsTests
     End Sub
 
     <Fact>
+    Public Sub LinksMadeInTheSubSystemsLibraryAreListedAndDeleted()
+        Using home As New TestHome(), main As New HyDrawLibraryManager(), m As New ModalAnswers(DialogResult.OK)
+            Dim s As StarterLibrary = StarterWithModels(home)
+            StarterLibrary.Exec(Path.Combine(s.SubSystemDataPath, "MenuData", "SubsystemData.mdb"), "INSERT INTO MenuData (NodeID, NodeName) VALUES (1, 'Units');" &
+                                "INSERT INTO GN_PAGEDATA (DrawingName, NodeID, Path, DateCreated, DateModified) VALUES ('HPU 1', 1, 'Units', '2020-01-01', '2020-01-01')")
+            StarterLibrary.Exec(s.GeneralDatabase, "INSERT INTO ModelCodes (ModelCode, IsSubSystem) VALUES ('HPU-10', 1)")
+            Dim seen As String = Nothing
+            m.Then_(Of ComponentLibraryManager)(Sub(f)
+                                                    Dim ui As SymbolLibraryUI = f.SymbolLibraryUI1
+                                                    ui.TreeViewHyDwExplorer.SelectedNode = ui.TreeViewHyDwExplorer.Nodes(0)
+                                                    PickSymbol(ui, "HPU 1")
+                                                    ui.tsbLinkModel.PerformButtonClick()
+                                                    seen = Linked(ui)
+                                                    PickModel(ui, 0)
+                                                    ui.tsbDeleteLink.PerformClick()
+                                                    seen &= ";" & Linked(ui)
+                                                    f.Close()
+                                                End Sub)
+            m.Then_(Of AddSymbolDataLink)(Sub(d)
+                                              d.dgvModels.Rows(0).Selected = True
+                                              d.ButtonOK.PerformClick()
+                                          End Sub)
+            main.Show()
+            main.mnuSubSystems.PerformClick()
+            Assert.Equal("HPU-10;", seen)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EditorTellsOfUnsavedChangesUntilTheyAreSaved()
         Using home As New TestHome()
             StarterWithModels(home)
@@ -206,7 +235,7 @@ Public Class LinkedModelsTests
     End Sub
 
     <Fact>
-    Public Sub SaveAsksForRequiredDataOnlyWhenToldToPrompt()
+    Public Sub SaveAsksForRequiredDataOnlyWhenToldToPromptAndAlwaysForTheModelCode()
         Using home As New TestHome()
             StarterWithModels(home)
             Dim data As New ComponentData("")
@@ -220,6 +249,9 @@ Public Class LinkedModelsTests
                 Assert.True(editor.SaveModel(id, False))
                 Assert.Equal(1, m.Messages.Count)
                 Assert.Equal(0, data.GetModelProperties(id, 0).Select("PropertyName = 'Displacement'").Length)
+                editor.dgvProperties.Rows(0).Cells(1).Value = "GP-12"      ' a code another model has
+                Assert.False(editor.SaveModel(id, False))
+                Assert.Equal("The model code already exists. Enter a different model code.", m.Messages.Last())
             End Using
         End Using
     End Sub

@@ -194,6 +194,33 @@ Public Class OptionsAndLibrariesTests
     End Sub
 
     <Fact>
+    Public Sub RenameLibraryAfterOptionsWorksOnTheNewFolders()
+        Using home As New TestHome(), d As New Driver(DialogResult.OK)
+            Dim starter As StarterLibrary = Start(home)
+            AddPumps(starter)
+            ' The symbol library is moved, and Options is pointed at its new place.
+            Dim moved As String = Path.Combine(home.Folder, "Moved")
+            Directory.Move(starter.SymbolLibraryPath, moved)
+            d.Step("Settings", Sub(f As Form)
+                                   CType(f, JalmeRa.Settings).TextLibraryDataPath.Text = moved
+                                   CType(f, JalmeRa.Settings).butOK.PerformClick()
+                               End Sub)
+            d.Step("FEditLibrary", Sub(f As Form)
+                                       CType(f, JalmeRa.FEditLibrary).ComboBoxLibraryName.SelectedItem = "Pumps"
+                                       CType(f, JalmeRa.FEditLibrary).TextBoxLibraryName.Text = "Valves"
+                                       CType(f, JalmeRa.FEditLibrary).ButtonOK.PerformClick()
+                                   End Sub)
+            Using main As New JalmeRa.HyDrawLibraryManager()
+                main.Show()
+                main.mnuOptions.PerformClick()
+                main.mnuRenameLibrary.PerformClick()
+            End Using
+            Assert.Empty(d.Messages)
+            Assert.True(File.Exists(Path.Combine(moved, "Valves", "MenuData", "Pumps.mdb")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OptionsSwitchesUnitsEditsAUnitAndSavesTheSystemToBothDatabases()
         Using home As New TestHome(), d As New Driver(DialogResult.OK)
             Dim starter As StarterLibrary = Start(home)
@@ -224,14 +251,16 @@ Public Class OptionsAndLibrariesTests
     Public Sub SwitchingUnitsConvertsConnectionLineWeightsAndBack()
         Using home As New TestHome()
             Dim starter As StarterLibrary = Start(home)
-            Dim weight = Function() CDbl(StarterLibrary.Exec(starter.GeneralDatabase, "SELECT LineWeight FROM ConnectionLines WHERE InternalName = 'HydPressure'"))
+            ' A weight that Single cannot hold exactly; read as an expression, which the driver gives as Double.
+            StarterLibrary.Exec(starter.GeneralDatabase, "UPDATE ConnectionLines SET LineWeight = 0.35 WHERE InternalName = 'HydPressure'")
+            Dim weight = Function() CDbl(StarterLibrary.Exec(starter.GeneralDatabase, "SELECT LineWeight * 1.0 FROM ConnectionLines WHERE InternalName = 'HydPressure'"))
             For Each imperial As Boolean In {True, False}
                 Using f As JalmeRa.Settings = Options()
                     f.rbImperial.Checked = imperial
                     f.rbMetric.Checked = Not imperial
                     f.butOK.PerformClick()
                 End Using
-                Assert.Equal(If(imperial, 0.5 / 25.4, 0.5), weight(), 9)
+                Assert.Equal(If(imperial, 0.35 / 25.4, 0.35), weight(), 12)
             Next
         End Using
     End Sub

@@ -53,8 +53,8 @@ Public Class HyDrawLibraryManager
     End Sub
 
     Private Sub mnuRenameLibrary_Click(sender As Object, e As EventArgs) Handles mnuRenameLibrary.Click
-        If MExplorer.oUtility Is Nothing Then MExplorer.oUtility = New CUtility
-        If MExplorer.myLibrary Is Nothing Then MExplorer.myLibrary = New CLibraryList
+        MExplorer.oUtility = New CUtility
+        MExplorer.myLibrary = New CLibraryList
         Using f As New FEditLibrary
             f.ShowDialog(Me)
             If f.IsOKClicked Then MExplorer.myLibrary = New CLibraryList
@@ -66,7 +66,8 @@ Public Class HyDrawLibraryManager
         MExplorer.oUtility = New CUtility
         MExplorer.myLibrary = New CLibraryList
         ComponentLibraryManager.SetResourceManager(oResManager)
-        Using f As New ComponentLibraryManager(False, "", sender Is mnuSubSystems)
+        ' The sub-systems library is opened by the name the window falls back to, so that its library ID is known.
+        Using f As New ComponentLibraryManager(False, If(sender Is mnuSubSystems, "Subsystems", ""), sender Is mnuSubSystems)
             f.ShowDialog(Me)
         End Using
     End Sub

@@ -189,12 +189,12 @@ Public Class ImportSymbol
     ''' nothing is left, Select All is disabled.
     ''' </summary>
     Private Sub RemoveSelectedAndExistingSymbols()
-        For Each lv As ListViewItem In ListViewHyDwExplorer.Items
+        For Each lv As ListViewItem In ListViewHyDwExplorer.Items.Cast(Of ListViewItem).ToArray()
             If mvarSelectedItems.Contains(lv.Tag) Then
                 ListViewHyDwExplorer.Items.Remove(lv)
             End If
         Next
-        For Each lv As ListViewItem In ListViewHyDwExplorer.Items
+        For Each lv As ListViewItem In ListViewHyDwExplorer.Items.Cast(Of ListViewItem).ToArray()
             If mvarSymbolsInLibrary.Contains(lv.Tag) Then
                 ListViewHyDwExplorer.Items.Remove(lv)
             End If

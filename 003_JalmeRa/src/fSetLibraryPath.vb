@@ -146,7 +146,7 @@ Public Class fSetLibraryPath
 
         TextCompDataPath.Text = FolderBrowserDialog1.SelectedPath
         strProposedPath = FolderBrowserDialog1.SelectedPath
-        strProposedParentFolder = strProposedPath.Substring(0, strProposedPath.LastIndexOf("\") + 1)
+        strProposedParentFolder = strProposedPath.Substring(0, strProposedPath.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         If Directory.Exists(strProposedParentFolder + "Symbol Library") Then
             TextLibraryDataPath.Text = strProposedParentFolder + "Symbol Library"
         Else

@@ -7,6 +7,8 @@ Namespace My
                 Using f As New fSetLibraryPath
                     f.ShowDialog()
                 End Using
+                ' Without valid folders the program does not start.
+                e.Cancel = Not New HyDrawLibraryManager_Utility.CUtility().IsValidLibraryPaths()
             End If
         End Sub
     End Class
