@@ -374,6 +374,43 @@ Public Class UpdateLibraryTests
     End Sub
 
     <Fact>
+    Public Sub ReplaceInAFolderMadeWithoutAnIDWritesFilesAndRows()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            ' A folder made as the README's commands make one, without FolderID; the server's copy of it holds a newer V6.
+            StarterLibrary.Exec(s.LocalDb, "INSERT INTO MenuData (NodeID, NodeName) VALUES (2, 'Plain')")
+            UpdateScenario.Folder(s.ServerDb, 15, "Plain", 0, 3, StarterLibrary.Exec(s.LocalDb, "SELECT FolderID FROM MenuData WHERE NodeID = 2").ToString())
+            s.Symbol(False, "V6", 2, "Plain", UpdateScenario.D1, "VEST", UpdateScenario.D1)
+            s.Symbol(True, "V6", 15, "Plain", UpdateScenario.D3, "VEST", UpdateScenario.D3)
+            s.StartServer()
+            d.Check()
+            Assert.Equal("V6", d.ShowFolder(d.Dialog.TVModify, DialogDriver.Folder(d.Dialog.TVModify, "Plain")))
+            d.SelectOnly("V6")
+            d.Click(d.Dialog.BtnUpSelectedSymbols)
+            d.WaitForWork()
+            Assert.Equal("server V6", File.ReadAllText(s.LocalFile("Plain", "dwg", "V6")))
+            Assert.Equal(1, s.LocalNumber("SELECT COUNT(*) FROM GN_PAGEDATA WHERE DrawingName = 'V6' AND DateModified = @p0", UpdateScenario.D3))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddedOrReplacedSymbolsAreListedAgainOnlyWhenTheServerChangesThem()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            s.StartServer()
+            d.Check()
+            d.Click(d.Dialog.BtnWholeLib)
+            d.WaitForWork()
+            d.ClickTab(1)
+            d.Click(d.Dialog.BtnWholeLib)
+            d.WaitForWork()
+            d.Check()
+            Assert.Equal("HyDraw Update Symbol Library: There is no update available", d.Seen.Last())
+            StarterLibrary.Exec(s.ServerDb, "UPDATE GN_PAGEDATA SET DateModified = @p0, VESTModified = @p0 WHERE DrawingName IN ('V2', 'V4')", Date.Now.AddDays(1))
+            d.Check()
+            Assert.Equal("V2,V4", d.ShowFolder(d.Dialog.TVModify, d.Dialog.TVModify.Nodes(0)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UnknownServerComponentTypeIsAssignedOnceAndWrittenIntoTheRows()
         Using s As New UpdateScenario(), d As New DialogDriver()
             StarterLibrary.Exec(Path.Combine(s.ServerRoot, "HyDrawData.mdb"), "INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, ApplicationID) VALUES (7, 'Manifold', 1)")

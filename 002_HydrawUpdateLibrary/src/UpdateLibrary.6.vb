@@ -84,8 +84,8 @@ Partial Public Class UpdateLibrary
                 ' new is C, so modified is A.
                 ModifiedSymbolDT = FetchModifiedSymbolsFromServer(ServerDTForModifiedSymbolFunction, NewsymbolDT)
 
-                ' Drops modified rows whose local copy has a VESTModified later than its
-                ' DateModified, before the count is taken.
+                ' Drops modified rows whose local copy was taken from the server (VESTModified) at
+                ' or after the server's DateModified, before the count is taken.
                 ModifiedSymbolDT = RemoveUpdatedRow(ModifiedSymbolDT)
                 NumberOfNewAndModifiedSymbols = NewsymbolDT.Rows.Count + ModifiedSymbolDT.Rows.Count
                 CheckForUserModifiedSymbol()
@@ -390,9 +390,10 @@ Partial Public Class UpdateLibrary
     End Sub
     ''' <summary>
     ''' Walks backwards so RemoveAt does not shift rows not yet visited. For each row, it looks for
-    ''' a local row with the same DrawingName; if that local row has a non-null VESTModified later
-    ''' than its DateModified, the row is removed and the inner scan stops. Example: local X has
-    ''' DateModified on day 1 and VESTModified on day 5, so X is removed. Every row must have a
+    ''' a local row with the same DrawingName; if that local row has a non-null VESTModified not
+    ''' earlier than the row's (the server's) DateModified, the row is removed and the inner scan
+    ''' stops. Example: server X has DateModified on day 3 and local X VESTModified on day 5, so X is
+    ''' removed; a server change on day 6 keeps it. Every row must have a
     ''' non-null DateModified, since CDate on DBNull throws. The table is changed in place and also
     ''' returned.
     ''' </summary>
@@ -403,7 +404,7 @@ Partial Public Class UpdateLibrary
                 If TempTable.Rows(k)("DrawingName") = LocalPAGEDATA.Rows(i)("DrawingName") Then
                     Dim str As String = TempTable.Rows(k)(0)
                     If Not IsDBNull(LocalPAGEDATA.Rows(i)("VESTModified")) Then
-                        If CDate(LocalPAGEDATA.Rows(i)("DateModified")) < CDate(LocalPAGEDATA.Rows(i)("VESTModified")) Then
+                        If datemodified <= CDate(LocalPAGEDATA.Rows(i)("VESTModified")) Then
                             TempTable.Rows.RemoveAt(k)
                             Exit For
                         End If
