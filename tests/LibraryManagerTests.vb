@@ -151,12 +151,7 @@ Public Class LibraryManagerTests
             fSetLibraryPath.SetResourceManager(New ResManager)
             Using f As New fSetLibraryPath
                 f.Show()
-                ' The folder browser's window is answered when it is shown.
-                Dim browser As Form = CType(GetType(FolderBrowserDialog).GetField("form", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f.FolderBrowserDialog1), Form)
-                AddHandler browser.Shown, Sub()
-                                              f.FolderBrowserDialog1.SelectedPath = folders(0)
-                                              browser.DialogResult = DialogResult.OK
-                                          End Sub
+                ModalAnswers.ChooseFolder(f.FolderBrowserDialog1, folders(0))
                 f.CommandCompDataPathBrowse.PerformClick()
                 Assert.Equal(folders, {f.TextCompDataPath.Text, f.TextLibraryDataPath.Text, f.TextStackDataPath.Text})
             End Using

@@ -43,6 +43,18 @@ Public Class ModalAnswers
         End If
     End Sub
 
+    ''' <summary>
+    ''' Answers the folder browser with OK and the folder when its window is shown (that window is not
+    ''' among the open forms, so Idle does not see it).
+    ''' </summary>
+    Public Shared Sub ChooseFolder(ByVal dialog As FolderBrowserDialog, ByVal folder As String)
+        Dim browser As Form = CType(GetType(FolderBrowserDialog).GetField("form", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), Form)
+        AddHandler browser.Shown, Sub()
+                                      dialog.SelectedPath = folder
+                                      browser.DialogResult = DialogResult.OK
+                                  End Sub
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         RemoveHandler Application.Idle, AddressOf OnIdle
     End Sub

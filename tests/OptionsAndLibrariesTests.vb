@@ -294,14 +294,9 @@ Public Class OptionsAndLibrariesTests
                                        o.butOK.PerformClick()
                                    End Sub)
             Next
-            ' The folder browser's window is not among the open forms: it is answered when it is shown.
             d.Step("Settings", Sub(f As Form)
                                    Dim o As JalmeRa.Settings = CType(f, JalmeRa.Settings)
-                                   Dim browser As Form = CType(GetType(FolderBrowserDialog).GetField("form", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o.FolderBrowserDialog1), Form)
-                                   AddHandler browser.Shown, Sub()
-                                                                 o.FolderBrowserDialog1.SelectedPath = data
-                                                                 browser.DialogResult = DialogResult.OK
-                                                             End Sub
+                                   ModalAnswers.ChooseFolder(o.FolderBrowserDialog1, data)
                                    o.tabSettings.SelectedTab = o.tabLibraryPath
                                    o.CommandCompDataPathBrowse.PerformClick()
                                End Sub)
