@@ -66,6 +66,16 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub AConfigThatCannotBeReadLeavesThePathsEmpty()
+        Using home As New TestHome()
+            Directory.CreateDirectory(Path.Combine(home.Folder, ".config", "ExampleCo", "HyDraw Library Manager 2018", "Config.xml"))
+            Dim u As New CUtility()
+            Assert.Null(u.DataPath)
+            Assert.False(u.IsValidLibraryPaths())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ResManagerGivesEnglishTextAndLocalizesAForm()
         Dim res As New ResManager()
         Assert.Equal("Folder name already exists. Enter a different name.", res.GetString("FolderNameAlreadyExistsEnterADifferentName"))

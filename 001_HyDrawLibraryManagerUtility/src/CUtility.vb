@@ -1268,7 +1268,7 @@ Partial Public Class CUtility
             oXML = Nothing
             oReader = Nothing
         Catch ex As Exception
-
+            PathConfiguration = New PathConfig()
         End Try
 
     End Sub
