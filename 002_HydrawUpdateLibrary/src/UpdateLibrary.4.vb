@@ -471,9 +471,9 @@ Partial Public Class UpdateLibrary
 
             ' FileMode.Create truncates an existing file, so an older, longer symbol file leaves
             ' no trailing bytes behind.
-            Dim fs As New FileStream(filePath, FileMode.Create)
-            fs.Write(imgOrVisio, 0, imgOrVisio.GetLength(0))
-            fs.Close()
+            Using fs As New FileStream(filePath, FileMode.Create)
+                fs.Write(imgOrVisio, 0, imgOrVisio.GetLength(0))
+            End Using
             ' Lets the form process pending messages between file writes, so the status label and
             ' progress bar keep updating.
             Application.DoEvents()

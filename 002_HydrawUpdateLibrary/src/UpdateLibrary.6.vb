@@ -60,33 +60,40 @@ Partial Public Class UpdateLibrary
                 ' Cleared after a successful connect, so the checks further down reflect only the
                 ' update queries and downloads.
                 ExceptionOccurred = False
-                ServerDataTable = clsPublicFunction.GetNumberOfUpdates_new()
-                LocalPAGEDATA = oLibraryData.GetNumberOfUpdates()
-                ' Copies are required because FetchNewAndModifiedSymbolsFromServer adds its input
-                ' tables to its own DataSet. A DataTable can belong to only one DataSet, so
-                ' passing the same tables again to FetchNewSymbolsFromServer would throw an
-                ' ArgumentException.
-                Dim serverDTcopyForNewFunction As DataTable = ServerDataTable.Copy
-                Dim localDTCopyForNewFunction As DataTable = LocalPAGEDATA.Copy
-                ' Matches on every column, so the result holds server rows with no fully identical
-                ' local row: symbols that are new or differ locally. The server and local tables
-                ' must have the same column count and matching column types, or the DataRelation
-                ' constructor throws.
-                Dim ServerDTForModifiedSymbolFunction As DataTable = FetchNewAndModifiedSymbolsFromServer(ServerDataTable, LocalPAGEDATA)
+                Dim ServerDTForModifiedSymbolFunction As DataTable
+                Try
+                    ServerDataTable = clsPublicFunction.GetNumberOfUpdates_new()
+                    LocalPAGEDATA = oLibraryData.GetNumberOfUpdates()
+                    ' Copies are required because FetchNewAndModifiedSymbolsFromServer adds its input
+                    ' tables to its own DataSet. A DataTable can belong to only one DataSet, so
+                    ' passing the same tables again to FetchNewSymbolsFromServer would throw an
+                    ' ArgumentException.
+                    Dim serverDTcopyForNewFunction As DataTable = ServerDataTable.Copy
+                    Dim localDTCopyForNewFunction As DataTable = LocalPAGEDATA.Copy
+                    ' Matches on every column, so the result holds server rows with no fully identical
+                    ' local row: symbols that are new or differ locally. The server and local tables
+                    ' must have the same column count and matching column types, or the DataRelation
+                    ' constructor throws.
+                    ServerDTForModifiedSymbolFunction = FetchNewAndModifiedSymbolsFromServer(ServerDataTable, LocalPAGEDATA)
 
-                ' Matches on the first column only, so the result holds server rows whose key is
-                ' absent from the local data, which are the new symbols.
-                NewsymbolDT = FetchNewSymbolsFromServer(serverDTcopyForNewFunction, localDTCopyForNewFunction)
+                    ' Matches on the first column only, so the result holds server rows whose key is
+                    ' absent from the local data, which are the new symbols.
+                    NewsymbolDT = FetchNewSymbolsFromServer(serverDTcopyForNewFunction, localDTCopyForNewFunction)
 
-                ' Subtracts the new symbols from the new-or-changed set by first-column key,
-                ' leaving rows that exist locally but differ. Example: the server has A (changed),
-                ' B and C, and the local library has A and B; the changed-or-new set is A and C,
-                ' new is C, so modified is A.
-                ModifiedSymbolDT = FetchModifiedSymbolsFromServer(ServerDTForModifiedSymbolFunction, NewsymbolDT)
+                    ' Subtracts the new symbols from the new-or-changed set by first-column key,
+                    ' leaving rows that exist locally but differ. Example: the server has A (changed),
+                    ' B and C, and the local library has A and B; the changed-or-new set is A and C,
+                    ' new is C, so modified is A.
+                    ModifiedSymbolDT = FetchModifiedSymbolsFromServer(ServerDTForModifiedSymbolFunction, NewsymbolDT)
 
-                ' Drops modified rows whose local copy was taken from the server (VESTModified) at
-                ' or after the server's DateModified, before the count is taken.
-                ModifiedSymbolDT = RemoveUpdatedRow(ModifiedSymbolDT)
+                    ' Drops modified rows whose local copy was taken from the server (VESTModified) at
+                    ' or after the server's DateModified, before the count is taken.
+                    ModifiedSymbolDT = RemoveUpdatedRow(ModifiedSymbolDT)
+                Catch
+                    ' An exception here still ends the work as before, but the client is closed first.
+                    clsPublicFunction.CloseClient()
+                    Throw
+                End Try
                 NumberOfNewAndModifiedSymbols = NewsymbolDT.Rows.Count + ModifiedSymbolDT.Rows.Count
                 CheckForUserModifiedSymbol()
                 If ExceptionOccurred Then
@@ -422,10 +429,9 @@ Partial Public Class UpdateLibrary
         Dim ModifiedSymbolCounter As Integer = 0
         For i As Integer = 0 To LocalPAGEDATA.Rows.Count - 1
 
-            ' Not applies only to the first Equals, so a row passes when ModifiedBy is not exactly
-            ' "VEST", or equals "Vest" or "vest". A DBNull value passes this test and is excluded
-            ' by the check below.
-            If Not LocalPAGEDATA.Rows(i)("ModifiedBy").Equals("VEST") Or LocalPAGEDATA.Rows(i)("ModifiedBy").Equals("Vest") Or LocalPAGEDATA.Rows(i)("ModifiedBy").Equals("vest") Then
+            ' A row passes when ModifiedBy is none of "VEST", "Vest" and "vest". A DBNull value
+            ' passes this test and is excluded by the check below.
+            If Not (LocalPAGEDATA.Rows(i)("ModifiedBy").Equals("VEST") Or LocalPAGEDATA.Rows(i)("ModifiedBy").Equals("Vest") Or LocalPAGEDATA.Rows(i)("ModifiedBy").Equals("vest")) Then
                 If Not IsDBNull(LocalPAGEDATA.Rows(i)("ModifiedBy")) Then
                     ModifiedSymbolCounter = ModifiedSymbolCounter + 1
                     If ImagedataUser.DrawingName = LocalPAGEDATA.Rows(i)(0) Then
