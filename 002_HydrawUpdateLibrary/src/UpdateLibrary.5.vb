@@ -35,7 +35,7 @@ Partial Public Class UpdateLibrary
             boolValue = True
             ' Only the first matching page row is used to find the folder, and a drawing with no
             ' row in the update table is skipped.
-            drFoldName = PageDataTableWithUpdates.Select("DrawingName='" & CollDrgNames.Item(intDr).ToString & "'")
+            drFoldName = PageDataTableWithUpdates.Select("DrawingName='" & CollDrgNames.Item(intDr).ToString.Replace("'", "''") & "'")
             If drFoldName.Length > 0 Then
                 strNodeID = CType(drFoldName.GetValue(0), DataRow).Item("NodeID").ToString
                 ' NodeID is numeric and is filtered without quotes, while FolderID is text and is
@@ -172,7 +172,7 @@ Partial Public Class UpdateLibrary
         Application.DoEvents()
         For intDr As Integer = 1 To CollDrgNames.Count
 
-            drFoldName = PageDataTableWithUpdates.Select("DrawingName='" & CollDrgNames.Item(intDr).ToString & "'")
+            drFoldName = PageDataTableWithUpdates.Select("DrawingName='" & CollDrgNames.Item(intDr).ToString.Replace("'", "''") & "'")
 
             If drFoldName.Length > 0 Then
                 'Get the latest FolderID
