@@ -190,6 +190,7 @@ Partial Public Class UpdateLibrary
                             ' No drawings here, so the search recurses with this child's NodeId
                             ' value.
                             Call CheckUserModifiedSymbolForEveryNode(CInt(tblNode.Rows(i).Item("NodeId")))
+                            If ChkExclude.Enabled = True Then Exit Sub
                         Else
                             For k As Integer = 0 To tblMenuData.Rows.Count - 1
                                 For j As Integer = 0 To ImageDataCollection.Count - 1
@@ -655,10 +656,9 @@ Partial Public Class UpdateLibrary
     End Sub
 
     ''' <summary>
-    ''' Crops a bitmap to the box around its non-white pixels by scanning in from each edge. Right
-    ''' and bottom are used as exclusive limits: pixels from x 10 to x 20 give a width of 10, which
-    ''' covers columns 10 to 19. An all-white image makes all four scans return 0, so the rectangle
-    ''' is 0×0.
+    ''' Crops a bitmap to the box around its non-white pixels by scanning in from each edge. The
+    ''' scans give inclusive limits: pixels from x 10 to x 20 give a width of 11. An all-white image
+    ''' makes all four scans return 0, so only the top-left pixel is kept.
     ''' </summary>
     Private Function RemoveWhiteSpaceFromImage(ByVal myImage As Image) As Bitmap
         Dim objBmp As New Bitmap(myImage)
@@ -667,7 +667,7 @@ Partial Public Class UpdateLibrary
         Dim iBottom As Int32 = GetNonWhitePixel(objBmp, 3)
         Dim iRight As Int32 = GetNonWhitePixel(objBmp, 4)
 
-        Dim cropRect As New Rectangle(iLeft, iTop, iRight - iLeft, iBottom - iTop)
+        Dim cropRect As New Rectangle(iLeft, iTop, iRight - iLeft + 1, iBottom - iTop + 1)
 
         Return objBmp.Clone(cropRect, objBmp.PixelFormat)
     End Function
@@ -723,9 +723,9 @@ Partial Public Class UpdateLibrary
         Return 0
     End Function
     Private Sub LstViewImages_ItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles LstViewImages.ItemChecked
-        ' While the worker runs, the change is undone and ignored.
+        ' While the worker runs, a check is undone and the change ignored.
         If backgrndWorker.IsBusy = True Then
-            e.Item.Selected = False
+            e.Item.Checked = False
             Exit Sub
         End If
         ' The drawing name comes from the item's Tag, which PopulateImages set.
