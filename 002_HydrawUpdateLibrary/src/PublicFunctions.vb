@@ -60,7 +60,7 @@ Public Class PublicFunctions
     ''' <summary>
     ''' Runs a full connect-and-fetch round trip (component types, then the update table) on a new
     ''' client and always closes it in Finally; failures land in the class-level ExceptionOccurred
-    ''' and ServiceEx.
+    ''' and ServiceEx, and only a round trip without failure returns True.
     ''' </summary>
     Function Testing() As Boolean
         client = Hydraw_UpdateLibrary.HyDrawDataServiceClientConfigurator.GetConfiguredClient
@@ -71,6 +71,7 @@ Public Class PublicFunctions
             client.Open()
             Dim componentTypes = client.GetComponentTypesWithSymbol(1)
             Dim updates = GetNumberOfUpdates_new()
+            Return Not ExceptionOccurred
         Catch Sysex As System.Exception
             ExceptionOccurred = True
             ServiceEx = Sysex
@@ -81,14 +82,17 @@ Public Class PublicFunctions
 
     'close Client
     Sub CloseClient()
-        ' Only Created or Opened channels are closed; a Faulted channel is skipped because Close
-        ' on it throws, and any error from Close itself is ignored so the field is always cleared.
+        ' Only Created or Opened channels are closed; any other, such as a Faulted one on which
+        ' Close throws, is aborted. Any error from Close itself is ignored so the field is always
+        ' cleared.
         If client.State = CommunicationState.Created Or client.State = CommunicationState.Opened Then
             Try
                 client.Close()
             Catch ex As Exception
                 'Just do it
             End Try
+        Else
+            client.Abort()
         End If
         client = Nothing
     End Sub
@@ -264,10 +268,11 @@ Public Class PublicFunctions
                         proxyIsActive = True
                     End If
                 Finally
-                    ' The probe is closed whether or not it opened; a faulted probe is left as it
-                    ' is.
+                    ' The probe is closed whether or not it opened; a faulted probe is aborted.
                     If farClient.State = CommunicationState.Created Or farClient.State = CommunicationState.Opened Then
                         farClient.Close()
+                    Else
+                        farClient.Abort()
                     End If
                 End Try
                 If proxyIsActive Then
