@@ -125,7 +125,10 @@ Partial Public Class UpdateLibrary
     ''' </summary>
     Public Function GetDiskId(ByRef DiskId As String) As Boolean
         Dim mc As New Management.ManagementObjectSearcher("SELECT * FROM Win32_PhysicalMedia")
-        Dim moc As Management.ManagementObject = CType(mc.Get().Cast(Of Object)().ElementAtOrDefault(0), Management.ManagementObject)
+        Dim mocList As Management.ManagementObjectCollection = mc.Get()
+        Dim moc As Management.ManagementObject = CType(mocList.Cast(Of Object)().ElementAtOrDefault(0), Management.ManagementObject)
+        mocList.Dispose()
+        mc.Dispose()
 
         If Not moc("SerialNumber") Is Nothing Then
             DiskId = moc("SerialNumber").ToString()

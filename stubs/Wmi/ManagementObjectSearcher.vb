@@ -3,6 +3,7 @@
 ' disks in /sys/block: one object per disk, in name order, with its SerialNumber (Nothing when the disk has none).
 
 Public Class ManagementObjectSearcher
+    Inherits ComponentModel.Component
     Private ReadOnly query As String
 
     Public Sub New(ByVal queryString As String)
@@ -28,7 +29,7 @@ Public Class ManagementObjectSearcher
 End Class
 
 Public Class ManagementObjectCollection
-    Implements IEnumerable
+    Implements IEnumerable, IDisposable
     Private ReadOnly items As List(Of ManagementObject)
 
     Friend Sub New(ByVal items As List(Of ManagementObject))
@@ -38,6 +39,9 @@ Public Class ManagementObjectCollection
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
         Return items.GetEnumerator()
     End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
 End Class
 
 Public Class ManagementObject
