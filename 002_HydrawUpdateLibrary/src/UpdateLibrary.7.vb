@@ -325,7 +325,7 @@ Partial Public Class UpdateLibrary
             CheckForUserModifiedSymbol()
             Dim Msg As String, Style, Response
             Msg = resManager.GetString("IfYouReplaceSymbolsThatYouModifiedThenYouWillPermanentlyLoseYourModifications")
-            Style = MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton3
+            Style = MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2
 
             Response = MsgBox(Msg, Style, DialogCaption)
             If Me.IncludeCount = 0 Then
@@ -473,12 +473,14 @@ Partial Public Class UpdateLibrary
                                 thpe.EnterValues()
                                 thpe.Location = MousePosition
                                 thpe.ShowDialog()
+                                oComponentData.Dispose()
                                 Exit Sub
                             Else
                                 Dim thpe As New LinkLabelDetails(modifiedBy, dateModified, modifier, symbolFileName, compType, symbolLocation, dateVestModified.ToString, dateCreated)
                                 thpe.EnterValues()
                                 thpe.Location = MousePosition
                                 thpe.ShowDialog()
+                                oComponentData.Dispose()
                                 Exit Sub
                             End If
                         Else
@@ -493,6 +495,7 @@ Partial Public Class UpdateLibrary
                             thpe.EnterValues()
                             thpe.Location = MousePosition
                             thpe.ShowDialog()
+                            oComponentData.Dispose()
                             Exit Sub
                         End If
 
@@ -517,13 +520,14 @@ Partial Public Class UpdateLibrary
                             newSymbol.ShowDialog()
                             serviceFunctions.CloseClient()
                             serviceFunctions = Nothing
+                            oComponentData.Dispose()
                             Exit Sub
                         End If
                     End If
                 End If
             Next
-            ' Every branch that shows a dialog exits first, so Dispose runs only when no matching
-            ' record led to a dialog.
+            ' Every branch that shows a dialog disposes and exits first, so this Dispose runs only
+            ' when no matching record led to a dialog.
             oComponentData.Dispose()
         End If
     End Sub
