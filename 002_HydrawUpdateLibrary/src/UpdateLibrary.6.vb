@@ -422,10 +422,9 @@ Partial Public Class UpdateLibrary
         Dim ModifiedSymbolCounter As Integer = 0
         For i As Integer = 0 To LocalPAGEDATA.Rows.Count - 1
 
-            ' Not applies only to the first Equals, so a row passes when ModifiedBy is not exactly
-            ' "VEST", or equals "Vest" or "vest". A DBNull value passes this test and is excluded
-            ' by the check below.
-            If Not LocalPAGEDATA.Rows(i)("ModifiedBy").Equals("VEST") Or LocalPAGEDATA.Rows(i)("ModifiedBy").Equals("Vest") Or LocalPAGEDATA.Rows(i)("ModifiedBy").Equals("vest") Then
+            ' A row passes when ModifiedBy is none of "VEST", "Vest" and "vest". A DBNull value
+            ' passes this test and is excluded by the check below.
+            If Not (LocalPAGEDATA.Rows(i)("ModifiedBy").Equals("VEST") Or LocalPAGEDATA.Rows(i)("ModifiedBy").Equals("Vest") Or LocalPAGEDATA.Rows(i)("ModifiedBy").Equals("vest")) Then
                 If Not IsDBNull(LocalPAGEDATA.Rows(i)("ModifiedBy")) Then
                     ModifiedSymbolCounter = ModifiedSymbolCounter + 1
                     If ImagedataUser.DrawingName = LocalPAGEDATA.Rows(i)(0) Then
