@@ -348,6 +348,7 @@ Public Class LibraryManagerTests
             Library(home)
             Using f As ComponentLibraryManager = OpenManager()
                 Dim ui As SymbolLibraryUI = f.SymbolLibraryUI1
+                ui.TreeViewHyDwExplorer.SelectedNode = Node(ui, "Pumps")
                 Assert.Equal("None,Pump,Valve", String.Join(",", ui.cmbComponentType.Items.Cast(Of DataRowView).Select(Function(r) r(0))))
                 ui.ExColButtonDisplayProp.PerformClick()
                 ui.MonthCalendar1.SetSelectionRange(#1/1/2020#, #1/31/2020#)
@@ -356,6 +357,8 @@ Public Class LibraryManagerTests
                 ui.TxtModelCode.Text = "v-1"
                 ui.btnSearch.PerformClick()
                 Assert.Equal("Valve A", Shown(ui))
+                ' The results belong to no folder, so none is selected: Rename does nothing.
+                ui.tsbRenameFolder.PerformClick()
                 ui.txtDate.Text = ""
                 ui.btnSearch.PerformClick()
                 Assert.Equal("Check 1,Valve A", Shown(ui))

@@ -318,6 +318,9 @@ Partial Public Class SymbolLibraryUI
     ''' New Folder Renaming.
     ''' </summary>
     Private Sub RenameFolder(sender As Object, e As EventArgs) Handles tsbRenameFolder.Click, tsmRenameFolder.Click
+        ' With no folder selected, for example after the selected folder was deleted, there is
+        ' nothing to rename.
+        If TreeViewHyDwExplorer.SelectedNode Is Nothing Then Exit Sub
         FEditUserMenuItem.SetResourceManager(oResManager)
         ' The dialog starts from the folder's current name.
         Dim EditUserItem As New FEditUserMenuItem(TreeViewHyDwExplorer.SelectedNode.Text)
