@@ -318,6 +318,8 @@ Public Class LibraryManagerTests
                 list.InsertionMark.Index = 0
                 list.InsertionMark.AppearsAfterItem = False
                 Drop(ui, list, Point.Empty, list.Items(2))
+                ' A folder dragged from the tree onto the list is no symbol to place: nothing moves.
+                Drop(ui, list, Point.Empty, Node(ui, "Pumps"))
                 Assert.Equal("O'Ring,Valve A,Valve B", Shown(ui))
                 DropOnNode(ui, list.Items(2), Node(ui, "Pumps"))
                 list.Items(1).Selected = True

@@ -549,7 +549,8 @@ Partial Public Class SymbolLibraryUI
 
     ''' <summary>
     ''' The insertion mark set in DragOver gives the drop position; -1 means no item was near, and
-    ''' the drop is ignored. A mark after the item moves the index one right. A clone is inserted
+    ''' the drop is ignored, as is a drop of anything but a list item (a folder, a file or text).
+    ''' A mark after the item moves the index one right. A clone is inserted
     ''' before the original is removed, then UpdateDispalyOrder saves the positions. For example,
     ''' dragging item 0 to after item 2 inserts at 3, and removing the original leaves the item at
     ''' 2.
@@ -557,7 +558,7 @@ Partial Public Class SymbolLibraryUI
     Private Sub ListViewHyDwExplorer_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListViewHyDwExplorer.DragDrop
         Dim insertIndex As Integer = ListViewHyDwExplorer.InsertionMark.Index
 
-        If insertIndex = -1 Then
+        If insertIndex = -1 OrElse Not e.Data.GetDataPresent(GetType(ListViewItem)) Then
             Exit Sub
         End If
         If ListViewHyDwExplorer.InsertionMark.AppearsAfterItem Then
