@@ -185,6 +185,14 @@ Public Class CSymbolList
         Dim isb1 As String
 
         If mvarDrawingName.Count = 0 Then Exit Sub
+        ' A description or library-name list filled for the first symbols only is padded with
+        ' empty entries, so that every symbol has one to move with it; an empty list stays empty.
+        Do While mvarDescription.Count > 0 And mvarDescription.Count < mvarDrawingName.Count
+            mvarDescription.Add("")
+        Loop
+        Do While mvarLibraryName.Count > 0 And mvarLibraryName.Count < mvarDrawingName.Count
+            mvarLibraryName.Add("")
+        Loop
         ' The counters are Short, so a list of more than 32768 entries overflows when the loop
         ' bound is converted.
         For ia = 0 To mvarDrawingName.Count - 1
