@@ -318,6 +318,8 @@ Public Class LibraryManagerTests
                 list.InsertionMark.Index = 0
                 list.InsertionMark.AppearsAfterItem = False
                 Drop(ui, list, Point.Empty, list.Items(2))
+                ' A folder dragged from the tree onto the list is no symbol to place: nothing moves.
+                Drop(ui, list, Point.Empty, Node(ui, "Pumps"))
                 Assert.Equal("O'Ring,Valve A,Valve B", Shown(ui))
                 DropOnNode(ui, list.Items(2), Node(ui, "Pumps"))
                 list.Items(1).Selected = True
@@ -348,6 +350,7 @@ Public Class LibraryManagerTests
             Library(home)
             Using f As ComponentLibraryManager = OpenManager()
                 Dim ui As SymbolLibraryUI = f.SymbolLibraryUI1
+                ui.TreeViewHyDwExplorer.SelectedNode = Node(ui, "Pumps")
                 Assert.Equal("None,Pump,Valve", String.Join(",", ui.cmbComponentType.Items.Cast(Of DataRowView).Select(Function(r) r(0))))
                 ui.ExColButtonDisplayProp.PerformClick()
                 ui.MonthCalendar1.SetSelectionRange(#1/1/2020#, #1/31/2020#)
@@ -356,6 +359,8 @@ Public Class LibraryManagerTests
                 ui.TxtModelCode.Text = "v-1"
                 ui.btnSearch.PerformClick()
                 Assert.Equal("Valve A", Shown(ui))
+                ' The results belong to no folder, so none is selected: Rename does nothing.
+                ui.tsbRenameFolder.PerformClick()
                 ui.txtDate.Text = ""
                 ui.btnSearch.PerformClick()
                 Assert.Equal("Check 1,Valve A", Shown(ui))
