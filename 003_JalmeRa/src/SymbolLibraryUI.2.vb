@@ -371,8 +371,8 @@ Partial Public Class SymbolLibraryUI
     ''' <summary>
     ''' SelectedItems(0) throws when nothing is selected; the Catch turns that into Nothing and an
     ''' early exit. The item's Tag is its image path. The add command is enabled only when the path
-    ''' with gif replaced by vss does not exist as a file. For example, C:\Lib\Valve.gif is checked
-    ''' as C:\Lib\Valve.vss.
+    ''' with gif replaced by vss in its last folder and extension does not exist as a file. For
+    ''' example, S\Valves\Valvesgif\V1.gif is checked as S\Valves\Valvesvss\V1.vss.
     ''' </summary>
     Private Sub ListViewHyDwExplorer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListViewHyDwExplorer.Click
         Dim lvItem As ListViewItem
@@ -386,7 +386,7 @@ Partial Public Class SymbolLibraryUI
         If lvItem Is Nothing Then
             Exit Sub
         End If
-        Dim visiosymbolpath = lvItem.Tag.ToString.Replace("gif", "vss")
+        Dim visiosymbolpath = System.Text.RegularExpressions.Regex.Replace(lvItem.Tag.ToString, "gif(\\[^\\]*\.)gif$", "vss$1vss")
         If System.IO.File.Exists(visiosymbolpath) = False Then
             AddVisioSymbolToolStripMenuItem1.Enabled = True
         Else

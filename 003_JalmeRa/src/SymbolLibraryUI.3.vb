@@ -600,10 +600,11 @@ Partial Public Class SymbolLibraryUI
             Exit Sub
         End If
 
-        ' The item's Tag is taken as the icon image path. Replacing "gif" with "vss" derives the
-        ' stencil path next to it, so C:\Lib\Pump.gif becomes C:\Lib\Pump.vss.
+        ' The item's Tag is taken as the icon image path. Replacing "gif" in its last folder and
+        ' extension with "vss" derives the stencil path, so S\Pumps\Pumpsgif\P1.gif becomes
+        ' S\Pumps\Pumpsvss\P1.vss.
         Dim strSymIconImage As String = CType(oItem.Tag, String)
-        Dim strSymIcon As String = strSymIconImage.Replace("gif", "vss")
+        Dim strSymIcon As String = System.Text.RegularExpressions.Regex.Replace(strSymIconImage, "gif(\\[^\\]*\.)gif$", "vss$1vss")
 
         Dim strDrawingName As String = CType(oItem.Tag, String)
         strDrawingName = MExplorer.oUtility.GetFileName(strDrawingName)
@@ -650,8 +651,8 @@ Partial Public Class SymbolLibraryUI
                     End If
 
                     ' Derives the drawing-file path from the stencil path. For example,
-                    ' C:\Lib\Pump.vss becomes C:\Lib\Pump.dwg.
-                    strSymIcon = strSymIcon.Replace("vss", "dwg")
+                    ' S\Pumps\Pumpsvss\P1.vss becomes S\Pumps\Pumpsdwg\P1.dwg.
+                    strSymIcon = System.Text.RegularExpressions.Regex.Replace(strSymIcon, "vss(\\[^\\]*\.)vss$", "dwg$1dwg")
 
                     If IO.File.Exists(strSymIcon) Then
                         IO.File.Delete(strSymIcon)
@@ -775,7 +776,7 @@ Partial Public Class SymbolLibraryUI
 
                 ' A symbol dropped on the folder already selected is ignored. Otherwise its folder
                 ' is updated in the database by drawing name and the item leaves the current list.
-                If TreeViewHyDwExplorer.SelectedNode.Tag <> targetNode.Tag Then
+                If TreeViewHyDwExplorer.SelectedNode Is Nothing OrElse TreeViewHyDwExplorer.SelectedNode.Tag <> targetNode.Tag Then
 
                     Dim strDrawingName As String = MExplorer.oUtility.GetFileName(CType(Listview.Tag, String))
                     strDrawingName = MExplorer.oUtility.GetFileNameWithOutExt(strDrawingName)
