@@ -262,7 +262,7 @@ Public Class Settings
                 If curColumn Is Nothing Then
                     DGVUnitCategories.Sort(DGVUnitCategories.Columns.Item(0), System.ComponentModel.ListSortDirection.Ascending)
                 Else
-                    DGVUnitCategories.Sort(curColumn, System.ComponentModel.ListSortDirection.Ascending)
+                    DGVUnitCategories.Sort(curColumn, If(DGVUnitCategories.SortOrder = Windows.Forms.SortOrder.Descending, System.ComponentModel.ListSortDirection.Descending, System.ComponentModel.ListSortDirection.Ascending))
                 End If
                 ' Removes the default selection of the first row, so Edit Units sends an empty
                 ' category unless the user picks a row.
