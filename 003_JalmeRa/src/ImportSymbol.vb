@@ -292,6 +292,7 @@ Public Class ImportSymbol
                 End If
                 g.DrawImage(img, 0, 0, CInt(img.Width * ScaleRatio) - 1, CInt(img.Height * ScaleRatio) - 1)
             End If
+            g.Dispose()
             ImageListSelectedSymbols.Images.Add(SelImage)
         Next
         ' Item i uses image i-1, which relies on both collections sharing order, since Collection

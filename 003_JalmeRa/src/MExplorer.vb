@@ -563,6 +563,7 @@ Module MExplorer
                 'Store image real size
                 oCSymbolList.ImageWidth(idx) = objImage.Width
                 oCSymbolList.ImageHeight(idx) = objImage.Height
+                objImage.Dispose()
 
                 ' An ImageList side can't exceed 256, so the cap keeps the later ImageSize
                 ' assignment valid even for large symbols.
@@ -648,6 +649,7 @@ Module MExplorer
                 gr2 = Graphics.FromImage(objimageout2)
 
                 gr2.DrawImage(MissingSymbol, New Point(0, 0))
+                gr2.Dispose()
 
                 imgList.Images.Add(objimageout2)
 
@@ -682,6 +684,7 @@ Module MExplorer
         ' Works on a Bitmap copy so GetPixel and Clone can be used whatever the source image type;
         ' the four edges come from GetNonWhitePixel.
         myBitmap = New Bitmap(myImage)
+        myImage.Dispose()
 
         iBottomSpace = GetNonWhitePixel(myBitmap, 3)
         iLeftSpace = GetNonWhitePixel(myBitmap, 2)
@@ -697,6 +700,7 @@ Module MExplorer
                                          iRightSpace - iLeftSpace,
                                       iBottomSpace - iTopSpace)
             myBitmapout = myBitmap.Clone(rect, myBitmap.PixelFormat)
+            myBitmap.Dispose()
 
         Catch ex As Exception
             myBitmapout = myBitmap

@@ -77,8 +77,10 @@ Public Class Settings
             Dim oMigratedUserData As New MigrateDatabase(TextCompDataPath.Text.Trim)
             Dim dlgResult As DialogResult
             dlgResult = oMigratedUserData.ShowDialog()
+            oMigratedUserData.Dispose()
             ' Any result other than OK aborts the save, and the dialog stays open.
             If dlgResult <> Windows.Forms.DialogResult.OK Then
+                oComponentData.Dispose()
                 Exit Sub
             End If
         End If
@@ -104,6 +106,7 @@ Public Class Settings
             oHydrawgen = Nothing
         Catch ex As Exception
             'CADD database is from older version
+            If oHydrawgen IsNot Nothing Then oHydrawgen.Dispose()
         End Try
 
 

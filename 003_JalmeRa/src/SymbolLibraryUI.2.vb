@@ -242,12 +242,11 @@ Partial Public Class SymbolLibraryUI
             oUtility = Nothing
             BDname = SubDataPath & "\MenuData\" & BDName2
         End If
-        Dim oCLibData As New HyDrawDataManger.LibrariesData(BDname, String.Empty)
-        Dim dt As DataTable = oCLibData.GetSymbolListForNodeID(NodeID)
-        SearchedSymbolsViews = False
-        ShowSymbols(dt)
-        oCLibData.Dispose()
-        oCLibData = Nothing
+        Using oCLibData As New HyDrawDataManger.LibrariesData(BDname, String.Empty)
+            Dim dt As DataTable = oCLibData.GetSymbolListForNodeID(NodeID)
+            SearchedSymbolsViews = False
+            ShowSymbols(dt)
+        End Using
     End Sub
     ''' <summary>
     ''' Copies DrawingName, Path and DisplayOrder from each row into a CSymbolList at consecutive

@@ -431,9 +431,10 @@ Partial Public Class SymbolLibraryUI
 
     Private Function ReadDefaultLibrary() As String
 
-        Dim oHydrawgendata As New HyDrawGenData("")
         ' A fresh data object is created for each read.
-        Return oHydrawgendata.GetDefaultLibrary
+        Using oHydrawgendata As New HyDrawGenData("")
+            Return oHydrawgendata.GetDefaultLibrary
+        End Using
 
     End Function
 
@@ -806,6 +807,7 @@ Partial Public Class SymbolLibraryUI
                                 ' On refusal the drop highlight is reset before leaving, because
                                 ' the common reset at the end is skipped.
                                 MsgBox(oResManager.GetString("ParentFolderCanNotMoveToItsOwnChildFolder"), MsgBoxStyle.Information, DIALOUGEMESSAGE)
+                                oLibData.Dispose()
                                 oLibData = Nothing
                                 DragSelectedNode.ImageIndex = 0
                                 Exit Sub

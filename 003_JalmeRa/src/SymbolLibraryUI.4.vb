@@ -685,13 +685,13 @@ Partial Public Class SymbolLibraryUI
             ' For every row in the grid, the model code in column 0 is resolved to its ID, and 180
             ' is written to this property.
             Dim field As String = "ProductionTestTime"
-            Dim pModCom As New ComponentData("")
-            For Each name As DataGridViewRow In dgvLinkedModels.Rows
-                Dim val As String = name.Cells(0).Value
-                Dim Modelid As String = pModCom.getModelCodeIDbyModelCode(val)
-                Call pModCom.UpdatePropertyValue(field, Modelid, 180)
-            Next
-            pModCom = Nothing
+            Using pModCom As New ComponentData("")
+                For Each name As DataGridViewRow In dgvLinkedModels.Rows
+                    Dim val As String = name.Cells(0).Value
+                    Dim Modelid As String = pModCom.getModelCodeIDbyModelCode(val)
+                    Call pModCom.UpdatePropertyValue(field, Modelid, 180)
+                Next
+            End Using
             MsgBox("Data updated.")
         Catch ex As Exception
             MsgBox("Error! " & ex.Message)

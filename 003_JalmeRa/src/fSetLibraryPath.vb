@@ -99,9 +99,11 @@ Public Class fSetLibraryPath
             ' Any result other than OK closes this form without saving any path and without
             ' setting DialogResult to OK.
             If oMigrate.ShowDialog() <> DialogResult.OK Then
+                oMigrate.Dispose()
                 Me.Close()
                 Exit Sub
             End If
+            oMigrate.Dispose()
         End If
 
         ''Save paths to Registry
