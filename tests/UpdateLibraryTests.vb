@@ -127,6 +127,7 @@ Friend Class DialogDriver
     Private WithEvents closer As New Timer With {.Interval = 50}
     Private ReadOnly oldContext As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
     Private ReadOnly workDone As New Threading.ManualResetEventSlim(False)
+    Private ReadOnly oldCrossThreadCheck As Boolean = Control.CheckForIllegalCrossThreadCalls
 
     Public Sub New()
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
@@ -134,6 +135,8 @@ Friend Class DialogDriver
         closer.Start()
         Main.mnuUpdateLibrary.PerformClick()
         Dialog = Application.OpenForms.OfType(Of UpdateLibrary)().Single()
+        ' The dialog's Load turns the cross-thread check off: on again, a control touched by the background work fails the test.
+        Control.CheckForIllegalCrossThreadCalls = True
         Dim worker As Object = GetType(UpdateLibrary).GetProperty("backgrndWorker", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dialog)
         AddHandler CType(worker, ComponentModel.BackgroundWorker).DoWork, Sub() workDone.Set()
     End Sub
@@ -150,9 +153,9 @@ Friend Class DialogDriver
 
     ''' <summary>
     ''' Waits for the dialog's background work, then pumps messages until its results are shown (the
-    ''' library list is enabled again). No messages are pumped while the work runs: it sets controls from
-    ''' its own thread, and under Mono that races with this thread's painting. (Work that ends in an
-    ''' error does not reach the handler that tells; the wait then gives up after 10 seconds.)
+    ''' library list is enabled again); the status texts that the work reports wait in the queue until
+    ''' then. (Work that ends in an error does not reach the handler that tells; the wait then gives up
+    ''' after 10 seconds.)
     ''' </summary>
     Public Sub WaitForWork()
         workDone.Wait(TimeSpan.FromSeconds(10))
@@ -225,6 +228,7 @@ Friend Class DialogDriver
         closer.Stop()
         Main.Close()
         Main.Dispose()
+        Control.CheckForIllegalCrossThreadCalls = oldCrossThreadCheck
         ' The test ran on a pool thread: a context left on it would catch the callbacks of later tests.
         Threading.SynchronizationContext.SetSynchronizationContext(oldContext)
     End Sub

@@ -75,8 +75,8 @@ Partial Public Class UpdateLibrary
         AssignedComponnentTypesHyd = New Collection
         AssignedComponnentTypesPneum = New Collection
         AssignedComponnentTypesElect = New Collection
-        ' Turns off the cross-thread check so controls can be updated from the background worker
-        ' thread without an exception.
+        ' Turns off the cross-thread check of controls; the background worker hands its control
+        ' changes to this thread (ReportProgress, BeginInvoke).
         Control.CheckForIllegalCrossThreadCalls = False
         statuslbl.Text = String.Empty 'used to display the updating process in Tries to download
         HyDrawSerialNo = "CAD500-99999" 'Global Variable

@@ -29,7 +29,8 @@ Partial Public Class UpdateLibrary
     ''' NewsymbolDT, ModifiedSymbolDT, ImageDataCollection, VisioDataCollection and
     ''' PageDataTableWithUpdates, which RunWorkerCompleted reads afterwards. Every early Exit Sub
     ''' leaves ExceptionOccurred as it stands, and that value decides whether the completion handler
-    ''' applies results or reports ServiceEx.
+    ''' applies results or reports ServiceEx. It runs on a pool thread, so its status texts go
+    ''' through ReportProgress and its other control changes through BeginInvoke.
     ''' </summary>
     Private Sub backgrndWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles backgrndWorker.DoWork
         'Add your code here that needs to be executed asynchronously
@@ -43,9 +44,8 @@ Partial Public Class UpdateLibrary
         bckgrndThreadFunction = ModeForbackgrndWorker
         Select Case bckgrndThreadFunction
             Case 1
-                CompareButton.Enabled = False
-                statuslbl.Text = ResMgr.GetString("Connecting")
-                Application.DoEvents()
+                BeginInvoke(New MethodInvoker(Sub() CompareButton.Enabled = False))
+                backgrndWorker.ReportProgress(0, ResMgr.GetString("Connecting"))
                 Dim clsPublicFunction As New PublicFunctions
 
                 ' A False result ends the work here without a CloseClient call. The completion
@@ -55,8 +55,7 @@ Partial Public Class UpdateLibrary
                 HydComponentTypes = clsPublicFunction.GetComponentTypes()
 
 
-                statuslbl.Text = ResMgr.GetString("CheckingForUpdates")
-                Application.DoEvents()
+                backgrndWorker.ReportProgress(0, ResMgr.GetString("CheckingForUpdates"))
                 ' Cleared after a successful connect, so the checks further down reflect only the
                 ' update queries and downloads.
                 ExceptionOccurred = False
@@ -88,7 +87,7 @@ Partial Public Class UpdateLibrary
                 ' or after the server's DateModified, before the count is taken.
                 ModifiedSymbolDT = RemoveUpdatedRow(ModifiedSymbolDT)
                 NumberOfNewAndModifiedSymbols = NewsymbolDT.Rows.Count + ModifiedSymbolDT.Rows.Count
-                CheckForUserModifiedSymbol()
+                BeginInvoke(New MethodInvoker(AddressOf CheckForUserModifiedSymbol))
                 If ExceptionOccurred Then
                     clsPublicFunction.CloseClient()
                     clsPublicFunction = Nothing
@@ -103,7 +102,7 @@ Partial Public Class UpdateLibrary
                     Exit Sub
                 End If
 
-                statuslbl.Text = NumberOfNewAndModifiedSymbols & " " & ResMgr.GetString("NewModifiedSymbolsDownloadingUpdates")
+                backgrndWorker.ReportProgress(0, NumberOfNewAndModifiedSymbols & " " & ResMgr.GetString("NewModifiedSymbolsDownloadingUpdates"))
                 ' One call fetches the image and menu data for both the new and the modified
                 ' tables. The server's new-or-changed table is passed alongside them.
                 ImageDataCollection = clsPublicFunction.FetchImageAndMenudataServices_new(ExceptionOccurred, ServiceEx, ComLibraryName, tempMenuDataTable, NewsymbolDT, ModifiedSymbolDT, ServerDTForModifiedSymbolFunction)
@@ -131,12 +130,10 @@ Partial Public Class UpdateLibrary
                 Next
                 'Fetch the collection of serial no's to be fetched from the server
                 If IsNewSymbol = False Then
-                    statuslbl.Text = ResMgr.GetString("Connecting")
-                    Application.DoEvents()
+                    backgrndWorker.ReportProgress(0, ResMgr.GetString("Connecting"))
                     Dim clsPublicFunction As New PublicFunctions
                     If clsPublicFunction.OpenClient(ExceptionOccurred, ServiceEx) = False Then Exit Sub
-                    statuslbl.Text = ResMgr.GetString("DownloadingSymbols")
-                    Application.DoEvents()
+                    backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingSymbols"))
                     ExceptionOccurred = False
 
                     Dim itemsToDwnLoad As Integer
@@ -155,7 +152,7 @@ Partial Public Class UpdateLibrary
                             ' Collection into the 0-based batch slot.
                             FetchItemsFromCol(counter) = CollDrgNames.Item(itemsToDwnLoad + counter + 1)
                         Next
-                        statuslbl.Text = ResMgr.GetString("DownloadingSymbols") & "  " & ResMgr.GetString("ItemsRemaining") & " " & CollDrgNames.Count - itemsToDwnLoad
+                        backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingSymbols") & "  " & ResMgr.GetString("ItemsRemaining") & " " & CollDrgNames.Count - itemsToDwnLoad)
                         itemsToDwnLoad = itemsToDwnLoad + FetchItemsFromCol.Length
 
                         Dim VisioFilesDataCollction As BindingList(Of VisioFilesData)
@@ -169,8 +166,7 @@ Partial Public Class UpdateLibrary
                         ' VisioDataCollection but are not saved, because the completion handler
                         ' skips saving when ExceptionOccurred is set.
                         If ExceptionOccurred = True Then
-                            statuslbl.Text = String.Empty
-                            Application.DoEvents()
+                            backgrndWorker.ReportProgress(0, String.Empty)
                             clsPublicFunction.CloseClient()
                             clsPublicFunction = Nothing
                             Exit Sub
@@ -184,14 +180,12 @@ Partial Public Class UpdateLibrary
                     Loop
 
                     If VisioDataCollection Is Nothing Or ExceptionOccurred Then
-                        statuslbl.Text = String.Empty
-                        Application.DoEvents()
+                        backgrndWorker.ReportProgress(0, String.Empty)
                         clsPublicFunction.CloseClient()
                         clsPublicFunction = Nothing
                         Exit Sub
                     End If
-                    statuslbl.Text = ResMgr.GetString("DownloadingLibraryData")
-                    Application.DoEvents()
+                    backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingLibraryData"))
                     ' The page data request uses the full name array rather than batches. Mode 3
                     ' passes True at the same argument position where this call passes False.
                     PageDataTableWithUpdates = clsPublicFunction.FetchDatabaseForModifiedSymbolsAndServerDate_new(HyDrawSerialNo, ExceptionOccurred, ServiceEx, ComLibraryName, SymbolsToUpdate, False, DiskID, ModifiedSymbolDT)
@@ -200,20 +194,17 @@ Partial Public Class UpdateLibrary
                     clsPublicFunction.CloseClient()
                     clsPublicFunction = Nothing
                     If PageDataTableWithUpdates Is Nothing Or ExceptionOccurred Then
-                        statuslbl.Text = String.Empty
-                        Application.DoEvents()
+                        backgrndWorker.ReportProgress(0, String.Empty)
                         Exit Sub
                     End If
 
                 Else
                     ' The new-symbol branch mirrors the modified branch but calls the new-symbol
                     ' services, which take no ModifiedSymbolDT.
-                    statuslbl.Text = ResMgr.GetString("Connecting")
-                    Application.DoEvents()
+                    backgrndWorker.ReportProgress(0, ResMgr.GetString("Connecting"))
                     Dim clsPublicFunction As New PublicFunctions
                     If clsPublicFunction.OpenClient(ExceptionOccurred, ServiceEx) = False Then Exit Sub
-                    statuslbl.Text = ResMgr.GetString("DownloadingSymbols")
-                    Application.DoEvents()
+                    backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingSymbols"))
                     ExceptionOccurred = False
 
                     Dim itemsToDwnLoad As Integer
@@ -226,15 +217,14 @@ Partial Public Class UpdateLibrary
                             If itemsToDwnLoad + counter + 1 > CollDrgNames.Count Then Exit For
                             FetchItemsFromCol(counter) = CollDrgNames.Item(itemsToDwnLoad + counter + 1)
                         Next
-                        statuslbl.Text = ResMgr.GetString("DownloadingSymbols") & "  " & ResMgr.GetString("ItemsRemaining") & " " & CollDrgNames.Count - itemsToDwnLoad
+                        backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingSymbols") & "  " & ResMgr.GetString("ItemsRemaining") & " " & CollDrgNames.Count - itemsToDwnLoad)
                         itemsToDwnLoad = itemsToDwnLoad + FetchItemsFromCol.Length
 
                         Dim VisioFilesDataCollction As New BindingList(Of VisioFilesData)
 
                         VisioFilesDataCollction = clsPublicFunction.FetchNewVisioFilesService_new(ExceptionOccurred, ServiceEx, ComLibraryName, FetchItemsFromCol, False, IsVisioFile)
                         If ExceptionOccurred = True Then
-                            statuslbl.Text = String.Empty
-                            Application.DoEvents()
+                            backgrndWorker.ReportProgress(0, String.Empty)
                             clsPublicFunction.CloseClient()
                             clsPublicFunction = Nothing
                             Exit Sub
@@ -245,22 +235,19 @@ Partial Public Class UpdateLibrary
                     Loop
 
                     If VisioDataCollection Is Nothing Or ExceptionOccurred Then
-                        statuslbl.Text = String.Empty
-                        Application.DoEvents()
+                        backgrndWorker.ReportProgress(0, String.Empty)
                         clsPublicFunction.CloseClient()
                         clsPublicFunction = Nothing
                         Exit Sub
                     End If
-                    statuslbl.Text = ResMgr.GetString("DownloadingLibraryData")
-                    Application.DoEvents()
+                    backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingLibraryData"))
                     ' Requests the page data for the new names, using the same False flag position
                     ' as the modified-symbol call in this mode.
                     PageDataTableWithUpdates = clsPublicFunction.FetchDatabaseForNewSymbolsAndServerDate_new(HyDrawSerialNo, ExceptionOccurred, ServiceEx, ComLibraryName, SymbolsToUpdate, False, DiskID)
                     clsPublicFunction.CloseClient()
                     clsPublicFunction = Nothing
                     If PageDataTableWithUpdates Is Nothing Or ExceptionOccurred Then
-                        statuslbl.Text = String.Empty
-                        Application.DoEvents()
+                        backgrndWorker.ReportProgress(0, String.Empty)
                         Exit Sub
                     End If
 
@@ -270,8 +257,7 @@ Partial Public Class UpdateLibrary
             ' from GetTotItemsTobeUpdated.
             Case 3
                 If IsNewSymbol = False Then
-                    statuslbl.Text = ResMgr.GetString("Connecting")
-                    Application.DoEvents()
+                    backgrndWorker.ReportProgress(0, ResMgr.GetString("Connecting"))
                     DrawingNamesColl.Clear()
                     DrawingNamesColl = GetTotItemsTobeUpdated()
                     ' The full name list is copied into a 0-based array for the single page data
@@ -282,8 +268,7 @@ Partial Public Class UpdateLibrary
                     Next
                     Dim clsPublicFunction As New PublicFunctions
                     If clsPublicFunction.OpenClient(ExceptionOccurred, ServiceEx) = False Then Exit Sub
-                    statuslbl.Text = ResMgr.GetString("DownloadingSymbols")
-                    Application.DoEvents()
+                    backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingSymbols"))
                     ' A fresh collection per run, so saved files come only from this download.
                     VisioDataCollection = New BindingList(Of VisioFilesData)
                     Dim itemsToDwnLoad As Integer
@@ -297,14 +282,13 @@ Partial Public Class UpdateLibrary
                             If itemsToDwnLoad + counter + 1 > DrawingNamesColl.Count Then Exit For
                             FetchItemsFromCol(counter) = DrawingNamesColl.Item(itemsToDwnLoad + counter + 1)
                         Next
-                        statuslbl.Text = ResMgr.GetString("DownloadingSymbols") & "  " & ResMgr.GetString("ItemsRemaining") & " " & DrawingNamesColl.Count - itemsToDwnLoad
+                        backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingSymbols") & "  " & ResMgr.GetString("ItemsRemaining") & " " & DrawingNamesColl.Count - itemsToDwnLoad)
                         itemsToDwnLoad = itemsToDwnLoad + FetchItemsFromCol.Length
 
                         Dim VisioFilesDataCollction As New BindingList(Of VisioFilesData)
                         VisioFilesDataCollction = clsPublicFunction.FetchUpdatedVisioFilesServices_new(ExceptionOccurred, ServiceEx, ComLibraryName, FetchItemsFromCol, False, ModifiedSymbolDT, IsVisioFile)
                         If ExceptionOccurred = True Then
-                            statuslbl.Text = String.Empty
-                            Application.DoEvents()
+                            backgrndWorker.ReportProgress(0, String.Empty)
                             clsPublicFunction.CloseClient()
                             clsPublicFunction = Nothing
                             Exit Sub
@@ -313,24 +297,21 @@ Partial Public Class UpdateLibrary
                             VisioDataCollection.Add(VisioFilesDataCollction.Item(i))
                         Next
                     Loop
-                    statuslbl.Text = ResMgr.GetString("DownloadingLibraryData")
-                    Application.DoEvents()
+                    backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingLibraryData"))
                     ' True in this argument position, where mode 2 passes False, for the whole-set
                     ' request.
                     PageDataTableWithUpdates = clsPublicFunction.FetchDatabaseForModifiedSymbolsAndServerDate_new(HyDrawSerialNo, ExceptionOccurred, ServiceEx, ComLibraryName, SymbolsToUpdate, True, DiskID, ModifiedSymbolDT)
                     clsPublicFunction.CloseClient()
                     clsPublicFunction = Nothing
                     If PageDataTableWithUpdates Is Nothing Or ExceptionOccurred Then
-                        statuslbl.Text = String.Empty
-                        Application.DoEvents()
+                        backgrndWorker.ReportProgress(0, String.Empty)
                         Exit Sub
                     End If
 
                 Else
                     ' The new-symbol variant of mode 3 rebuilds the name list the same way before
                     ' connecting.
-                    statuslbl.Text = ResMgr.GetString("Connecting")
-                    Application.DoEvents()
+                    backgrndWorker.ReportProgress(0, ResMgr.GetString("Connecting"))
                     DrawingNamesColl.Clear()
                     DrawingNamesColl = GetTotItemsTobeUpdated()
                     Dim SymbolsToUpdate(DrawingNamesColl.Count - 1) As Object
@@ -339,8 +320,7 @@ Partial Public Class UpdateLibrary
                     Next
                     Dim clsPublicFunction As New PublicFunctions
                     If clsPublicFunction.OpenClient(ExceptionOccurred, ServiceEx) = False Then Exit Sub
-                    statuslbl.Text = ResMgr.GetString("DownloadingSymbols")
-                    Application.DoEvents()
+                    backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingSymbols"))
                     VisioDataCollection = New BindingList(Of VisioFilesData)
                     Dim itemsToDwnLoad As Integer
                     itemsToDwnLoad = 0
@@ -353,14 +333,13 @@ Partial Public Class UpdateLibrary
                             If itemsToDwnLoad + counter + 1 > DrawingNamesColl.Count Then Exit For
                             FetchItemsFromCol(counter) = DrawingNamesColl.Item(itemsToDwnLoad + counter + 1)
                         Next
-                        statuslbl.Text = ResMgr.GetString("DownloadingSymbols") & "  " & ResMgr.GetString("ItemsRemaining") & " " & DrawingNamesColl.Count - itemsToDwnLoad
+                        backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingSymbols") & "  " & ResMgr.GetString("ItemsRemaining") & " " & DrawingNamesColl.Count - itemsToDwnLoad)
                         itemsToDwnLoad = itemsToDwnLoad + FetchItemsFromCol.Length
 
                         Dim VisioFilesDataCollction As New BindingList(Of VisioFilesData)
                         VisioFilesDataCollction = clsPublicFunction.FetchNewVisioFilesService_new(ExceptionOccurred, ServiceEx, ComLibraryName, FetchItemsFromCol, False, IsVisioFile)
                         If ExceptionOccurred = True Then
-                            statuslbl.Text = String.Empty
-                            Application.DoEvents()
+                            backgrndWorker.ReportProgress(0, String.Empty)
                             clsPublicFunction.CloseClient()
                             clsPublicFunction = Nothing
                             Exit Sub
@@ -369,16 +348,14 @@ Partial Public Class UpdateLibrary
                             VisioDataCollection.Add(VisioFilesDataCollction.Item(i))
                         Next
                     Loop
-                    statuslbl.Text = ResMgr.GetString("DownloadingLibraryData")
-                    Application.DoEvents()
+                    backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingLibraryData"))
                     ' The page data for all new names is requested with the True flag, as in the
                     ' modified whole-set call.
                     PageDataTableWithUpdates = clsPublicFunction.FetchDatabaseForNewSymbolsAndServerDate_new(HyDrawSerialNo, ExceptionOccurred, ServiceEx, ComLibraryName, SymbolsToUpdate, True, DiskID)
                     clsPublicFunction.CloseClient()
                     clsPublicFunction = Nothing
                     If PageDataTableWithUpdates Is Nothing Or ExceptionOccurred Then
-                        statuslbl.Text = String.Empty
-                        Application.DoEvents()
+                        backgrndWorker.ReportProgress(0, String.Empty)
                         Exit Sub
                     End If
 
@@ -570,6 +547,10 @@ Partial Public Class UpdateLibrary
 
         Return (DTForModifiedSymbols)
     End Function
+    ''' <summary>Shows on the form's thread each status text that DoWork reports.</summary>
+    Private Sub backgrndWorker_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles backgrndWorker.ProgressChanged
+        statuslbl.Text = CStr(e.UserState)
+    End Sub
     ''' <summary>
     ''' Runs after DoWork and applies its results to the controls. When ExceptionOccurred is set,
     ''' nothing is applied and only the service error is reported. The final block always re-enables

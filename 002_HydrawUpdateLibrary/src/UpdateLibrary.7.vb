@@ -66,7 +66,7 @@ Partial Public Class UpdateLibrary
     ''' Declared WithEvents so the worker's events can be bound with Handles; IsBusy is also polled
     ''' in the selection handler to block selection while the worker runs.
     ''' </summary>
-    Private WithEvents backgrndWorker As New System.ComponentModel.BackgroundWorker
+    Private WithEvents backgrndWorker As New System.ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True}
     Private NumberOfNewAndModifiedSymbols As Integer = 0
     Private isFormClosed As Boolean = False
     Private IsVisioFile As Boolean = False
