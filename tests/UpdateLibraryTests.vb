@@ -328,6 +328,11 @@ Public Class UpdateLibraryTests
             s.StartServer()
             d.Check()
             Assert.Equal("Pumps(Gear Pumps);Valves", DialogDriver.NodeNames(d.Dialog.TVAdd))
+            ' A local library from before the VESTModified column: the check fails and says so.
+            StarterLibrary.Exec(s.LocalDb, "ALTER TABLE GN_PAGEDATA DROP COLUMN VESTModified")
+            d.Check()
+            Assert.Equal(2, d.Seen.Count)
+            Assert.StartsWith("HyDraw Update Symbol Library: The call to the symbol data service failed.", d.Seen(1))
         End Using
     End Sub
 

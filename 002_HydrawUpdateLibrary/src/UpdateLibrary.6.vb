@@ -559,6 +559,11 @@ Partial Public Class UpdateLibrary
     Private Sub backgrndWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles backgrndWorker.RunWorkerCompleted
         'code to update and reset the frmlibrary component
         If isFormClosed = True Then Exit Sub
+        ' An exception that ended DoWork is reported as a service error, unless one was recorded.
+        If Not e.Error Is Nothing AndAlso ServiceEx Is Nothing Then
+            ExceptionOccurred = True
+            ServiceEx = e.Error
+        End If
         If ExceptionOccurred = False Then
             Select Case ModeForbackgrndWorker
                 Case 1
