@@ -318,7 +318,7 @@ Public Class UpdateLibraryTests
     End Sub
 
     <Fact>
-    Public Sub CheckWithoutServerReportsTheErrorAndTheDialogStaysUsable()
+    Public Sub ErrorsOfTheCheckAndOfAReplaceAreReportedAndTheDialogStaysUsable()
         Using s As New UpdateScenario(), d As New DialogDriver()
             UpdateScenario.UseAddress("http://127.0.0.1:" & UpdateScenario.FreePort() & "/HyDrawDataService")
             d.Check()
@@ -328,11 +328,23 @@ Public Class UpdateLibraryTests
             s.StartServer()
             d.Check()
             Assert.Equal("Pumps(Gear Pumps);Valves", DialogDriver.NodeNames(d.Dialog.TVAdd))
+            ' The server goes away before a replace through the list's menu.
+            Dim address As Object = Hydraw_UpdateLibrary.My.MySettings.Default.Item("HyDrawDataServiceAddress")
+            Assert.Equal("V2", d.ShowFolder(d.Dialog.TVModify, d.Dialog.TVModify.Nodes(0)))
+            d.SelectOnly("V2")
+            UpdateScenario.UseAddress("http://127.0.0.1:" & UpdateScenario.FreePort() & "/HyDrawDataService")
+            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d.Dialog.LstViewImages, New Object() {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+            d.Click(d.Dialog.UpdateSymbolsToolStripMenuItem)
+            d.Dialog.ContextMenuSelect.Close()
+            Assert.Equal(2, d.Seen.Count)
+            Assert.StartsWith("HyDraw Update Symbol Library: The symbol data service could not be reached.", d.Seen(1))
+            Assert.Equal("local V2", File.ReadAllText(s.LocalFile("Valves", "dwg", "V2")))
             ' A local library from before the VESTModified column: the check fails and says so.
+            UpdateScenario.UseAddress(CStr(address))
             StarterLibrary.Exec(s.LocalDb, "ALTER TABLE GN_PAGEDATA DROP COLUMN VESTModified")
             d.Check()
-            Assert.Equal(2, d.Seen.Count)
-            Assert.StartsWith("HyDraw Update Symbol Library: The call to the symbol data service failed.", d.Seen(1))
+            Assert.Equal(3, d.Seen.Count)
+            Assert.StartsWith("HyDraw Update Symbol Library: The call to the symbol data service failed.", d.Seen(2))
         End Using
     End Sub
 

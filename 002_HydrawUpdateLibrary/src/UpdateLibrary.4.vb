@@ -116,6 +116,12 @@ Partial Public Class UpdateLibrary
 
             Catch ex As Exception
             End Try
+            ' A failed fetch is reported and ends the replace, as does a failed page fetch below.
+            If ExceptionOccurred Then
+                GetException(ServiceEx)
+                myPublicFunctions.CloseClient()
+                Exit Sub
+            End If
 
             ' The first returned file record is appended to the shared VisioDataCollection.
             ' SaveVisioFiles and SaveDwgFiles later write every record that has built up there,
@@ -133,6 +139,11 @@ Partial Public Class UpdateLibrary
             ' when the files are saved.
             PageDataTableWithUpdates = myPublicFunctions.FetchDatabaseForModifiedSymbolsAndServerDate_new( _
                                                             HyDrawSerialNo, ExceptionOccurred, ServiceEx, ComLibrary.Text, NewDrgNames, False, DiskID, ModifiedSymbolDT)
+            If ExceptionOccurred Then
+                GetException(ServiceEx)
+                myPublicFunctions.CloseClient()
+                Exit Sub
+            End If
             SaveFilesAndUpdateDatabaseModule(DrgNamesColl)
             If RepCount <> 0 Then
 
