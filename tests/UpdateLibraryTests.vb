@@ -434,24 +434,27 @@ Public Class UpdateLibraryTests
     <Fact>
     Public Sub UnknownServerComponentTypeIsAssignedOnceAndWrittenIntoTheRows()
         Using s As New UpdateScenario(), d As New DialogDriver()
-            StarterLibrary.Exec(Path.Combine(s.ServerRoot, "HyDrawData.mdb"), "INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, ApplicationID) VALUES (7, 'Manifold', 1)")
+            ' Manifold is hydraulic; Actuator is pneumatic, and V4 a pneumatic symbol (locally: Air Cylinder, 5).
+            StarterLibrary.Exec(Path.Combine(s.ServerRoot, "HyDrawData.mdb"), "INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, ApplicationID) VALUES (7, 'Manifold', 1), (8, 'Actuator', 2)")
+            StarterLibrary.Exec(s.Local.GeneralDatabase, "INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, ApplicationID) VALUES (5, 'Air Cylinder', 2)")
             StarterLibrary.Exec(s.ServerDb, "UPDATE GN_PAGEDATA SET ComponentTypeID = 7 WHERE DrawingName IN ('P1', 'P2')")
-            Dim offered As String = Nothing
+            StarterLibrary.Exec(s.ServerDb, "UPDATE GN_PAGEDATA SET ComponentTypeID = 8, ApplicationID = 2 WHERE DrawingName = 'V4'")
+            Dim offered As New List(Of String)
             d.Answer = Function(f)
                            Dim choice As ComboBox = CType(f.Controls.Find("Type0", True).Single(), ComboBox)
-                           offered = String.Join(",", f.Controls.Find("PanelTypes", True).Single().Controls.OfType(Of Label)().Select(Function(l) l.Text))
-                           choice.SelectedIndex = choice.FindStringExact("Pump")
+                           offered.Add(String.Join(",", f.Controls.Find("PanelTypes", True).Single().Controls.OfType(Of Label)().Select(Function(l) l.Text)))
+                           choice.SelectedIndex = Math.Max(choice.FindStringExact("Pump"), choice.FindStringExact("Air Cylinder"))
                            Return DialogResult.OK
                        End Function
             s.StartServer()
             d.Check()
             d.Click(d.Dialog.BtnWholeLib)
             d.WaitForWork()
-            Assert.Equal({"Assign Component Types"}, d.Seen)
-            Assert.Equal("Manifold", offered)
+            Assert.Equal({"Assign Component Types", "Assign Component Types"}, d.Seen)
+            Assert.Equal({"Manifold", "Actuator"}, offered)
             Assert.Equal(2, s.LocalNumber("SELECT ComponentTypeID FROM GN_PAGEDATA WHERE DrawingName = 'P1'"))
             Assert.Equal(2, s.LocalNumber("SELECT ComponentTypeID FROM GN_PAGEDATA WHERE DrawingName = 'P2'"))
-            Assert.Equal(1, s.LocalNumber("SELECT ComponentTypeID FROM GN_PAGEDATA WHERE DrawingName = 'V4'"))
+            Assert.Equal(5, s.LocalNumber("SELECT ComponentTypeID FROM GN_PAGEDATA WHERE DrawingName = 'V4'"))
         End Using
     End Sub
 

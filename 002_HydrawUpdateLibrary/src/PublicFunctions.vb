@@ -94,13 +94,13 @@ Public Class PublicFunctions
     End Sub
 
     'Get ComponentTyes
-    Function GetComponentTypes() As DataTable
+    Function GetComponentTypes(Optional ByVal applicationID As Integer = 1) As DataTable
         ' Reset first so the flag reflects only this call; on failure the client state is logged
         ' and Nothing is returned.
         ExceptionOccurred = False
         Dim dt As DataTable = Nothing
         Try
-            dt = client.GetComponentTypesWithSymbol(1)
+            dt = client.GetComponentTypesWithSymbol(applicationID)
         Catch sysex As System.Exception
             log("exc : " + client.State.ToString)
             ExceptionOccurred = True

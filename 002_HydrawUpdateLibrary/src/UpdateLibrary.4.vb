@@ -402,10 +402,11 @@ Partial Public Class UpdateLibrary
                 Return False
             Else
                 ' ColIndList is a 1-based Collection of row indices gathered during the loop
-                ' above.
+                ' above, for all three applications; each loop takes the rows of its own.
                 For iter = 1 To ColIndList.Count
                     Dim index As Integer
                     index = ColIndList(iter)
+                    If PageDataTableWithUpdates.Rows(index)("ApplicationID") <> 1 Then Continue For
                     Dim CompID As Integer
                     CompID = PageDataTableWithUpdates.Rows(index)("ComponentTypeID")
                     Dim CompType As String
@@ -423,6 +424,7 @@ Partial Public Class UpdateLibrary
                 For iter = 1 To ColIndList.Count
                     Dim index As Integer
                     index = ColIndList(iter)
+                    If PageDataTableWithUpdates.Rows(index)("ApplicationID") <> 2 Then Continue For
                     Dim CompID As Integer
                     CompID = PageDataTableWithUpdates.Rows(index)("ComponentTypeID")
                     Dim CompType As String
@@ -442,6 +444,7 @@ Partial Public Class UpdateLibrary
                 For iter = 1 To ColIndList.Count
                     Dim index As Integer
                     index = ColIndList(iter)
+                    If PageDataTableWithUpdates.Rows(index)("ApplicationID") <> 3 Then Continue For
                     Dim CompID As Integer
                     CompID = PageDataTableWithUpdates.Rows(index)("ComponentTypeID")
                     Dim CompType As String

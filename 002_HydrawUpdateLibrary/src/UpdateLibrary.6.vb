@@ -53,6 +53,8 @@ Partial Public Class UpdateLibrary
                 If clsPublicFunction.OpenClient(ExceptionOccurred, ServiceEx) = False Then Exit Sub
 
                 HydComponentTypes = clsPublicFunction.GetComponentTypes()
+                PneumComponentTypes = clsPublicFunction.GetComponentTypes(2)
+                ElectComponentTypes = clsPublicFunction.GetComponentTypes(3)
 
 
                 backgrndWorker.ReportProgress(0, ResMgr.GetString("CheckingForUpdates"))
