@@ -295,6 +295,27 @@ Public Class UpdateLibraryTests
     End Sub
 
     <Fact>
+    Public Sub ClosingWithSomeUpdatesLeftAsksAndNoKeepsTheDialogWorking()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            s.StartServer()
+            d.Check()
+            d.ShowFolder(d.Dialog.TVAdd, DialogDriver.Folder(d.Dialog.TVAdd, "Valves"))
+            d.SelectOnly("V4")
+            d.Click(d.Dialog.BtnUpSelectedSymbols)
+            d.WaitForWork()
+            d.MessageAnswer = DialogResult.No
+            d.Dialog.Close()
+            Assert.StartsWith("HyDraw Update Symbol Library: There are 4 updates remaining.", d.Seen.Last())
+            Assert.False(d.Dialog.IsDisposed)
+            Assert.True(d.Dialog.Visible)
+            d.Click(d.Dialog.BtnWholeLib)
+            d.WaitForWork()
+            Assert.Equal("server P2", File.ReadAllText(s.LocalFile("Pumps", "dwg", "P2")))
+            d.MessageAnswer = DialogResult.Yes
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CheckFindsNewSymbolsForAddAndChangedOnesForReplace()
         Using s As New UpdateScenario(), d As New DialogDriver()
             s.StartServer()

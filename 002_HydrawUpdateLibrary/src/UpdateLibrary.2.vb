@@ -61,6 +61,11 @@ Partial Public Class UpdateLibrary
                 If MsgBox(resManager.GetString("ThereAre") + " " + CStr(count) + " " + resManager.GetString("UpdatesRemainingYouMayLoseTheseUpdatesIfYouCloseTheProgram") & Environment.NewLine & resManager.GetString("AreYouSureYouWantToCloseTheProgram"), MsgBoxStyle.YesNo, Me.Text) = MsgBoxResult.No Then e.Cancel = True
             End If
         End If
+        ' A form kept open stays usable: its work is still completed and its instance kept.
+        If e.Cancel Then
+            isFormClosed = False
+            Exit Sub
+        End If
         If Not myInstance Is Nothing Then
             myInstance.Dispose()
             myInstance = Nothing
