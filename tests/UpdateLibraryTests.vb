@@ -564,8 +564,11 @@ Public Class UpdateLibraryTests
     <Fact>
     Public Sub MissingFoldersAreAddedParentFirstUnderTheFolderThatExists()
         Using s As New UpdateScenario(), d As New DialogDriver()
-            Dim checkValves As String = Guid.NewGuid().ToString(), pilot As String = Guid.NewGuid().ToString()
-            UpdateScenario.Folder(s.ServerDb, 13, "Check Valves", 10, 1, checkValves)
+            Dim checkValves As String = Guid.NewGuid().ToString(), pilot As String = Guid.NewGuid().ToString(), directional As String = Guid.NewGuid().ToString()
+            ' Directional comes first on the server and is kept fourth here: Check Valves goes in after it.
+            UpdateScenario.Folder(s.LocalDb, 2, "Directional", 1, 4, directional)
+            UpdateScenario.Folder(s.ServerDb, 15, "Directional", 10, 1, directional)
+            UpdateScenario.Folder(s.ServerDb, 13, "Check Valves", 10, 2, checkValves)
             UpdateScenario.Folder(s.ServerDb, 14, "Pilot", 13, 1, pilot)
             s.Symbol(True, "C1", 14, "Valves", UpdateScenario.D3, "VEST", UpdateScenario.D3)
             s.StartServer()
@@ -576,7 +579,8 @@ Public Class UpdateLibraryTests
             d.WaitForWork()
             Dim checkNode As Long = s.LocalNumber("SELECT NodeID FROM MenuData WHERE FolderID = @p0 AND ParentID = 1", checkValves)
             Dim pilotNode As Long = s.LocalNumber("SELECT NodeID FROM MenuData WHERE FolderID = @p0 AND ParentID = @p1", pilot, checkNode)
-            Assert.InRange(checkNode, 2, pilotNode - 1)
+            Assert.InRange(checkNode, 3, pilotNode - 1)
+            Assert.Equal(5, s.LocalNumber("SELECT SortOrder FROM MenuData WHERE NodeID = @p0", checkNode))
             Assert.Equal(pilotNode, s.LocalNumber("SELECT NodeID FROM GN_PAGEDATA WHERE DrawingName = 'C1'"))
             Assert.Equal(1, s.LocalNumber("SELECT COUNT(*) FROM MenuData WHERE FolderID = @p0", UpdateScenario.Valves))
         End Using

@@ -77,20 +77,22 @@ Partial Public Class UpdateLibrary
                         Else
                             nParentID = 0
                         End If
-                        ' Takes the folder's name, stackable flag, sort order and FolderID from
-                        ' the server menu row.
+                        ' Takes the folder's name, stackable flag, sort order, FolderID and server
+                        ' parent from the server menu row.
+                        Dim nServerParentID As Integer
                         With CType(tempMenuDataTable.Select("FolderID='" & cColl.Item(intcColl).ToString & "'").GetValue(0), DataRow)
                             strNodeID = CStr(.Item("NodeID"))
+                            nServerParentID = CInt(.Item("ParentID"))
                             strNodeName = CStr(.Item("NodeName"))
                             blnIsStackable = CBool(.Item("IsStackable"))
                             nSortOrder = CInt(.Item("SortOrder"))
                             strSrcFolderId = .Item("FolderID").ToString
                         End With
 
-                        ' Gets the rows of the server menu table under nParentID whose SortOrder
-                        ' is below the folder's own, highest first, so the first row is the
-                        ' sibling that sits just above it.
-                        Dim qryHasMaxSortOrderData = From menuRow In tempMenuDataTable.Select("SortOrder< " & nSortOrder & " AND ParentID = " & nParentID) Order By menuRow("SortOrder") Descending
+                        ' Gets the rows of the server menu table under the same server parent
+                        ' whose SortOrder is below the folder's own, highest first, so the first
+                        ' row is the sibling that sits just above it.
+                        Dim qryHasMaxSortOrderData = From menuRow In tempMenuDataTable.Select("SortOrder< " & nSortOrder & " AND ParentID = " & nServerParentID) Order By menuRow("SortOrder") Descending
 
                         ' When such a sibling exists, its local sort order is read and
                         ' MakeSpaceForMenuBelow is called with it, and the new folder takes the
