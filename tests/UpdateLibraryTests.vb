@@ -398,6 +398,21 @@ Public Class UpdateLibraryTests
     End Sub
 
     <Fact>
+    Public Sub CheckingTheBoxAgainDropsAFolderLeftWithOnlyUserModifiedSymbols()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            StarterLibrary.Exec(s.ServerDb, "DELETE FROM GN_PAGEDATA WHERE DrawingName = 'V2'")
+            s.StartServer()
+            d.Check()
+            Assert.Equal("", d.ShowFolder(d.Dialog.TVModify, d.Dialog.TVModify.Nodes(0)))
+            d.Dialog.ChkExclude.Checked = False
+            Assert.Equal("V3", d.Thumbnails())
+            d.Dialog.ChkExclude.Checked = True
+            Assert.Equal(0, d.Dialog.TVModify.Nodes.Count)
+            Assert.True(d.Dialog.butCheckUpdates.Enabled, "a new check was started")
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReplaceAllReplacesEveryChangedSymbol()
         Using s As New UpdateScenario(), d As New DialogDriver()
             s.StartServer()

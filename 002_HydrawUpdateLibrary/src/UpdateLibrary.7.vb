@@ -198,16 +198,17 @@ Partial Public Class UpdateLibrary
             Try
                 node = node.Parent
 
-                If IsNothing(NodeToBeDeleted) Then
-                    Me.TVModify.Nodes.Remove(NodeToBeDeleted)
+                ' Removing the node selects another one, whose thumbnails then fill the list.
+                If Not IsNothing(NodeToBeDeleted) Then
+                    NodeToBeDeleted.Remove()
                 End If
 
                 Me.DeleteNode(node)
             Catch ex As Exception
 
                 Try
-                    If IsNothing(NodeToBeDeleted) Then
-                        Me.TVModify.Nodes.Remove(NodeToBeDeleted)
+                    If Not IsNothing(NodeToBeDeleted) Then
+                        NodeToBeDeleted.Remove()
                     End If
 
                 Catch exR As Exception
