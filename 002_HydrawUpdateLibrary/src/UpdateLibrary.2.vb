@@ -132,7 +132,7 @@ Partial Public Class UpdateLibrary
         Dim mc As New Management.ManagementObjectSearcher("SELECT * FROM Win32_PhysicalMedia")
         Dim moc As Management.ManagementObject = CType(mc.Get().Cast(Of Object)().ElementAtOrDefault(0), Management.ManagementObject)
 
-        If Not moc("SerialNumber") Is Nothing Then
+        If Not moc Is Nothing AndAlso Not moc("SerialNumber") Is Nothing Then
             DiskId = moc("SerialNumber").ToString()
         End If
         Return True
