@@ -541,6 +541,7 @@ Partial Public Class UpdateLibrary
                                 If imageHeight > MaxHeight Then
                                     MaxHeight = imageHeight
                                 End If
+                                colorImage.Dispose()
                             Catch ex As Exception
 
                             End Try
@@ -584,6 +585,10 @@ Partial Public Class UpdateLibrary
                                         g.DrawImage(bmp, 0, 0, CInt(CDbl(bmp.Width) * scale) - 1, CInt(CDbl(bmp.Height) * scale) - 1)
                                         g.DrawImage(oImage, canvas.Width - 20, 0)
                                     End If
+                                    ' The canvas goes into the image list; the rest is released.
+                                    g.Dispose()
+                                    bmp.Dispose()
+                                    oImage.Dispose()
 
                                     imgListImages.Images.Add(canvas)
 
@@ -613,6 +618,8 @@ Partial Public Class UpdateLibrary
                                         End If
                                         g.DrawImage(bmp, 0, 0, CInt(CDbl(bmp.Width) * scale) - 1, CInt(CDbl(bmp.Height) * scale) - 1)
                                     End If
+                                    g.Dispose()
+                                    bmp.Dispose()
 
                                     imgListImages.Images.Add(canvas)
 
@@ -643,8 +650,11 @@ Partial Public Class UpdateLibrary
             End If
 
 
-            ' The ImageList is attached only after all canvases were added.
+            ' The ImageList is attached only after all canvases were added; the one it replaces is
+            ' released.
+            Dim oldImages As ImageList = LstViewImages.LargeImageList
             LstViewImages.LargeImageList = imgListImages
+            If Not oldImages Is Nothing Then oldImages.Dispose()
             Cursor = Cursors.Default
             statuslbl.Text = String.Empty
             Application.DoEvents()
