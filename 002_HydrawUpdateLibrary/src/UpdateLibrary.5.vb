@@ -121,10 +121,10 @@ Partial Public Class UpdateLibrary
 
     ''' <summary>
     ''' Looks for a column named ModifiedBy directly followed by VESTModified, and sets boolValue
-    ''' only when that pair is present. Otherwise AlterLocalTable is called and its result is
-    ''' assigned to the parameter.
+    ''' only when that pair is present, and returns it. Otherwise AlterLocalTable is called and its
+    ''' result is assigned to the caller's table.
     ''' </summary>
-    Private Function ExistColumnsOrNot(ByVal CheckTable As DataTable) As Boolean
+    Private Function ExistColumnsOrNot(ByRef CheckTable As DataTable) As Boolean
         Dim boolValue As Boolean = False
         Dim i As Integer
         Dim Name1, Name2 As String
@@ -146,7 +146,7 @@ Partial Public Class UpdateLibrary
         If Not boolValue Then
             CheckTable = oLibraryData.AlterLocalTable
         End If
-
+        Return boolValue
     End Function
 
     ''' <summary>
