@@ -21,11 +21,11 @@ Public Class PublicFunctions
     ''' </summary>
     Dim msgboxCaption As String
     ''' <summary>
-    ''' Service account name; together with passWord it is written into the credentials of both the
-    ''' main client and the probe client in ProxyChecking before Open.
+    ''' Service account name, from the settings as passWord is; together they are written into the
+    ''' credentials of both the main client and the probe client in ProxyChecking before Open.
     ''' </summary>
-    Dim userName As String = "HyDrawUser"
-    Dim passWord As String = "YOUR_SERVICE_PASSWORD"
+    Dim userName As String = My.Settings.ServiceUserName
+    Dim passWord As String = My.Settings.ServicePassword
     ''' <summary>
     ''' Shared channel used by every fetch method; set by OpenClient or Testing and reset to Nothing
     ''' by CloseClient, so fetches made while it is Nothing fail.

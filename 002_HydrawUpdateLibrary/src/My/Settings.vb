@@ -3,7 +3,7 @@ Option Explicit On
 
 Namespace My
 
-    ''' <summary>The dialog's settings: the symbol type last chosen and the address of the symbol data service.</summary>
+    ''' <summary>The dialog's settings: the symbol type last chosen, and the address of the symbol data service and the account it is called with.</summary>
     Partial Friend NotInheritable Class MySettings
         Inherits Global.System.Configuration.ApplicationSettingsBase
 
@@ -31,6 +31,22 @@ Namespace My
         Public ReadOnly Property HyDrawDataServiceAddress() As String
             Get
                 Return CType(Me("HyDrawDataServiceAddress"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("HyDrawUser")>
+        Public ReadOnly Property ServiceUserName() As String
+            Get
+                Return CType(Me("ServiceUserName"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("YOUR_SERVICE_PASSWORD")>
+        Public ReadOnly Property ServicePassword() As String
+            Get
+                Return CType(Me("ServicePassword"), String)
             End Get
         End Property
     End Class
