@@ -127,6 +127,7 @@ Friend Class DialogDriver
     Private WithEvents closer As New Timer With {.Interval = 50}
     Private ReadOnly oldContext As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
     Private ReadOnly workDone As New Threading.ManualResetEventSlim(False)
+    Private ReadOnly oldCrossThreadCheck As Boolean = Control.CheckForIllegalCrossThreadCalls
 
     Public Sub New()
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
@@ -134,6 +135,8 @@ Friend Class DialogDriver
         closer.Start()
         Main.mnuUpdateLibrary.PerformClick()
         Dialog = Application.OpenForms.OfType(Of UpdateLibrary)().Single()
+        ' The dialog's Load turns the cross-thread check off: on again, a control touched by the background work fails the test.
+        Control.CheckForIllegalCrossThreadCalls = True
         Dim worker As Object = GetType(UpdateLibrary).GetProperty("backgrndWorker", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Dialog)
         AddHandler CType(worker, ComponentModel.BackgroundWorker).DoWork, Sub() workDone.Set()
     End Sub
@@ -150,9 +153,9 @@ Friend Class DialogDriver
 
     ''' <summary>
     ''' Waits for the dialog's background work, then pumps messages until its results are shown (the
-    ''' library list is enabled again). No messages are pumped while the work runs: it sets controls from
-    ''' its own thread, and under Mono that races with this thread's painting. (Work that ends in an
-    ''' error does not reach the handler that tells; the wait then gives up after 10 seconds.)
+    ''' library list is enabled again); the status texts that the work reports wait in the queue until
+    ''' then. (Work that ends in an error does not reach the handler that tells; the wait then gives up
+    ''' after 10 seconds.)
     ''' </summary>
     Public Sub WaitForWork()
         workDone.Wait(TimeSpan.FromSeconds(10))
@@ -225,6 +228,7 @@ Friend Class DialogDriver
         closer.Stop()
         Main.Close()
         Main.Dispose()
+        Control.CheckForIllegalCrossThreadCalls = oldCrossThreadCheck
         ' The test ran on a pool thread: a context left on it would catch the callbacks of later tests.
         Threading.SynchronizationContext.SetSynchronizationContext(oldContext)
     End Sub
@@ -291,6 +295,27 @@ Public Class UpdateLibraryTests
     End Sub
 
     <Fact>
+    Public Sub ClosingWithSomeUpdatesLeftAsksAndNoKeepsTheDialogWorking()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            s.StartServer()
+            d.Check()
+            d.ShowFolder(d.Dialog.TVAdd, DialogDriver.Folder(d.Dialog.TVAdd, "Valves"))
+            d.SelectOnly("V4")
+            d.Click(d.Dialog.BtnUpSelectedSymbols)
+            d.WaitForWork()
+            d.MessageAnswer = DialogResult.No
+            d.Dialog.Close()
+            Assert.StartsWith("HyDraw Update Symbol Library: There are 4 updates remaining.", d.Seen.Last())
+            Assert.False(d.Dialog.IsDisposed)
+            Assert.True(d.Dialog.Visible)
+            d.Click(d.Dialog.BtnWholeLib)
+            d.WaitForWork()
+            Assert.Equal("server P2", File.ReadAllText(s.LocalFile("Pumps", "dwg", "P2")))
+            d.MessageAnswer = DialogResult.Yes
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CheckFindsNewSymbolsForAddAndChangedOnesForReplace()
         Using s As New UpdateScenario(), d As New DialogDriver()
             s.StartServer()
@@ -314,7 +339,7 @@ Public Class UpdateLibraryTests
     End Sub
 
     <Fact>
-    Public Sub CheckWithoutServerReportsTheErrorAndTheDialogStaysUsable()
+    Public Sub ErrorsOfTheCheckAndOfAReplaceAreReportedAndTheDialogStaysUsable()
         Using s As New UpdateScenario(), d As New DialogDriver()
             UpdateScenario.UseAddress("http://127.0.0.1:" & UpdateScenario.FreePort() & "/HyDrawDataService")
             d.Check()
@@ -324,6 +349,23 @@ Public Class UpdateLibraryTests
             s.StartServer()
             d.Check()
             Assert.Equal("Pumps(Gear Pumps);Valves", DialogDriver.NodeNames(d.Dialog.TVAdd))
+            ' The server goes away before a replace through the list's menu.
+            Dim address As Object = Hydraw_UpdateLibrary.My.MySettings.Default.Item("HyDrawDataServiceAddress")
+            Assert.Equal("V2", d.ShowFolder(d.Dialog.TVModify, d.Dialog.TVModify.Nodes(0)))
+            d.SelectOnly("V2")
+            UpdateScenario.UseAddress("http://127.0.0.1:" & UpdateScenario.FreePort() & "/HyDrawDataService")
+            GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(d.Dialog.LstViewImages, New Object() {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+            d.Click(d.Dialog.UpdateSymbolsToolStripMenuItem)
+            d.Dialog.ContextMenuSelect.Close()
+            Assert.Equal(2, d.Seen.Count)
+            Assert.StartsWith("HyDraw Update Symbol Library: The symbol data service could not be reached.", d.Seen(1))
+            Assert.Equal("local V2", File.ReadAllText(s.LocalFile("Valves", "dwg", "V2")))
+            ' A local library from before the VESTModified column: the check fails and says so.
+            UpdateScenario.UseAddress(CStr(address))
+            StarterLibrary.Exec(s.LocalDb, "ALTER TABLE GN_PAGEDATA DROP COLUMN VESTModified")
+            d.Check()
+            Assert.Equal(3, d.Seen.Count)
+            Assert.StartsWith("HyDraw Update Symbol Library: The call to the symbol data service failed.", d.Seen(2))
         End Using
     End Sub
 
@@ -352,6 +394,21 @@ Public Class UpdateLibraryTests
             Assert.EndsWith("Are you sure you want to replace all the selected symbols", d.Seen(0))
             Assert.EndsWith("If you replace symbols that you modified then you will permanently lose your modifications", d.Seen(1))
             Assert.Contains("Are you sure you want to replace the symbols?", d.Seen(2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CheckingTheBoxAgainDropsAFolderLeftWithOnlyUserModifiedSymbols()
+        Using s As New UpdateScenario(), d As New DialogDriver()
+            StarterLibrary.Exec(s.ServerDb, "DELETE FROM GN_PAGEDATA WHERE DrawingName = 'V2'")
+            s.StartServer()
+            d.Check()
+            Assert.Equal("", d.ShowFolder(d.Dialog.TVModify, d.Dialog.TVModify.Nodes(0)))
+            d.Dialog.ChkExclude.Checked = False
+            Assert.Equal("V3", d.Thumbnails())
+            d.Dialog.ChkExclude.Checked = True
+            Assert.Equal(0, d.Dialog.TVModify.Nodes.Count)
+            Assert.True(d.Dialog.butCheckUpdates.Enabled, "a new check was started")
         End Using
     End Sub
 
@@ -413,24 +470,27 @@ Public Class UpdateLibraryTests
     <Fact>
     Public Sub UnknownServerComponentTypeIsAssignedOnceAndWrittenIntoTheRows()
         Using s As New UpdateScenario(), d As New DialogDriver()
-            StarterLibrary.Exec(Path.Combine(s.ServerRoot, "HyDrawData.mdb"), "INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, ApplicationID) VALUES (7, 'Manifold', 1)")
+            ' Manifold is hydraulic; Actuator is pneumatic, and V4 a pneumatic symbol (locally: Air Cylinder, 5).
+            StarterLibrary.Exec(Path.Combine(s.ServerRoot, "HyDrawData.mdb"), "INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, ApplicationID) VALUES (7, 'Manifold', 1), (8, 'Actuator', 2)")
+            StarterLibrary.Exec(s.Local.GeneralDatabase, "INSERT INTO ComponentTypes (ComponentTypeID, ComponentType, ApplicationID) VALUES (5, 'Air Cylinder', 2)")
             StarterLibrary.Exec(s.ServerDb, "UPDATE GN_PAGEDATA SET ComponentTypeID = 7 WHERE DrawingName IN ('P1', 'P2')")
-            Dim offered As String = Nothing
+            StarterLibrary.Exec(s.ServerDb, "UPDATE GN_PAGEDATA SET ComponentTypeID = 8, ApplicationID = 2 WHERE DrawingName = 'V4'")
+            Dim offered As New List(Of String)
             d.Answer = Function(f)
                            Dim choice As ComboBox = CType(f.Controls.Find("Type0", True).Single(), ComboBox)
-                           offered = String.Join(",", f.Controls.Find("PanelTypes", True).Single().Controls.OfType(Of Label)().Select(Function(l) l.Text))
-                           choice.SelectedIndex = choice.FindStringExact("Pump")
+                           offered.Add(String.Join(",", f.Controls.Find("PanelTypes", True).Single().Controls.OfType(Of Label)().Select(Function(l) l.Text)))
+                           choice.SelectedIndex = Math.Max(choice.FindStringExact("Pump"), choice.FindStringExact("Air Cylinder"))
                            Return DialogResult.OK
                        End Function
             s.StartServer()
             d.Check()
             d.Click(d.Dialog.BtnWholeLib)
             d.WaitForWork()
-            Assert.Equal({"Assign Component Types"}, d.Seen)
-            Assert.Equal("Manifold", offered)
+            Assert.Equal({"Assign Component Types", "Assign Component Types"}, d.Seen)
+            Assert.Equal({"Manifold", "Actuator"}, offered)
             Assert.Equal(2, s.LocalNumber("SELECT ComponentTypeID FROM GN_PAGEDATA WHERE DrawingName = 'P1'"))
             Assert.Equal(2, s.LocalNumber("SELECT ComponentTypeID FROM GN_PAGEDATA WHERE DrawingName = 'P2'"))
-            Assert.Equal(1, s.LocalNumber("SELECT ComponentTypeID FROM GN_PAGEDATA WHERE DrawingName = 'V4'"))
+            Assert.Equal(5, s.LocalNumber("SELECT ComponentTypeID FROM GN_PAGEDATA WHERE DrawingName = 'V4'"))
         End Using
     End Sub
 
@@ -519,8 +579,11 @@ Public Class UpdateLibraryTests
     <Fact>
     Public Sub MissingFoldersAreAddedParentFirstUnderTheFolderThatExists()
         Using s As New UpdateScenario(), d As New DialogDriver()
-            Dim checkValves As String = Guid.NewGuid().ToString(), pilot As String = Guid.NewGuid().ToString()
-            UpdateScenario.Folder(s.ServerDb, 13, "Check Valves", 10, 1, checkValves)
+            Dim checkValves As String = Guid.NewGuid().ToString(), pilot As String = Guid.NewGuid().ToString(), directional As String = Guid.NewGuid().ToString()
+            ' Directional comes first on the server and is kept fourth here: Check Valves goes in after it.
+            UpdateScenario.Folder(s.LocalDb, 2, "Directional", 1, 4, directional)
+            UpdateScenario.Folder(s.ServerDb, 15, "Directional", 10, 1, directional)
+            UpdateScenario.Folder(s.ServerDb, 13, "Check Valves", 10, 2, checkValves)
             UpdateScenario.Folder(s.ServerDb, 14, "Pilot", 13, 1, pilot)
             s.Symbol(True, "C1", 14, "Valves", UpdateScenario.D3, "VEST", UpdateScenario.D3)
             s.StartServer()
@@ -531,7 +594,8 @@ Public Class UpdateLibraryTests
             d.WaitForWork()
             Dim checkNode As Long = s.LocalNumber("SELECT NodeID FROM MenuData WHERE FolderID = @p0 AND ParentID = 1", checkValves)
             Dim pilotNode As Long = s.LocalNumber("SELECT NodeID FROM MenuData WHERE FolderID = @p0 AND ParentID = @p1", pilot, checkNode)
-            Assert.InRange(checkNode, 2, pilotNode - 1)
+            Assert.InRange(checkNode, 3, pilotNode - 1)
+            Assert.Equal(5, s.LocalNumber("SELECT SortOrder FROM MenuData WHERE NodeID = @p0", checkNode))
             Assert.Equal(pilotNode, s.LocalNumber("SELECT NodeID FROM GN_PAGEDATA WHERE DrawingName = 'C1'"))
             Assert.Equal(1, s.LocalNumber("SELECT COUNT(*) FROM MenuData WHERE FolderID = @p0", UpdateScenario.Valves))
         End Using

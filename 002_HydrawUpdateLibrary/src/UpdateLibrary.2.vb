@@ -61,6 +61,11 @@ Partial Public Class UpdateLibrary
                 If MsgBox(resManager.GetString("ThereAre") + " " + CStr(count) + " " + resManager.GetString("UpdatesRemainingYouMayLoseTheseUpdatesIfYouCloseTheProgram") & Environment.NewLine & resManager.GetString("AreYouSureYouWantToCloseTheProgram"), MsgBoxStyle.YesNo, Me.Text) = MsgBoxResult.No Then e.Cancel = True
             End If
         End If
+        ' A form kept open stays usable: its work is still completed and its instance kept.
+        If e.Cancel Then
+            isFormClosed = False
+            Exit Sub
+        End If
         If Not myInstance Is Nothing Then
             myInstance.Dispose()
             myInstance = Nothing
@@ -75,8 +80,8 @@ Partial Public Class UpdateLibrary
         AssignedComponnentTypesHyd = New Collection
         AssignedComponnentTypesPneum = New Collection
         AssignedComponnentTypesElect = New Collection
-        ' Turns off the cross-thread check so controls can be updated from the background worker
-        ' thread without an exception.
+        ' Turns off the cross-thread check of controls; the background worker hands its control
+        ' changes to this thread (ReportProgress, BeginInvoke).
         Control.CheckForIllegalCrossThreadCalls = False
         statuslbl.Text = String.Empty 'used to display the updating process in Tries to download
         HyDrawSerialNo = "CAD500-99999" 'Global Variable
@@ -130,7 +135,7 @@ Partial Public Class UpdateLibrary
         mocList.Dispose()
         mc.Dispose()
 
-        If Not moc("SerialNumber") Is Nothing Then
+        If Not moc Is Nothing AndAlso Not moc("SerialNumber") Is Nothing Then
             DiskId = moc("SerialNumber").ToString()
         End If
         Return True

@@ -116,6 +116,12 @@ Partial Public Class UpdateLibrary
 
             Catch ex As Exception
             End Try
+            ' A failed fetch is reported and ends the replace, as does a failed page fetch below.
+            If ExceptionOccurred Then
+                GetException(ServiceEx)
+                myPublicFunctions.CloseClient()
+                Exit Sub
+            End If
 
             ' The first returned file record is appended to the shared VisioDataCollection.
             ' SaveVisioFiles and SaveDwgFiles later write every record that has built up there,
@@ -133,6 +139,11 @@ Partial Public Class UpdateLibrary
             ' when the files are saved.
             PageDataTableWithUpdates = myPublicFunctions.FetchDatabaseForModifiedSymbolsAndServerDate_new( _
                                                             HyDrawSerialNo, ExceptionOccurred, ServiceEx, ComLibrary.Text, NewDrgNames, False, DiskID, ModifiedSymbolDT)
+            If ExceptionOccurred Then
+                GetException(ServiceEx)
+                myPublicFunctions.CloseClient()
+                Exit Sub
+            End If
             SaveFilesAndUpdateDatabaseModule(DrgNamesColl)
             If RepCount <> 0 Then
 
@@ -391,10 +402,11 @@ Partial Public Class UpdateLibrary
                 Return False
             Else
                 ' ColIndList is a 1-based Collection of row indices gathered during the loop
-                ' above.
+                ' above, for all three applications; each loop takes the rows of its own.
                 For iter = 1 To ColIndList.Count
                     Dim index As Integer
                     index = ColIndList(iter)
+                    If PageDataTableWithUpdates.Rows(index)("ApplicationID") <> 1 Then Continue For
                     Dim CompID As Integer
                     CompID = PageDataTableWithUpdates.Rows(index)("ComponentTypeID")
                     Dim CompType As String
@@ -412,6 +424,7 @@ Partial Public Class UpdateLibrary
                 For iter = 1 To ColIndList.Count
                     Dim index As Integer
                     index = ColIndList(iter)
+                    If PageDataTableWithUpdates.Rows(index)("ApplicationID") <> 2 Then Continue For
                     Dim CompID As Integer
                     CompID = PageDataTableWithUpdates.Rows(index)("ComponentTypeID")
                     Dim CompType As String
@@ -431,6 +444,7 @@ Partial Public Class UpdateLibrary
                 For iter = 1 To ColIndList.Count
                     Dim index As Integer
                     index = ColIndList(iter)
+                    If PageDataTableWithUpdates.Rows(index)("ApplicationID") <> 3 Then Continue For
                     Dim CompID As Integer
                     CompID = PageDataTableWithUpdates.Rows(index)("ComponentTypeID")
                     Dim CompType As String

@@ -77,20 +77,22 @@ Partial Public Class UpdateLibrary
                         Else
                             nParentID = 0
                         End If
-                        ' Takes the folder's name, stackable flag, sort order and FolderID from
-                        ' the server menu row.
+                        ' Takes the folder's name, stackable flag, sort order, FolderID and server
+                        ' parent from the server menu row.
+                        Dim nServerParentID As Integer
                         With CType(tempMenuDataTable.Select("FolderID='" & cColl.Item(intcColl).ToString & "'").GetValue(0), DataRow)
                             strNodeID = CStr(.Item("NodeID"))
+                            nServerParentID = CInt(.Item("ParentID"))
                             strNodeName = CStr(.Item("NodeName"))
                             blnIsStackable = CBool(.Item("IsStackable"))
                             nSortOrder = CInt(.Item("SortOrder"))
                             strSrcFolderId = .Item("FolderID").ToString
                         End With
 
-                        ' Gets the rows of the server menu table under nParentID whose SortOrder
-                        ' is below the folder's own, highest first, so the first row is the
-                        ' sibling that sits just above it.
-                        Dim qryHasMaxSortOrderData = From menuRow In tempMenuDataTable.Select("SortOrder< " & nSortOrder & " AND ParentID = " & nParentID) Order By menuRow("SortOrder") Descending
+                        ' Gets the rows of the server menu table under the same server parent
+                        ' whose SortOrder is below the folder's own, highest first, so the first
+                        ' row is the sibling that sits just above it.
+                        Dim qryHasMaxSortOrderData = From menuRow In tempMenuDataTable.Select("SortOrder< " & nSortOrder & " AND ParentID = " & nServerParentID) Order By menuRow("SortOrder") Descending
 
                         ' When such a sibling exists, its local sort order is read and
                         ' MakeSpaceForMenuBelow is called with it, and the new folder takes the
@@ -119,10 +121,10 @@ Partial Public Class UpdateLibrary
 
     ''' <summary>
     ''' Looks for a column named ModifiedBy directly followed by VESTModified, and sets boolValue
-    ''' only when that pair is present. Otherwise AlterLocalTable is called and its result is
-    ''' assigned to the parameter.
+    ''' only when that pair is present, and returns it. Otherwise AlterLocalTable is called and its
+    ''' result is assigned to the caller's table.
     ''' </summary>
-    Private Function ExistColumnsOrNot(ByVal CheckTable As DataTable) As Boolean
+    Private Function ExistColumnsOrNot(ByRef CheckTable As DataTable) As Boolean
         Dim boolValue As Boolean = False
         Dim i As Integer
         Dim Name1, Name2 As String
@@ -144,7 +146,7 @@ Partial Public Class UpdateLibrary
         If Not boolValue Then
             CheckTable = oLibraryData.AlterLocalTable
         End If
-
+        Return boolValue
     End Function
 
     ''' <summary>
