@@ -5,7 +5,7 @@
 '               3  Define global and local configuration properties for HyDraw Library Manager Application
 '               4  Define constant value
 '               5. Define utility methods
-'Code Added :   1. Get global and local setting path
+'               6. Get global and local setting path
 
 Imports Microsoft.Win32
 Imports System.Xml.Serialization
