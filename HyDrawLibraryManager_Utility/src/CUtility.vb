@@ -716,11 +716,11 @@ Partial Public Class CUtility
         Dim CurrentCulturInfo As System.Globalization.CultureInfo
         CurrentCulturInfo = System.Globalization.CultureInfo.CurrentCulture
 
-        Dim strTempVal As Double
-        strTempVal = Val(strVal)
-        strTempVal = strTempVal.ToString(CurrentCulturInfo.NumberFormat)
+        Dim dblTempVal As Double
+        dblTempVal = Val(strVal)
+        dblTempVal = dblTempVal.ToString(CurrentCulturInfo.NumberFormat)
 
-        ConvertToCurrentLocale = strTempVal
+        ConvertToCurrentLocale = dblTempVal
     End Function
 
     Public Shared Function ReadApplicationSetting() As Settings
@@ -802,19 +802,19 @@ Partial Public Class CUtility
 
 
     Public Shared Sub SaveData(ByVal obj As Settings, ByVal Doc As Visio.Document)
-        Dim oReader As StreamWriter
+        Dim oWriter As StreamWriter
         Dim oUtility As New CUtility
         Dim oXML As XmlSerializer
         Dim SettingsFile As String
         'Save default data to the file also
         oXML = New XmlSerializer(GetType(HyDrawLibraryManager_Utility.Settings))
         SettingsFile = oUtility.SettingsFile
-        oReader = New StreamWriter(SettingsFile)
-        oXML.Serialize(oReader, obj)
-        oReader.Close()
+        oWriter = New StreamWriter(SettingsFile)
+        oXML.Serialize(oWriter, obj)
+        oWriter.Close()
         oXML = Nothing
 
-        oReader = Nothing
+        oWriter = Nothing
         oUtility = Nothing
 
         If Not Doc Is Nothing Then
@@ -841,7 +841,7 @@ Partial Public Class CUtility
 
             If CType(a_string(0), Double) = 0 Then IsAuthRequired = False Else IsAuthRequired = True
             If CType(a_string(1), Double) = 0 Then IsProxyConnection = False Else IsProxyConnection = True
-            file_string = ConvertBinaryToHex(a_string(2))
+            file_string = ConvertBinaryToText(a_string(2))
 
             a_string = file_string.Split(";")
             host = a_string(0)
@@ -872,14 +872,14 @@ Partial Public Class CUtility
 
         Dim MergedString As String
         Dim NewString As String
-        Dim ByteSrt As String
+        Dim ByteStr As String
         Dim i As Integer
 
         MergedString = Host & ";" & Port & ";" & UserName & ";" & Password & "*"
         NewString = String.Empty
         For i = 0 To MergedString.Length - 1
-            ByteSrt = LongToBinary(Asc(MergedString.Substring(i, 1)))
-            NewString = NewString & ByteSrt.Substring(ByteSrt.Length - 8)
+            ByteStr = LongToBinary(Asc(MergedString.Substring(i, 1)))
+            NewString = NewString & ByteStr.Substring(ByteStr.Length - 8)
         Next i
         s = s + NewString
 
@@ -900,7 +900,7 @@ Partial Public Class CUtility
         End Try
 
     End Function
-    Private Function ConvertBinaryToHex(ByVal Str As String) As String
+    Private Function ConvertBinaryToText(ByVal Str As String) As String
 
         Dim AllByte As String = String.Empty
         Dim lValue As Long
@@ -1007,14 +1007,14 @@ Partial Public Class CUtility
             PageSheet.AddNamedRow(Visio.VisSectionIndices.visSectionUser, "HyDrawSettings", 0)
         End If
 
-        Dim oReader As StreamWriter
-        oReader = New StreamWriter(strXMLFilePath)
+        Dim oWriter As StreamWriter
+        oWriter = New StreamWriter(strXMLFilePath)
         Dim oXML As XmlSerializer
         oXML = New XmlSerializer(GetType(Settings))
-        oXML.Serialize(oReader, obj)
-        oReader.Close()
+        oXML.Serialize(oWriter, obj)
+        oWriter.Close()
         oXML = Nothing
-        oReader = Nothing
+        oWriter = Nothing
 
         Dim ReadReader As StreamReader
 
@@ -1277,20 +1277,20 @@ Partial Public Class CUtility
     Private Sub SaveConfigFile()
 
         ' Save to Path Config_XML file
-        Dim oReader As StreamWriter
+        Dim oWriter As StreamWriter
 
         Dim ConfigFilePath As String = ConfigFile
 
         Dim oXML As XmlSerializer
         oXML = New XmlSerializer(GetType(PathConfig))
 
-        oReader = New StreamWriter(ConfigFilePath)
+        oWriter = New StreamWriter(ConfigFilePath)
 
-        oXML.Serialize(oReader, PathConfiguration)
-        oReader.Close()
+        oXML.Serialize(oWriter, PathConfiguration)
+        oWriter.Close()
         oXML = Nothing
 
-        oReader = Nothing
+        oWriter = Nothing
 
     End Sub
 
