@@ -557,8 +557,7 @@ Partial Public Class CUtility
 
     Property SymbolLibraryPath() As String
         Get
-            Dim strSymbolLibraryPath As String = PathConfiguration.SymbolLibraryPath
-            SymbolLibraryPath = strSymbolLibraryPath
+            SymbolLibraryPath = PathConfiguration.SymbolLibraryPath
         End Get
         Set(ByVal Value As String)
             PathConfiguration.SymbolLibraryPath = Value
@@ -568,8 +567,7 @@ Partial Public Class CUtility
 
     Property SubSystemDataPath() As String
         Get
-            Dim strSubSystemDataPath As String = PathConfiguration.SubSystemDataPath
-            SubSystemDataPath = strSubSystemDataPath
+            SubSystemDataPath = PathConfiguration.SubSystemDataPath
         End Get
         Set(ByVal Value As String)
             PathConfiguration.SubSystemDataPath = Value
@@ -588,26 +586,19 @@ Partial Public Class CUtility
     End Property
     Public Function IsFileExist(ByVal FilePath As String) As Boolean
 
-        Dim IsExist As Boolean
-        IsExist = File.Exists(FilePath)
-
-        IsFileExist = IsExist
+        IsFileExist = File.Exists(FilePath)
     End Function
 
     Public Function IsFolderExist(ByVal folderPath As String) As Boolean
 
-        Dim IsExist As Boolean
-        IsExist = Directory.Exists(folderPath)
-        IsFolderExist = IsExist
+        IsFolderExist = Directory.Exists(folderPath)
 
     End Function
 
     Public Function UnqualifyPath(ByVal strPath As String) As String
 
         If Right(strPath, 1) = "\" Then
-            Dim strTemp As String
-            strTemp = Left(strPath, Len(strPath) - 1)
-            UnqualifyPath = UnqualifyPath(strTemp)
+            UnqualifyPath = UnqualifyPath(Left(strPath, Len(strPath) - 1))
             Exit Function
         End If
 
@@ -629,11 +620,6 @@ Partial Public Class CUtility
     Private oResmanager As ResManager
 
     Public Function GetFileName(ByVal FilePath As String) As String
-        Dim FileName As String
-
-        FileName = String.Empty
-
-
         If Trim(FilePath) = "" Then GetFileName = "" : Exit Function
 
         Dim FileString() As String
@@ -726,7 +712,6 @@ Partial Public Class CUtility
     Public Shared Function ReadApplicationSetting() As Settings
         Dim oReaderLoc As StreamReader
         Dim obj As Settings = Nothing
-        Dim ObjForCompare As Settings = Nothing
 
         Dim oUtility As New CUtility
         Dim oXMLLoc As XmlSerializer
@@ -1248,10 +1233,6 @@ Partial Public Class CUtility
 
             oXML = New XmlSerializer(GetType(PathConfig))
 
-            Dim ConfigFile As String
-
-
-            ConfigFile = Me.ConfigFile
             oReader = New StreamReader(ConfigFile)
 
             'Store default connector setting in DefaultSetting
@@ -1279,12 +1260,10 @@ Partial Public Class CUtility
         ' Save to Path Config_XML file
         Dim oWriter As StreamWriter
 
-        Dim ConfigFilePath As String = ConfigFile
-
         Dim oXML As XmlSerializer
         oXML = New XmlSerializer(GetType(PathConfig))
 
-        oWriter = New StreamWriter(ConfigFilePath)
+        oWriter = New StreamWriter(ConfigFile)
 
         oXML.Serialize(oWriter, PathConfiguration)
         oWriter.Close()
