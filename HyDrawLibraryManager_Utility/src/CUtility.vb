@@ -5,7 +5,7 @@
 '               3  Define global and local configuration properties for HyDraw Library Manager Application
 '               4  Define constant value
 '               5. Define utility methods
-'Code Added :   1. Get global and local setting path
+'               6. Get global and local setting path
 
 Imports Microsoft.Win32
 Imports System.Xml.Serialization
@@ -557,8 +557,7 @@ Partial Public Class CUtility
 
     Property SymbolLibraryPath() As String
         Get
-            Dim strSymbolLibraryPath As String = PathConfiguration.SymbolLibraryPath
-            SymbolLibraryPath = strSymbolLibraryPath
+            SymbolLibraryPath = PathConfiguration.SymbolLibraryPath
         End Get
         Set(ByVal Value As String)
             PathConfiguration.SymbolLibraryPath = Value
@@ -568,8 +567,7 @@ Partial Public Class CUtility
 
     Property SubSystemDataPath() As String
         Get
-            Dim strSubSystemDataPath As String = PathConfiguration.SubSystemDataPath
-            SubSystemDataPath = strSubSystemDataPath
+            SubSystemDataPath = PathConfiguration.SubSystemDataPath
         End Get
         Set(ByVal Value As String)
             PathConfiguration.SubSystemDataPath = Value
@@ -588,26 +586,19 @@ Partial Public Class CUtility
     End Property
     Public Function IsFileExist(ByVal FilePath As String) As Boolean
 
-        Dim IsExist As Boolean
-        IsExist = File.Exists(FilePath)
-
-        IsFileExist = IsExist
+        IsFileExist = File.Exists(FilePath)
     End Function
 
     Public Function IsFolderExist(ByVal folderPath As String) As Boolean
 
-        Dim IsExist As Boolean
-        IsExist = Directory.Exists(folderPath)
-        IsFolderExist = IsExist
+        IsFolderExist = Directory.Exists(folderPath)
 
     End Function
 
     Public Function UnqualifyPath(ByVal strPath As String) As String
 
         If Right(strPath, 1) = "\" Then
-            Dim strTemp As String
-            strTemp = Left(strPath, Len(strPath) - 1)
-            UnqualifyPath = UnqualifyPath(strTemp)
+            UnqualifyPath = UnqualifyPath(Left(strPath, Len(strPath) - 1))
             Exit Function
         End If
 
@@ -629,11 +620,6 @@ Partial Public Class CUtility
     Private oResmanager As ResManager
 
     Public Function GetFileName(ByVal FilePath As String) As String
-        Dim FileName As String
-
-        FileName = String.Empty
-
-
         If Trim(FilePath) = "" Then GetFileName = "" : Exit Function
 
         Dim FileString() As String
@@ -716,17 +702,16 @@ Partial Public Class CUtility
         Dim CurrentCulturInfo As System.Globalization.CultureInfo
         CurrentCulturInfo = System.Globalization.CultureInfo.CurrentCulture
 
-        Dim strTempVal As Double
-        strTempVal = Val(strVal)
-        strTempVal = strTempVal.ToString(CurrentCulturInfo.NumberFormat)
+        Dim dblTempVal As Double
+        dblTempVal = Val(strVal)
+        dblTempVal = dblTempVal.ToString(CurrentCulturInfo.NumberFormat)
 
-        ConvertToCurrentLocale = strTempVal
+        ConvertToCurrentLocale = dblTempVal
     End Function
 
     Public Shared Function ReadApplicationSetting() As Settings
         Dim oReaderLoc As StreamReader
         Dim obj As Settings = Nothing
-        Dim ObjForCompare As Settings = Nothing
 
         Dim oUtility As New CUtility
         Dim oXMLLoc As XmlSerializer
@@ -802,19 +787,19 @@ Partial Public Class CUtility
 
 
     Public Shared Sub SaveData(ByVal obj As Settings, ByVal Doc As Visio.Document)
-        Dim oReader As StreamWriter
+        Dim oWriter As StreamWriter
         Dim oUtility As New CUtility
         Dim oXML As XmlSerializer
         Dim SettingsFile As String
         'Save default data to the file also
         oXML = New XmlSerializer(GetType(HyDrawLibraryManager_Utility.Settings))
         SettingsFile = oUtility.SettingsFile
-        oReader = New StreamWriter(SettingsFile)
-        oXML.Serialize(oReader, obj)
-        oReader.Close()
+        oWriter = New StreamWriter(SettingsFile)
+        oXML.Serialize(oWriter, obj)
+        oWriter.Close()
         oXML = Nothing
 
-        oReader = Nothing
+        oWriter = Nothing
         oUtility = Nothing
 
         If Not Doc Is Nothing Then
@@ -841,7 +826,7 @@ Partial Public Class CUtility
 
             If CType(a_string(0), Double) = 0 Then IsAuthRequired = False Else IsAuthRequired = True
             If CType(a_string(1), Double) = 0 Then IsProxyConnection = False Else IsProxyConnection = True
-            file_string = ConvertBinaryToHex(a_string(2))
+            file_string = ConvertBinaryToText(a_string(2))
 
             a_string = file_string.Split(";")
             host = a_string(0)
@@ -872,14 +857,14 @@ Partial Public Class CUtility
 
         Dim MergedString As String
         Dim NewString As String
-        Dim ByteSrt As String
+        Dim ByteStr As String
         Dim i As Integer
 
         MergedString = Host & ";" & Port & ";" & UserName & ";" & Password & "*"
         NewString = String.Empty
         For i = 0 To MergedString.Length - 1
-            ByteSrt = LongToBinary(Asc(MergedString.Substring(i, 1)))
-            NewString = NewString & ByteSrt.Substring(ByteSrt.Length - 8)
+            ByteStr = LongToBinary(Asc(MergedString.Substring(i, 1)))
+            NewString = NewString & ByteStr.Substring(ByteStr.Length - 8)
         Next i
         s = s + NewString
 
@@ -900,7 +885,7 @@ Partial Public Class CUtility
         End Try
 
     End Function
-    Private Function ConvertBinaryToHex(ByVal Str As String) As String
+    Private Function ConvertBinaryToText(ByVal Str As String) As String
 
         Dim AllByte As String = String.Empty
         Dim lValue As Long
@@ -1007,14 +992,14 @@ Partial Public Class CUtility
             PageSheet.AddNamedRow(Visio.VisSectionIndices.visSectionUser, "HyDrawSettings", 0)
         End If
 
-        Dim oReader As StreamWriter
-        oReader = New StreamWriter(strXMLFilePath)
+        Dim oWriter As StreamWriter
+        oWriter = New StreamWriter(strXMLFilePath)
         Dim oXML As XmlSerializer
         oXML = New XmlSerializer(GetType(Settings))
-        oXML.Serialize(oReader, obj)
-        oReader.Close()
+        oXML.Serialize(oWriter, obj)
+        oWriter.Close()
         oXML = Nothing
-        oReader = Nothing
+        oWriter = Nothing
 
         Dim ReadReader As StreamReader
 
@@ -1248,10 +1233,6 @@ Partial Public Class CUtility
 
             oXML = New XmlSerializer(GetType(PathConfig))
 
-            Dim ConfigFile As String
-
-
-            ConfigFile = Me.ConfigFile
             oReader = New StreamReader(ConfigFile)
 
             'Store default connector setting in DefaultSetting
@@ -1277,20 +1258,18 @@ Partial Public Class CUtility
     Private Sub SaveConfigFile()
 
         ' Save to Path Config_XML file
-        Dim oReader As StreamWriter
-
-        Dim ConfigFilePath As String = ConfigFile
+        Dim oWriter As StreamWriter
 
         Dim oXML As XmlSerializer
         oXML = New XmlSerializer(GetType(PathConfig))
 
-        oReader = New StreamWriter(ConfigFilePath)
+        oWriter = New StreamWriter(ConfigFile)
 
-        oXML.Serialize(oReader, PathConfiguration)
-        oReader.Close()
+        oXML.Serialize(oWriter, PathConfiguration)
+        oWriter.Close()
         oXML = Nothing
 
-        oReader = Nothing
+        oWriter = Nothing
 
     End Sub
 
