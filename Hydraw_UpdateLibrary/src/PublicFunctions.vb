@@ -168,13 +168,13 @@ Public Class PublicFunctions
     End Function
 
     'fetch menudata table/server updated date from server
-    Function FetchDatabaseForModifiedSymbolsAndServerDate(HyDrawSerialNo As String, ByRef ExceptionOccurred As Boolean, ByRef ServiceEx As Exception, librarayName As String, CollArray As Object, IsWholeLibUpdated As Boolean, ByRef UpdatedServerDate As Date, DiskID As String) As DataTable
+    Function FetchDatabaseForModifiedSymbolsAndServerDate(HyDrawSerialNo As String, ByRef ExceptionOccurred As Boolean, ByRef ServiceEx As Exception, libraryName As String, CollArray As Object, IsWholeLibUpdated As Boolean, ByRef UpdatedServerDate As Date, DiskID As String) As DataTable
         Dim returnList As New DataTable
         ExceptionOccurred = False
         Try
             ' UpdatedServerDate is ByRef so a server date the service writes back reaches the
             ' caller; CollArray is typed Object here, not Object() as in the sibling methods.
-            returnList = client.FetchDatabaseForModifiedSymbolsAndServerDate(HyDrawSerialNo, librarayName, CollArray, IsWholeLibUpdated, UpdatedServerDate, DiskID)
+            returnList = client.FetchDatabaseForModifiedSymbolsAndServerDate(HyDrawSerialNo, libraryName, CollArray, IsWholeLibUpdated, UpdatedServerDate, DiskID)
         Catch sysex As System.Exception
             ExceptionOccurred = True
             ServiceEx = sysex
@@ -203,13 +203,13 @@ Public Class PublicFunctions
     End Function
 
     'fetch menudata table/server updated date from server
-    Function FetchDatabaseForNewSymbolsAndServerDate(HyDrawSerialNo As String, ByRef ExceptionOccurred As Boolean, ByRef ServiceEx As Exception, librarayName As String, CollArray As Object(), IsWholeLibUpdated As Boolean, ByRef UpdatedServerDate As Date, DiskID As String) As DataTable
+    Function FetchDatabaseForNewSymbolsAndServerDate(HyDrawSerialNo As String, ByRef ExceptionOccurred As Boolean, ByRef ServiceEx As Exception, libraryName As String, CollArray As Object(), IsWholeLibUpdated As Boolean, ByRef UpdatedServerDate As Date, DiskID As String) As DataTable
         Dim returnList As New DataTable
         ExceptionOccurred = False
         Try
             ' Counterpart for new symbols; UpdatedServerDate is ByRef so the date from the service
             ' reaches the caller, and the table is Nothing on failure.
-            returnList = client.FetchDatabaseForNewSymbolsAndServerDate(HyDrawSerialNo, librarayName, CollArray, IsWholeLibUpdated, UpdatedServerDate, DiskID)
+            returnList = client.FetchDatabaseForNewSymbolsAndServerDate(HyDrawSerialNo, libraryName, CollArray, IsWholeLibUpdated, UpdatedServerDate, DiskID)
         Catch sysex As System.Exception
             ExceptionOccurred = True
             ServiceEx = sysex
@@ -319,7 +319,7 @@ Public Class PublicFunctions
     ''''''''''''''''''''''GETTING SYMBOL AND COMPONENT DATA FUNCTIONS - SEPARATE METHODS FROM CLIENT''''''''''''''''''''''''''
 
     'Image And Menu Data
-    Function FetchImageAndMenudataServices_new(ByRef ExceptionOccurred As Boolean, ByRef ServiceEx As Exception, LibraryName As String, ByRef tempMenuDataTable As DataTable, NewDataTable As DataTable, ModifyDatatatble As DataTable, NewAndModifiedSymbolsDT As DataTable) As BindingList(Of HyDrawDataService.ImageData)
+    Function FetchImageAndMenudataServices_new(ByRef ExceptionOccurred As Boolean, ByRef ServiceEx As Exception, LibraryName As String, ByRef tempMenuDataTable As DataTable, NewDataTable As DataTable, ModifyDataTable As DataTable, NewAndModifiedSymbolsDT As DataTable) As BindingList(Of HyDrawDataService.ImageData)
         ExceptionOccurred = False
         Dim returnlist As BindingList(Of HyDrawDataService.ImageData) = New BindingList(Of HyDrawDataService.ImageData)
         Try
@@ -328,7 +328,7 @@ Public Class PublicFunctions
             tempMenuDataTable = client.FetchMenuDataTable(HyDrawSerialNo, LibraryName, DiskID)
             ' Images are chosen by the new and modified symbol tables instead of a date; the menu
             ' table is still assigned before this call can fail.
-            returnlist = New BindingList(Of HyDrawDataService.ImageData)(client.FetchImages_new(LibraryName, NewDataTable, ModifyDatatatble))
+            returnlist = New BindingList(Of HyDrawDataService.ImageData)(client.FetchImages_new(LibraryName, NewDataTable, ModifyDataTable))
         Catch sysex As System.Exception
             ExceptionOccurred = True
             ServiceEx = sysex
@@ -354,13 +354,13 @@ Public Class PublicFunctions
     End Function
 
     'fetch menudata table/server updated date from server
-    Function FetchDatabaseForModifiedSymbolsAndServerDate_new(HyDrawSerialNo As String, ByRef ExceptionOccurred As Boolean, ByRef ServiceEx As Exception, librarayName As String, CollArray As Object(), IsWholeLibUpdated As Boolean, DiskID As String, ModifiedSymbolDT As DataTable) As DataTable
+    Function FetchDatabaseForModifiedSymbolsAndServerDate_new(HyDrawSerialNo As String, ByRef ExceptionOccurred As Boolean, ByRef ServiceEx As Exception, libraryName As String, CollArray As Object(), IsWholeLibUpdated As Boolean, DiskID As String, ModifiedSymbolDT As DataTable) As DataTable
         Dim returnList As New DataTable
         ExceptionOccurred = False
         Try
             ' Unlike the older overload there is no ByRef server date; DiskID and ModifiedSymbolDT
             ' go to the service in that order.
-            returnList = client.FetchDatabaseForModifiedSymbolsAndServerDate_new(HyDrawSerialNo, librarayName, CollArray, IsWholeLibUpdated, DiskID, ModifiedSymbolDT)
+            returnList = client.FetchDatabaseForModifiedSymbolsAndServerDate_new(HyDrawSerialNo, libraryName, CollArray, IsWholeLibUpdated, DiskID, ModifiedSymbolDT)
         Catch sysex As System.Exception
             ExceptionOccurred = True
             ServiceEx = sysex
@@ -386,13 +386,13 @@ Public Class PublicFunctions
     End Function
 
     'fetch menudata table/server updated date from server
-    Function FetchDatabaseForNewSymbolsAndServerDate_new(HyDrawSerialNo As String, ByRef ExceptionOccurred As Boolean, ByRef ServiceEx As Exception, librarayName As String, CollArray As Object(), IsWholeLibUpdated As Boolean, DiskID As String) As DataTable
+    Function FetchDatabaseForNewSymbolsAndServerDate_new(HyDrawSerialNo As String, ByRef ExceptionOccurred As Boolean, ByRef ServiceEx As Exception, libraryName As String, CollArray As Object(), IsWholeLibUpdated As Boolean, DiskID As String) As DataTable
         Dim returnList As New DataTable
         ExceptionOccurred = False
         Try
             ' Sends the same NewsymbolDT table as FetchNewVisioFilesService_new, so both calls
             ' select by the same table contents.
-            returnList = client.FetchDatabaseForNewSymbolsAndServerDate_new(HyDrawSerialNo, librarayName, CollArray, IsWholeLibUpdated, DiskID, NewsymbolDT)
+            returnList = client.FetchDatabaseForNewSymbolsAndServerDate_new(HyDrawSerialNo, libraryName, CollArray, IsWholeLibUpdated, DiskID, NewsymbolDT)
         Catch sysex As System.Exception
             ExceptionOccurred = True
             ServiceEx = sysex

@@ -157,12 +157,12 @@ Partial Public Class UpdateLibrary
                         backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingSymbols") & "  " & ResMgr.GetString("ItemsRemaining") & " " & CollDrgNames.Count - itemsToDwnLoad)
                         itemsToDwnLoad = itemsToDwnLoad + FetchItemsFromCol.Length
 
-                        Dim VisioFilesDataCollction As BindingList(Of VisioFilesData)
-                        VisioFilesDataCollction = New BindingList(Of VisioFilesData)
+                        Dim VisioFilesDataCollection As BindingList(Of VisioFilesData)
+                        VisioFilesDataCollection = New BindingList(Of VisioFilesData)
 
                         ' Modified symbols are fetched with ModifiedSymbolDT, so the service
                         ' receives the modified-row data along with the batch of names.
-                        VisioFilesDataCollction = clsPublicFunction.FetchUpdatedVisioFilesServices_new(ExceptionOccurred, ServiceEx, ComLibraryName, FetchItemsFromCol, False, ModifiedSymbolDT, IsVisioFile)
+                        VisioFilesDataCollection = clsPublicFunction.FetchUpdatedVisioFilesServices_new(ExceptionOccurred, ServiceEx, ComLibraryName, FetchItemsFromCol, False, ModifiedSymbolDT, IsVisioFile)
 
                         ' A failed batch ends the whole download; batches already added stay in
                         ' VisioDataCollection but are not saved, because the completion handler
@@ -176,8 +176,8 @@ Partial Public Class UpdateLibrary
 
                         ' Each batch's results are appended, so after the loop VisioDataCollection
                         ' holds the files for all batches in order.
-                        For i As Integer = 0 To VisioFilesDataCollction.Count - 1
-                            VisioDataCollection.Add(VisioFilesDataCollction.Item(i))
+                        For i As Integer = 0 To VisioFilesDataCollection.Count - 1
+                            VisioDataCollection.Add(VisioFilesDataCollection.Item(i))
                         Next
                     Loop
 
@@ -222,17 +222,17 @@ Partial Public Class UpdateLibrary
                         backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingSymbols") & "  " & ResMgr.GetString("ItemsRemaining") & " " & CollDrgNames.Count - itemsToDwnLoad)
                         itemsToDwnLoad = itemsToDwnLoad + FetchItemsFromCol.Length
 
-                        Dim VisioFilesDataCollction As New BindingList(Of VisioFilesData)
+                        Dim VisioFilesDataCollection As New BindingList(Of VisioFilesData)
 
-                        VisioFilesDataCollction = clsPublicFunction.FetchNewVisioFilesService_new(ExceptionOccurred, ServiceEx, ComLibraryName, FetchItemsFromCol, False, IsVisioFile)
+                        VisioFilesDataCollection = clsPublicFunction.FetchNewVisioFilesService_new(ExceptionOccurred, ServiceEx, ComLibraryName, FetchItemsFromCol, False, IsVisioFile)
                         If ExceptionOccurred = True Then
                             backgrndWorker.ReportProgress(0, String.Empty)
                             clsPublicFunction.CloseClient()
                             clsPublicFunction = Nothing
                             Exit Sub
                         End If
-                        For i As Integer = 0 To VisioFilesDataCollction.Count - 1
-                            VisioDataCollection.Add(VisioFilesDataCollction.Item(i))
+                        For i As Integer = 0 To VisioFilesDataCollection.Count - 1
+                            VisioDataCollection.Add(VisioFilesDataCollection.Item(i))
                         Next
                     Loop
 
@@ -287,16 +287,16 @@ Partial Public Class UpdateLibrary
                         backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingSymbols") & "  " & ResMgr.GetString("ItemsRemaining") & " " & DrawingNamesColl.Count - itemsToDwnLoad)
                         itemsToDwnLoad = itemsToDwnLoad + FetchItemsFromCol.Length
 
-                        Dim VisioFilesDataCollction As New BindingList(Of VisioFilesData)
-                        VisioFilesDataCollction = clsPublicFunction.FetchUpdatedVisioFilesServices_new(ExceptionOccurred, ServiceEx, ComLibraryName, FetchItemsFromCol, False, ModifiedSymbolDT, IsVisioFile)
+                        Dim VisioFilesDataCollection As New BindingList(Of VisioFilesData)
+                        VisioFilesDataCollection = clsPublicFunction.FetchUpdatedVisioFilesServices_new(ExceptionOccurred, ServiceEx, ComLibraryName, FetchItemsFromCol, False, ModifiedSymbolDT, IsVisioFile)
                         If ExceptionOccurred = True Then
                             backgrndWorker.ReportProgress(0, String.Empty)
                             clsPublicFunction.CloseClient()
                             clsPublicFunction = Nothing
                             Exit Sub
                         End If
-                        For i As Integer = 0 To VisioFilesDataCollction.Count - 1
-                            VisioDataCollection.Add(VisioFilesDataCollction.Item(i))
+                        For i As Integer = 0 To VisioFilesDataCollection.Count - 1
+                            VisioDataCollection.Add(VisioFilesDataCollection.Item(i))
                         Next
                     Loop
                     backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingLibraryData"))
@@ -338,16 +338,16 @@ Partial Public Class UpdateLibrary
                         backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingSymbols") & "  " & ResMgr.GetString("ItemsRemaining") & " " & DrawingNamesColl.Count - itemsToDwnLoad)
                         itemsToDwnLoad = itemsToDwnLoad + FetchItemsFromCol.Length
 
-                        Dim VisioFilesDataCollction As New BindingList(Of VisioFilesData)
-                        VisioFilesDataCollction = clsPublicFunction.FetchNewVisioFilesService_new(ExceptionOccurred, ServiceEx, ComLibraryName, FetchItemsFromCol, False, IsVisioFile)
+                        Dim VisioFilesDataCollection As New BindingList(Of VisioFilesData)
+                        VisioFilesDataCollection = clsPublicFunction.FetchNewVisioFilesService_new(ExceptionOccurred, ServiceEx, ComLibraryName, FetchItemsFromCol, False, IsVisioFile)
                         If ExceptionOccurred = True Then
                             backgrndWorker.ReportProgress(0, String.Empty)
                             clsPublicFunction.CloseClient()
                             clsPublicFunction = Nothing
                             Exit Sub
                         End If
-                        For i As Integer = 0 To VisioFilesDataCollction.Count - 1
-                            VisioDataCollection.Add(VisioFilesDataCollction.Item(i))
+                        For i As Integer = 0 To VisioFilesDataCollection.Count - 1
+                            VisioDataCollection.Add(VisioFilesDataCollection.Item(i))
                         Next
                     Loop
                     backgrndWorker.ReportProgress(0, ResMgr.GetString("DownloadingLibraryData"))

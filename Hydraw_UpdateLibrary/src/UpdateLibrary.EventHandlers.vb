@@ -470,17 +470,17 @@ Partial Public Class UpdateLibrary
                             ' is passed in place of a separate vendor date; otherwise that date is
                             ' passed as text.
                             If (dateVestModified = dateModified) Then
-                                Dim thpe As New LinkLabelDetails(modifiedBy, dateModified, modifier, symbolFileName, compType, symbolLocation, "NONE", dateCreated)
-                                thpe.EnterValues()
-                                thpe.Location = MousePosition
-                                thpe.ShowDialog()
+                                Dim details As New LinkLabelDetails(modifiedBy, dateModified, modifier, symbolFileName, compType, symbolLocation, "NONE", dateCreated)
+                                details.EnterValues()
+                                details.Location = MousePosition
+                                details.ShowDialog()
                                 oComponentData.Dispose()
                                 Exit Sub
                             Else
-                                Dim thpe As New LinkLabelDetails(modifiedBy, dateModified, modifier, symbolFileName, compType, symbolLocation, dateVestModified.ToString, dateCreated)
-                                thpe.EnterValues()
-                                thpe.Location = MousePosition
-                                thpe.ShowDialog()
+                                Dim details As New LinkLabelDetails(modifiedBy, dateModified, modifier, symbolFileName, compType, symbolLocation, dateVestModified.ToString, dateCreated)
+                                details.EnterValues()
+                                details.Location = MousePosition
+                                details.ShowDialog()
                                 oComponentData.Dispose()
                                 Exit Sub
                             End If
@@ -492,10 +492,10 @@ Partial Public Class UpdateLibrary
                             Else
                                 modifiedBy = resManager.GetString("Vest")
                             End If
-                            Dim thpe As New LinkLabelDetails(modifiedBy, dateModified, modifier, symbolFileName, compType, symbolLocation, dateVestModified.ToString, dateCreated)
-                            thpe.EnterValues()
-                            thpe.Location = MousePosition
-                            thpe.ShowDialog()
+                            Dim details As New LinkLabelDetails(modifiedBy, dateModified, modifier, symbolFileName, compType, symbolLocation, dateVestModified.ToString, dateCreated)
+                            details.EnterValues()
+                            details.Location = MousePosition
+                            details.ShowDialog()
                             oComponentData.Dispose()
                             Exit Sub
                         End If

@@ -77,9 +77,9 @@ Partial Public Class UpdateLibrary
     ''' </summary>
     Private Sub UpdateLibrary_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dim LoadingStartTime As String = DateTime.Now.ToShortTimeString
-        AssignedComponnentTypesHyd = New Collection
-        AssignedComponnentTypesPneum = New Collection
-        AssignedComponnentTypesElect = New Collection
+        AssignedComponentTypesHyd = New Collection
+        AssignedComponentTypesPneum = New Collection
+        AssignedComponentTypesElect = New Collection
         ' Turns off the cross-thread check of controls; the background worker hands its control
         ' changes to this thread (ReportProgress, BeginInvoke).
         Control.CheckForIllegalCrossThreadCalls = False

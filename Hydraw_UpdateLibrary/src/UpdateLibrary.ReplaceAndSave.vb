@@ -331,7 +331,7 @@ Partial Public Class UpdateLibrary
         Dim ColIndList As New Collection
 
         ' Example: a row with ApplicationID 1 and ComponentTypeID 7 whose server type is "Valve"
-        ' and whose local ID is 12. The IDs differ, so if AssignedComponnentTypesHyd already maps
+        ' and whose local ID is 12. The IDs differ, so if AssignedComponentTypesHyd already maps
         ' "Valve" to 12, the row becomes 12 at once. Otherwise "Valve" is queued for the dialog
         ' and the row index goes into ColIndList.
         For PageIter = 0 To PageDataTableWithUpdates.Rows.Count - 1
@@ -348,7 +348,7 @@ Partial Public Class UpdateLibrary
                     ' When the local ID for the same name already equals the server ID, the row
                     ' needs no change.
                     If ComponentData.GetCompTypeIDFromCompType(result, ApplID) <> CompTypeID Then
-                        If Not AssignedComponnentTypesHyd.Contains(result) Then
+                        If Not AssignedComponentTypesHyd.Contains(result) Then
                             ' The name is also the Collection key. Checking Contains first keeps
                             ' each name once, since adding a duplicate key would throw.
                             If Not ColHydList.Contains(result) Then
@@ -356,31 +356,31 @@ Partial Public Class UpdateLibrary
                             End If
                             ColIndList.Add(PageIter)
                         Else
-                            PageDataTableWithUpdates.Rows(PageIter)("ComponentTypeID") = AssignedComponnentTypesHyd.Item(result)
+                            PageDataTableWithUpdates.Rows(PageIter)("ComponentTypeID") = AssignedComponentTypesHyd.Item(result)
                         End If
                     End If
                 ElseIf ApplID = 2 Then
                     result = CType(PneumComponentTypes.Select("ComponentTypeID=" & CompTypeID).GetValue(0), DataRow)("ComponentType")
                     If ComponentData.GetCompTypeIDFromCompType(result, ApplID) <> CompTypeID Then
-                        If Not AssignedComponnentTypesPneum.Contains(result) Then
+                        If Not AssignedComponentTypesPneum.Contains(result) Then
                             If Not ColPneumList.Contains(result) Then
                                 ColPneumList.Add(result, result)
                             End If
                             ColIndList.Add(PageIter)
                         Else
-                            PageDataTableWithUpdates.Rows(PageIter)("ComponentTypeID") = AssignedComponnentTypesPneum.Item(result)
+                            PageDataTableWithUpdates.Rows(PageIter)("ComponentTypeID") = AssignedComponentTypesPneum.Item(result)
                         End If
                     End If
                 ElseIf ApplID = 3 Then
                     result = CType(ElectComponentTypes.Select("ComponentTypeID=" & CompTypeID).GetValue(0), DataRow)("ComponentType")
                     If ComponentData.GetCompTypeIDFromCompType(result, ApplID) <> CompTypeID Then
-                        If Not AssignedComponnentTypesElect.Contains(result) Then
+                        If Not AssignedComponentTypesElect.Contains(result) Then
                             If Not ColElecList.Contains(result) Then
                                 ColElecList.Add(result, result)
                             End If
                             ColIndList.Add(PageIter)
                         Else
-                            PageDataTableWithUpdates.Rows(PageIter)("ComponentTypeID") = AssignedComponnentTypesElect.Item(result)
+                            PageDataTableWithUpdates.Rows(PageIter)("ComponentTypeID") = AssignedComponentTypesElect.Item(result)
                         End If
                     End If
                 End If
@@ -398,7 +398,7 @@ Partial Public Class UpdateLibrary
         If ColHydList.Count > 0 Then
             AssignComponentType.SetResourceManager(resManager)
             Dim AssignComponentTypeFrm As New AssignComponentType
-            If AssignComponentTypeFrm.AssignComponentTypes(AssignedComponnentTypesHyd, 1, ColHydList) = False Then
+            If AssignComponentTypeFrm.AssignComponentTypes(AssignedComponentTypesHyd, 1, ColHydList) = False Then
                 Return False
             Else
                 ' ColIndList is a 1-based Collection of row indices gathered during the loop
@@ -411,14 +411,14 @@ Partial Public Class UpdateLibrary
                     CompID = PageDataTableWithUpdates.Rows(index)("ComponentTypeID")
                     Dim CompType As String
                     CompType = CType(HydComponentTypes.Select("ComponentTypeID=" & CompID).GetValue(0), DataRow)("ComponentType")
-                    PageDataTableWithUpdates.Rows(index)("ComponentTypeID") = AssignedComponnentTypesHyd.Item(CompType)
+                    PageDataTableWithUpdates.Rows(index)("ComponentTypeID") = AssignedComponentTypesHyd.Item(CompType)
                 Next
             End If
         End If
 
         If ColPneumList.Count > 0 Then
             Dim AssignComponentTypeFrm As New AssignComponentType
-            If AssignComponentTypeFrm.AssignComponentTypes(AssignedComponnentTypesPneum, 2, ColPneumList) = False Then
+            If AssignComponentTypeFrm.AssignComponentTypes(AssignedComponentTypesPneum, 2, ColPneumList) = False Then
                 Return False
             Else
                 For iter = 1 To ColIndList.Count
@@ -430,7 +430,7 @@ Partial Public Class UpdateLibrary
                     Dim CompType As String
 
                     CompType = CType(PneumComponentTypes.Select("ComponentTypeID=" & CompID).GetValue(0), DataRow)("ComponentType")
-                    PageDataTableWithUpdates.Rows(index)("ComponentTypeID") = AssignedComponnentTypesPneum.Item(CompType)
+                    PageDataTableWithUpdates.Rows(index)("ComponentTypeID") = AssignedComponentTypesPneum.Item(CompType)
 
                 Next
             End If
@@ -438,7 +438,7 @@ Partial Public Class UpdateLibrary
 
         If ColElecList.Count > 0 Then
             Dim AssignComponentTypeFrm As New AssignComponentType
-            If AssignComponentTypeFrm.AssignComponentTypes(AssignedComponnentTypesElect, 3, ColElecList) = False Then
+            If AssignComponentTypeFrm.AssignComponentTypes(AssignedComponentTypesElect, 3, ColElecList) = False Then
                 Return False
             Else
                 For iter = 1 To ColIndList.Count
@@ -449,7 +449,7 @@ Partial Public Class UpdateLibrary
                     CompID = PageDataTableWithUpdates.Rows(index)("ComponentTypeID")
                     Dim CompType As String
                     CompType = CType(ElectComponentTypes.Select("ComponentTypeID=" & CompID).GetValue(0), DataRow)("ComponentType")
-                    PageDataTableWithUpdates.Rows(index)("ComponentTypeID") = AssignedComponnentTypesElect.Item(CompType)
+                    PageDataTableWithUpdates.Rows(index)("ComponentTypeID") = AssignedComponentTypesElect.Item(CompType)
                 Next
             End If
         End If

@@ -407,19 +407,19 @@ Partial Public Class UpdateLibrary
 
     'This function populates the tree node with child node
     '**Name                             : PopulateChildNode
-    '**Inputs                           : ByVal oTreeNode As System.Windows.Forms.TreeNode, ByVal ParendID As String
+    '**Inputs                           : ByVal oTreeNode As System.Windows.Forms.TreeNode, ByVal ParentID As String
     '**Outputs                          : None
     '**Pre-conditions                   : None
     '**Data Tables used						: None
     '**Data Tables updated					: None
     '**Processing     						: 1. Add the child node if it not  Exists
     '*********************************************************************
-    Private Sub PopulateChildNode(ByRef oTreeNode As System.Windows.Forms.TreeNode, ByVal ParendID As String)
-        ' Scans the whole node list at each level to find children of ParendID, so a tree of n
+    Private Sub PopulateChildNode(ByRef oTreeNode As System.Windows.Forms.TreeNode, ByVal ParentID As String)
+        ' Scans the whole node list at each level to find children of ParentID, so a tree of n
         ' nodes takes about n×n comparisons to build.
         With oCNodeData
             For i As Integer = 1 To .getCount
-                If (.getNodeParentID(CShort(i)) = ParendID) Then
+                If (.getNodeParentID(CShort(i)) = ParentID) Then
                     oTreeNode.Nodes.Add(.getNodeName(CShort(i)))
                     ' LastNode is the node just added, so the ID lands on it before recursing into
                     ' its own children.
@@ -460,12 +460,12 @@ Partial Public Class UpdateLibrary
     ''' repeated Tag would make Collection.Add throw; tree node IDs are unique because
     ''' FillTmpTableTreeVw imports each one once.
     ''' </summary>
-    Private Sub GetNodeTages(ByVal node As TreeNode, ByRef nodeTags As Collection)
+    Private Sub GetNodeTags(ByVal node As TreeNode, ByRef nodeTags As Collection)
         nodeTags.Add(node.Tag, CStr(node.Tag))
         If node.Nodes.Count > 0 Then
             For Each nod As TreeNode In node.Nodes
                 'now do processing for nod
-                Call GetNodeTages(nod, nodeTags)
+                Call GetNodeTags(nod, nodeTags)
             Next
         End If
     End Sub
@@ -488,7 +488,7 @@ Partial Public Class UpdateLibrary
             If node.Nodes.Count > 0 Then
                 For Each nod As TreeNode In node.Nodes
                     'now do processing for nod
-                    Call GetNodeTages(nod, nodeTags)
+                    Call GetNodeTags(nod, nodeTags)
                 Next
             End If
             'Use an imagelist to store the pictures for everybody 

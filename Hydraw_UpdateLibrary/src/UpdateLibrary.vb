@@ -104,7 +104,7 @@ Partial Public Class UpdateLibrary
     ''' All three names share the one type Collection, and each is Nothing until a collection is
     ''' assigned.
     ''' </summary>
-    Dim AssignedComponnentTypesHyd, AssignedComponnentTypesPneum, AssignedComponnentTypesElect As Collection
+    Dim AssignedComponentTypesHyd, AssignedComponentTypesPneum, AssignedComponentTypesElect As Collection
     Dim HydComponentTypes, PneumComponentTypes, ElectComponentTypes As DataTable
     Dim LastModifiedServerDate As DateTime
     ''' <summary>
