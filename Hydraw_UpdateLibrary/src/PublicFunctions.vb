@@ -461,7 +461,7 @@ Public Class PublicFunctions
         Catch sysex As System.Exception
             ExceptionOccurred = True
             ServiceEx = sysex
-            Return CStr(0)
+            Return "0"
         End Try
     End Function
 
@@ -481,7 +481,7 @@ Public Class PublicFunctions
             ServiceEx = sysex
             ' Same "0" failure result as GetCompTypeFromCompTypeID, with the client state logged
             ' first.
-            Return CStr(0)
+            Return "0"
         End Try
     End Function
 

@@ -117,7 +117,6 @@ Partial Public Class UpdateLibrary
                     clsPublicFunction = Nothing
                     Exit Sub
                 End If
-                Dim dt = HydComponentTypes
                 clsPublicFunction.CloseClient()
                 clsPublicFunction = Nothing
                 If ExceptionOccurred Then Exit Sub
@@ -425,7 +424,6 @@ Partial Public Class UpdateLibrary
         Dim ct As Integer = ImageDataCollection.Count - 1
         For i As Integer = 0 To ct
             If ImageDataCollection(i).IsUserModify = True Then
-                Dim imgData As Byte() = ImageDataCollection(i).Image
                 Dim NameOfSymbol As String = ImageDataCollection(i).DrawingName
                 For Each LstItem As ListViewItem In LstViewImages.Items
                     If LstItem.Name = NameOfSymbol Then

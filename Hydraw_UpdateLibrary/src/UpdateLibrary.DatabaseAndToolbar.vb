@@ -276,7 +276,7 @@ Partial Public Class UpdateLibrary
     Private Sub LstViewImages_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LstViewImages.MouseUp
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If LstViewImages.Items.Count > 0 Then
-                ContextMenuSelect.Show(CType(LstViewImages, Control), New System.Drawing.Point(e.X, e.Y))
+                ContextMenuSelect.Show(LstViewImages, New System.Drawing.Point(e.X, e.Y))
                 If CollDrgNames.Count = 0 Then
                     ContextMenuSelect.Items(1).Enabled = False
                 Else

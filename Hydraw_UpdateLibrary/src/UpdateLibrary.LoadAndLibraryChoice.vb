@@ -76,7 +76,6 @@ Partial Public Class UpdateLibrary
     ''' default library, loads its database and starts with drawing files selected.
     ''' </summary>
     Private Sub UpdateLibrary_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Dim LoadingStartTime As String = DateTime.Now.ToShortTimeString
         AssignedComponentTypesHyd = New Collection
         AssignedComponentTypesPneum = New Collection
         AssignedComponentTypesElect = New Collection
@@ -89,7 +88,6 @@ Partial Public Class UpdateLibrary
         Call GetDiskId(DiskID)
         DialogCaption = resManager.GetString("HydrawUpdateSymbolLibrary") 'Message Box Captions
         DesigntmpTableTreeVw()
-        Dim strSymbolLibraryPath As String = String.Empty
 
         'Creates a new instance of the CLibraryList class
         oLibList = New CLibraryList

@@ -528,8 +528,8 @@ Partial Public Class UpdateLibrary
                                 ' Cell size adds 10 to the width and 50 to the height, capped at
                                 ' 256, the ImageList maximum. For example, a 120×80 image asks for
                                 ' 130×130, and a 300×40 image asks for 256×90.
-                                imageWidth = CInt(colorImage.Width) + 10
-                                imageHeight = CInt(colorImage.Height) + 50
+                                imageWidth = colorImage.Width + 10
+                                imageHeight = colorImage.Height + 50
                                 If imageWidth > 256 Then
                                     imageWidth = 256
                                 End If
@@ -579,11 +579,11 @@ Partial Public Class UpdateLibrary
                                         g.DrawImage(bmp, 0, 0)
                                         g.DrawImage(oImage, canvas.Width - 20, 0)
                                     Else
-                                        Dim scale As Double = CDbl(MaxWidth) / CDbl(bmp.Width)
-                                        If scale > CDbl(MaxHeight) / CDbl(bmp.Height) Then
-                                            scale = CDbl(MaxHeight) / CDbl(bmp.Height)
+                                        Dim scale As Double = MaxWidth / bmp.Width
+                                        If scale > MaxHeight / bmp.Height Then
+                                            scale = MaxHeight / bmp.Height
                                         End If
-                                        g.DrawImage(bmp, 0, 0, CInt(CDbl(bmp.Width) * scale) - 1, CInt(CDbl(bmp.Height) * scale) - 1)
+                                        g.DrawImage(bmp, 0, 0, CInt(bmp.Width * scale) - 1, CInt(bmp.Height * scale) - 1)
                                         g.DrawImage(oImage, canvas.Width - 20, 0)
                                     End If
                                     ' The canvas goes into the image list; the rest is released.
@@ -598,7 +598,7 @@ Partial Public Class UpdateLibrary
                                     ' aligned. Tag and Name both carry the drawing name, and
                                     ' LstViewImages_ItemChecked needs Name to be non-empty.
                                     lstViewItem = New ListViewItem("", imgCount)
-                                    lstViewItem.Tag = CStr(imgData.DrawingName)
+                                    lstViewItem.Tag = imgData.DrawingName
                                     LstViewImages.Items.Add(lstViewItem)
                                     imgCount += 1
                                     lstViewItem.Name = CStr(lstViewItem.Tag)
@@ -613,11 +613,11 @@ Partial Public Class UpdateLibrary
                                     If bmp.Width <= MaxWidth And bmp.Height <= MaxHeight Then
                                         g.DrawImage(bmp, 0, 0)
                                     Else
-                                        Dim scale As Double = CDbl(MaxWidth) / CDbl(bmp.Width)
-                                        If scale > CDbl(MaxHeight) / CDbl(bmp.Height) Then
-                                            scale = CDbl(MaxHeight) / CDbl(bmp.Height)
+                                        Dim scale As Double = MaxWidth / bmp.Width
+                                        If scale > MaxHeight / bmp.Height Then
+                                            scale = MaxHeight / bmp.Height
                                         End If
-                                        g.DrawImage(bmp, 0, 0, CInt(CDbl(bmp.Width) * scale) - 1, CInt(CDbl(bmp.Height) * scale) - 1)
+                                        g.DrawImage(bmp, 0, 0, CInt(bmp.Width * scale) - 1, CInt(bmp.Height * scale) - 1)
                                     End If
                                     g.Dispose()
                                     bmp.Dispose()
@@ -625,7 +625,7 @@ Partial Public Class UpdateLibrary
                                     imgListImages.Images.Add(canvas)
 
                                     lstViewItem = New ListViewItem("", imgCount)
-                                    lstViewItem.Tag = CStr(imgData.DrawingName)
+                                    lstViewItem.Tag = imgData.DrawingName
                                     LstViewImages.Items.Add(lstViewItem)
                                     imgCount += 1
                                     lstViewItem.Name = CStr(lstViewItem.Tag)
