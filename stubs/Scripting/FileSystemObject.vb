@@ -14,7 +14,7 @@ Public Class FileSystemObject
         Return Directory.Exists(Local(folderSpec))
     End Function
 
-    ''' <summary>Creates one folder; as in the original, its parent must exist and the folder must not.</summary>
+    ''' <summary>Creates one folder; as with the Windows Script Runtime's, its parent must exist and the folder must not.</summary>
     Public Function CreateFolder(ByVal path As String) As Object
         Dim folder As String = Local(path)
         If Directory.Exists(folder) Then Throw New IOException("File already exists: " & path)
