@@ -246,9 +246,9 @@ Public Class PublicFunctions
             Else
                 ' The probe uses a separate client so the main client field is untouched; if none
                 ' can be built the whole application exits.
-                Dim farClient As HyDrawDataService.HyDrawDataServiceClient = HyDrawDataServiceClientConfigurator.GetConfiguredClient
+                Dim probeClient As HyDrawDataService.HyDrawDataServiceClient = HyDrawDataServiceClientConfigurator.GetConfiguredClient
                 Try
-                    If farClient Is Nothing Then
+                    If probeClient Is Nothing Then
                         Application.Exit()
                         Return
                     End If
@@ -257,9 +257,9 @@ Public Class PublicFunctions
                     Return
                 End Try
                 Try
-                    farClient.ClientCredentials.UserName.UserName = userName
-                    farClient.ClientCredentials.UserName.Password = passWord
-                    farClient.Open()
+                    probeClient.ClientCredentials.UserName.UserName = userName
+                    probeClient.ClientCredentials.UserName.Password = passWord
+                    probeClient.Open()
                 Catch ex As Exception
                     ' Only these two exception types, matched by type name, are taken as a sign
                     ' that traffic needs the custom proxy; any other failure, or a successful
@@ -269,10 +269,10 @@ Public Class PublicFunctions
                     End If
                 Finally
                     ' The probe is closed whether or not it opened; a faulted probe is aborted.
-                    If farClient.State = CommunicationState.Created Or farClient.State = CommunicationState.Opened Then
-                        farClient.Close()
+                    If probeClient.State = CommunicationState.Created Or probeClient.State = CommunicationState.Opened Then
+                        probeClient.Close()
                     Else
-                        farClient.Abort()
+                        probeClient.Abort()
                     End If
                 End Try
                 If proxyIsActive Then
