@@ -76,10 +76,9 @@ Partial Public Class UpdateLibrary
     ''' default library, loads its database and starts with drawing files selected.
     ''' </summary>
     Private Sub UpdateLibrary_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        Dim LoadingStartTime As String = DateTime.Now.ToShortTimeString
-        AssignedComponnentTypesHyd = New Collection
-        AssignedComponnentTypesPneum = New Collection
-        AssignedComponnentTypesElect = New Collection
+        AssignedComponentTypesHyd = New Collection
+        AssignedComponentTypesPneum = New Collection
+        AssignedComponentTypesElect = New Collection
         ' Turns off the cross-thread check of controls; the background worker hands its control
         ' changes to this thread (ReportProgress, BeginInvoke).
         Control.CheckForIllegalCrossThreadCalls = False
@@ -89,7 +88,6 @@ Partial Public Class UpdateLibrary
         Call GetDiskId(DiskID)
         DialogCaption = resManager.GetString("HydrawUpdateSymbolLibrary") 'Message Box Captions
         DesigntmpTableTreeVw()
-        Dim strSymbolLibraryPath As String = String.Empty
 
         'Creates a new instance of the CLibraryList class
         oLibList = New CLibraryList
