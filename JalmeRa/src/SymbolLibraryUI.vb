@@ -16,7 +16,7 @@ Imports HyDrawImportModelData
 #End Region
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Public Class SymbolLibraryUI ' Partial Class - Part I
+Partial Public Class SymbolLibraryUI
     Inherits System.Windows.Forms.UserControl
 
     'Required by the Windows Form Designer
