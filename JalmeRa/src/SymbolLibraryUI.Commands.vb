@@ -445,7 +445,7 @@ Partial Public Class SymbolLibraryUI
         ' oIsDeleted is set even when no folder is selected and the method exits.
         oIsDeleted = True
         If TreeViewHyDwExplorer.SelectedNode Is Nothing Then Exit Sub
-        If MsgBox(oResManager.GetString("AreYouSureYouWantToDeleteTheFolder") & " " & TreeViewHyDwExplorer.SelectedNode.Text & " " & oResManager.GetString("AndItsContents"), MsgBoxStyle.YesNo, DIALOUGEMESSAGE) = MsgBoxResult.Yes Then
+        If MsgBox(oResManager.GetString("AreYouSureYouWantToDeleteTheFolder") & " " & TreeViewHyDwExplorer.SelectedNode.Text & " " & oResManager.GetString("AndItsContents"), MsgBoxStyle.YesNo, DIALOGUEMESSAGE) = MsgBoxResult.Yes Then
             ' Database and file deletion run before the node leaves the tree, because
             ' DeleteFolderAndContents reads the folder IDs from this node and its children.
             ' Removing the node, at whatever depth, then drops the whole subtree from view.
@@ -489,8 +489,8 @@ Partial Public Class SymbolLibraryUI
             ' The model code is taken from column 0 of the first selected row, through the grid's
             ' column and row indexer.
             strModelCode = CType(dgvLinkedModels(0, dgvLinkedModels.SelectedRows(0).Index).Value, String)
-            If MsgBox(oResManager.GetString("ModelLinkWillBeDeletedPermanentlyClickOkToContinue"), MsgBoxStyle.OkCancel, DIALOUGEMESSAGE) = MsgBoxResult.Ok Then
-                Dim iwfid As Integer
+            If MsgBox(oResManager.GetString("ModelLinkWillBeDeletedPermanentlyClickOkToContinue"), MsgBoxStyle.OkCancel, DIALOGUEMESSAGE) = MsgBoxResult.Ok Then
+                Dim iModelCodeID As Integer
                 Dim iLib As Integer
 
                 ' The drawing name is the file name of the symbol path without its extension. For
@@ -508,11 +508,11 @@ Partial Public Class SymbolLibraryUI
                 End If
 
                 Dim oComp As New ComponentData("")
-                iwfid = oComp.getModelCodeIDbyModelCode(strModelCode)
+                iModelCodeID = oComp.getModelCodeIDbyModelCode(strModelCode)
 
                 ' The list is refreshed only when the delete reports success; on failure the grid
                 ' still shows the link.
-                If oComp.DeleteModelCodeSymbolLink(iwfid, strDrawingName, iLib) = True Then
+                If oComp.DeleteModelCodeSymbolLink(iModelCodeID, strDrawingName, iLib) = True Then
                     PopulateLinkedModelsData(CType(dgvLinkedModels.Tag, String)) 'Updates Linked Models List
 
                 End If
@@ -595,7 +595,7 @@ Partial Public Class SymbolLibraryUI
         ' exits before any deletion.
         Dim oItem As System.Windows.Forms.ListViewItem = Nothing
         If ListViewHyDwExplorer.SelectedItems.Count > 0 Then
-            If MsgBox(oResManager.GetString("AreYouSureYouWantToDeleteTheSelectedSymbol"), MsgBoxStyle.YesNo, DIALOUGEMESSAGE) = MsgBoxResult.Yes Then
+            If MsgBox(oResManager.GetString("AreYouSureYouWantToDeleteTheSelectedSymbol"), MsgBoxStyle.YesNo, DIALOGUEMESSAGE) = MsgBoxResult.Yes Then
                 oItem = ListViewHyDwExplorer.SelectedItems(0)
             Else
                 Exit Sub
@@ -757,8 +757,8 @@ Partial Public Class SymbolLibraryUI
             Dim strSymbolLibraryPath As String = String.Empty
             ' GetData returns Nothing when the payload is not of the requested type. One of these
             ' is set for a list-item drag and the other for a folder drag.
-            Dim Listview As ListViewItem = CType(e.Data.GetData(GetType(ListViewItem)), ListViewItem)
-            Dim treeview As TreeNode = CType(e.Data.GetData(GetType(TreeNode)), TreeNode)
+            Dim draggedItem As ListViewItem = CType(e.Data.GetData(GetType(ListViewItem)), ListViewItem)
+            Dim draggedNode As TreeNode = CType(e.Data.GetData(GetType(TreeNode)), TreeNode)
 
             Dim targetPoint As System.Drawing.Point = New System.Drawing.Point(e.X, e.Y)
             ' Drag coordinates are in screen space, so they are converted to tree client
@@ -776,40 +776,40 @@ Partial Public Class SymbolLibraryUI
             Dim oLibData As New LibrariesData(strSymbolLibraryPath, String.Empty)
 
 
-            If Not Listview Is Nothing Then
+            If Not draggedItem Is Nothing Then
 
                 ' A symbol dropped on the folder already selected is ignored. Otherwise its folder
                 ' is updated in the database by drawing name and the item leaves the current list.
                 If TreeViewHyDwExplorer.SelectedNode Is Nothing OrElse TreeViewHyDwExplorer.SelectedNode.Tag <> targetNode.Tag Then
 
-                    Dim strDrawingName As String = MExplorer.oUtility.GetFileName(CType(Listview.Tag, String))
+                    Dim strDrawingName As String = MExplorer.oUtility.GetFileName(CType(draggedItem.Tag, String))
                     strDrawingName = MExplorer.oUtility.GetFileNameWithOutExt(strDrawingName)
 
                     oLibData.UpdateSymbolFolder(strDrawingName, strNodeID)
-                    Me.ListViewHyDwExplorer.Items.Remove(Listview)
+                    Me.ListViewHyDwExplorer.Items.Remove(draggedItem)
                 End If
-            ElseIf Not treeview Is Nothing Then
+            ElseIf Not draggedNode Is Nothing Then
                 ' A folder dropped onto itself is ignored before the confirmation is asked.
-                If strNodeID <> treeview.Tag Then
-                    If MsgBox(oResManager.GetString("AreYouSureYouWantToMoveThe") & " " & treeview.Text & " " & oResManager.GetString("Folder"), MsgBoxStyle.YesNo, DIALOUGEMESSAGE) = MsgBoxResult.Yes Then
+                If strNodeID <> draggedNode.Tag Then
+                    If MsgBox(oResManager.GetString("AreYouSureYouWantToMoveThe") & " " & draggedNode.Text & " " & oResManager.GetString("Folder"), MsgBoxStyle.YesNo, DIALOGUEMESSAGE) = MsgBoxResult.Yes Then
                         ' A root-level target has no parent to check, so the folder is moved at
                         ' once. The node is moved in the tree first and then ChangeParentFolder
                         ' records the new parent ID.
                         If targetNode.Parent Is Nothing Then
-                            treeview.Remove()
-                            targetNode.Nodes.Add(treeview)
-                            oLibData.ChangeParentFolder(strNodeID, CType(treeview.Tag, String))
+                            draggedNode.Remove()
+                            targetNode.Nodes.Add(draggedNode)
+                            oLibData.ChangeParentFolder(strNodeID, CType(draggedNode.Tag, String))
                         Else
                             ' A target inside the dragged folder, at any depth, refuses the
                             ' move: for example folder A dropped onto A\B or onto A\B\C.
-                            If Not (targetNode.FullPath & "\").StartsWith(treeview.FullPath & "\") Then
-                                treeview.Remove()
-                                targetNode.Nodes.Add(treeview)
-                                oLibData.ChangeParentFolder(strNodeID, CType(treeview.Tag, String))
+                            If Not (targetNode.FullPath & "\").StartsWith(draggedNode.FullPath & "\") Then
+                                draggedNode.Remove()
+                                targetNode.Nodes.Add(draggedNode)
+                                oLibData.ChangeParentFolder(strNodeID, CType(draggedNode.Tag, String))
                             Else
                                 ' On refusal the drop highlight is reset before leaving, because
                                 ' the common reset at the end is skipped.
-                                MsgBox(oResManager.GetString("ParentFolderCanNotMoveToItsOwnChildFolder"), MsgBoxStyle.Information, DIALOUGEMESSAGE)
+                                MsgBox(oResManager.GetString("ParentFolderCanNotMoveToItsOwnChildFolder"), MsgBoxStyle.Information, DIALOGUEMESSAGE)
                                 oLibData.Dispose()
                                 oLibData = Nothing
                                 DragSelectedNode.ImageIndex = 0

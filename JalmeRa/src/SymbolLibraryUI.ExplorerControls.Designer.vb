@@ -16,8 +16,8 @@ Partial Class SymbolLibraryUI
         mvarParentLibraryID = 0
         mvarParentLibraryName = String.Empty
         mvarUpdatingLinkedModelList = False
-        DIALOUGEMESSAGE = "HyDraw Library Manager"
-        NodeSelectedProgramatcally = False
+        DIALOGUEMESSAGE = "HyDraw Library Manager"
+        NodeSelectedProgrammatically = False
         SearchedSymbolsViews = False
         oIsDeleted = False
         oResManager = New VestLocalization.ResManager()
@@ -32,7 +32,7 @@ Partial Class SymbolLibraryUI
         oResManager.UpdateToolTipFromResourseFile(Me.Controls, ToolTip1)
         ToolTip1.SetToolTip(butManageLibrary, oResManager.GetString("ManageSymbolLibrary"))
         ToolTip1.SetToolTip(btnSelectDate, oResManager.GetString("SelectModifiedDate"))
-        DIALOUGEMESSAGE = oResManager.GetString("HydrawLibraryManager")
+        DIALOGUEMESSAGE = oResManager.GetString("HydrawLibraryManager")
     End Sub
 
     Friend WithEvents SplitContainerListView As System.Windows.Forms.SplitContainer

@@ -84,7 +84,7 @@ Partial Public Class SymbolLibraryUI
     Private Sub tsbConfigureDCValve_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbConfigureDCValve.Click, tsmConfigureAddDCValeSymbol.Click
         Dim oSymbolBuilder As CSymbolBuilder
         Dim strLibraryname As String
-        Dim strLiraryIRN As String = String.Empty
+        Dim strLibraryIRN As String = String.Empty
         Dim strDatabase As String = String.Empty
         If TreeViewHyDwExplorer.SelectedNode Is Nothing Then
             MsgBox(oResManager.GetString("SelectFolderToAddSymbol"), MsgBoxStyle.OkOnly, Me.ParentForm.Text)
@@ -93,7 +93,7 @@ Partial Public Class SymbolLibraryUI
         ' Only the library IRN is used below; the database name filled in alongside it is not used
         ' in this method.
         strLibraryname = mvarCurrentLibraryName
-        GetDatabaseNamebyLibraryName(strLibraryname, strDatabase, strLiraryIRN)
+        GetDatabaseNamebyLibraryName(strLibraryname, strDatabase, strLibraryIRN)
 
         Dim bIsOkClicked As Boolean
         bIsOkClicked = False
@@ -111,7 +111,7 @@ Partial Public Class SymbolLibraryUI
             ' The selected node's Tag holds the folder ID. After ClassInitialise returns,
             ' IsOkClicked tells whether the user confirmed, and only then is the folder's page
             ' reloaded.
-            oSymbolBuilder.ClassInitialise(TreeViewHyDwExplorer.SelectedNode.Tag, strLiraryIRN, strLibraryname)
+            oSymbolBuilder.ClassInitialise(TreeViewHyDwExplorer.SelectedNode.Tag, strLibraryIRN, strLibraryname)
 
             If oSymbolBuilder.IsOkClicked Then
                 Call ViewPageDetails(TreeViewHyDwExplorer.SelectedNode.Tag)
@@ -120,7 +120,7 @@ Partial Public Class SymbolLibraryUI
             oSymbolBuilder = Nothing
 
         Catch ex As Exception
-            MsgBox(oResManager.GetString("UnableToOpenVisio") & ControlChars.NewLine & oResManager.GetString("ThisFeatureRequiresMicrosoftVisio"), MsgBoxStyle.OkOnly, DIALOUGEMESSAGE)
+            MsgBox(oResManager.GetString("UnableToOpenVisio") & ControlChars.NewLine & oResManager.GetString("ThisFeatureRequiresMicrosoftVisio"), MsgBoxStyle.OkOnly, DIALOGUEMESSAGE)
         End Try
     End Sub
     Private Sub tsmEditComponentType_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmEditComponentType.Click
@@ -141,7 +141,7 @@ Partial Public Class SymbolLibraryUI
     ''' without reloading it.
     ''' </summary>
     Private Sub tsmMoveUp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmMoveUp.Click, tsbMoveUp.Click
-        NodeSelectedProgramatcally = True
+        NodeSelectedProgrammatically = True
         If TreeViewHyDwExplorer.SelectedNode IsNot Nothing Then
             Dim datBasePath As String = GetDataBasePathByLibraryName(mvarCurrentLibraryName)
             Dim prevNode As TreeNode = TreeViewHyDwExplorer.SelectedNode.PrevNode
@@ -175,11 +175,11 @@ Partial Public Class SymbolLibraryUI
                 TreeViewHyDwExplorer.SelectedNode = dragNode
             End If
         End If
-        NodeSelectedProgramatcally = False
+        NodeSelectedProgrammatically = False
     End Sub
 
     Private Sub tsmMoveDown_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmMoveDown.Click, tsbMoveDown.Click
-        NodeSelectedProgramatcally = True
+        NodeSelectedProgrammatically = True
         If TreeViewHyDwExplorer.SelectedNode IsNot Nothing Then
             Dim datBasePath As String = GetDataBasePathByLibraryName(mvarCurrentLibraryName)
             Dim nextNode As TreeNode = TreeViewHyDwExplorer.SelectedNode.NextNode
@@ -204,7 +204,7 @@ Partial Public Class SymbolLibraryUI
                 TreeViewHyDwExplorer.SelectedNode = dragNode
             End If
         End If
-        NodeSelectedProgramatcally = False
+        NodeSelectedProgrammatically = False
     End Sub
 
     Private Sub lblResultStatus_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblResultStatus.MouseUp
@@ -217,32 +217,32 @@ Partial Public Class SymbolLibraryUI
     End Sub
     Private Sub ImportModelDataLinkToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImportModelDataLinkToolStripMenuItem.Click, _
          ImportModelDataLinkToolStripMenuItem1.Click
-        Dim SelectedSymbolTable As String = String.Empty
-        Dim oSymbolDrawingName As String = String.Empty
-        Dim oSelectedSymbolLibraryName As String = String.Empty
+        Dim strComponentType As String = String.Empty
+        Dim strPath As String = String.Empty
+        Dim strSymbolType As String = String.Empty
         Dim strDatabase As String = String.Empty
-        Dim strLiraryIRN As String = String.Empty
+        Dim strLibraryIRN As String = String.Empty
         Dim strLibraryname As String = mvarCurrentLibraryName
 
         ' Models are linked under the parent library when one exists, so the lookup and the
         ' linking below use the same library.
-        Dim mvarLibraryID_ As Integer = mvarCurrentLibraryID
+        Dim iLibraryID As Integer = mvarCurrentLibraryID
         If mvarParentLibraryID > 0 Then
             strLibraryname = mvarParentLibraryName
-            mvarLibraryID_ = mvarParentLibraryID
+            iLibraryID = mvarParentLibraryID
         End If
 
-        GetDatabaseNamebyLibraryName(strLibraryname, strDatabase, strLiraryIRN)
-        ' The symbol key in the grid Tag is looked up to fill in the symbol's library name and
-        ' table. These choose the application ID and the table that the import dialog works on.
-        GetSymbolDetailsByDrawingName(strLiraryIRN, dgvLinkedModels.Tag, oSymbolDrawingName, oSelectedSymbolLibraryName, SelectedSymbolTable)
+        GetDatabaseNamebyLibraryName(strLibraryname, strDatabase, strLibraryIRN)
+        ' The symbol key in the grid Tag is looked up to fill in the symbol's path, symbol type and
+        ' component type. The symbol type gives the application ID; the import dialog gets the component type.
+        GetSymbolDetailsByDrawingName(strLibraryIRN, dgvLinkedModels.Tag, strPath, strSymbolType, strComponentType)
         Dim datGen As New HyDrawGenData("")
-        Dim intApplicationID As Integer = datGen.GetApplicationID(oSelectedSymbolLibraryName)
+        Dim intApplicationID As Integer = datGen.GetApplicationID(strSymbolType)
         datGen.Dispose()
         datGen = Nothing
         Try
             HyDraw_ImportModelData.ImportfromExcel.SetResourceManager(oResManager)
-            Dim oImportModel As New HyDraw_ImportModelData.ImportfromExcel(intApplicationID, SelectedSymbolTable, True, True)
+            Dim oImportModel As New HyDraw_ImportModelData.ImportfromExcel(intApplicationID, strComponentType, True, True)
             oImportModel.ShowDialog()
             ' If NewModelCodeIDArray is Nothing or throws, nothing is linked and the grid is left
             ' as it is.
@@ -253,7 +253,7 @@ Partial Public Class SymbolLibraryUI
                     ' Each newly imported model code ID is linked to the shown symbol, and the
                     ' grid is refreshed once after all links are made.
                     For i As Integer = 0 To NewModelCodeIDs.Length - 1
-                        dat.LinkComponentToSymbol(dgvLinkedModels.Tag, NewModelCodeIDs(i), mvarLibraryID_)
+                        dat.LinkComponentToSymbol(dgvLinkedModels.Tag, NewModelCodeIDs(i), iLibraryID)
                     Next
                     dat.Dispose()
                     dat = Nothing
@@ -313,11 +313,11 @@ Partial Public Class SymbolLibraryUI
     Private Sub tsmCopyAllLink_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmCopyAllLink.Click
         ' The file name of the grid Tag without its extension is the key that the linked models
         ' are looked up by.
-        Dim db As String = MExplorer.oUtility.GetFileName(dgvLinkedModels.Tag)
-        db = MExplorer.oUtility.GetFileNameWithOutExt(db)
+        Dim strDrawingName As String = MExplorer.oUtility.GetFileName(dgvLinkedModels.Tag)
+        strDrawingName = MExplorer.oUtility.GetFileNameWithOutExt(strDrawingName)
 
         Dim pComp As New ComponentData("")
-        Dim CopiedSymbolList As DataTable = pComp.GetModelDataLinkedToSymbol(db, mvarCurrentLibraryID)
+        Dim CopiedSymbolList As DataTable = pComp.GetModelDataLinkedToSymbol(strDrawingName, mvarCurrentLibraryID)
 
         ' Only a non-empty table is put on the clipboard, under the custom format "CopieData".
         ' When the symbol has no links, the clipboard is left untouched.
@@ -340,14 +340,14 @@ Partial Public Class SymbolLibraryUI
         If CopyData Is Nothing Then Exit Sub
         ' Copying reads links under the current library ID, while pasting writes them under the
         ' parent library ID when one exists.
-        Dim mvarLibID_ As Integer = mvarCurrentLibraryID
-        If mvarParentLibraryID > 0 Then mvarLibID_ = mvarParentLibraryID
+        Dim iLibraryID As Integer = mvarCurrentLibraryID
+        If mvarParentLibraryID > 0 Then iLibraryID = mvarParentLibraryID
 
         Dim pComp As New ComponentData("")
         For i As Integer = 0 To CopyData.Rows.Count - 1
             ' The first column of the copied table holds the model code ID.
             ModelCodeID = CopyData.Rows(i).Item(0)
-            pComp.LinkComponentToSymbol(dgvLinkedModels.Tag, ModelCodeID, mvarLibID_)
+            pComp.LinkComponentToSymbol(dgvLinkedModels.Tag, ModelCodeID, iLibraryID)
         Next
         pComp.Dispose()
         pComp = Nothing
@@ -449,7 +449,7 @@ Partial Public Class SymbolLibraryUI
                 Dim ResultStatusText As String = oResManager.GetString("ThereAre") & " " & searchedSymbols.Rows.Count & _
                 " " & oResManager.GetString("SymbolsMatchingToSearchCriteria")
                 ResultStatusText = ResultStatusText & Environment.NewLine & oResManager.GetString("First1000ItemsAreDisplayedRefineTheSearchCriteriaForMoreAccurateResult")
-                MsgBox(ResultStatusText, MsgBoxStyle.OkOnly, DIALOUGEMESSAGE)
+                MsgBox(ResultStatusText, MsgBoxStyle.OkOnly, DIALOGUEMESSAGE)
                 SearchedSymbolsViews = True
                 ShowSymbols(searchedSymbols, 1000)
             Else
@@ -458,7 +458,7 @@ Partial Public Class SymbolLibraryUI
             End If
 
         Else
-            MsgBox(oResManager.GetString("SearchIsCompleteThereIsNoResultToDisplay") & Environment.NewLine & oResManager.GetString("ChangeTheSearchCriteriaAndTryAgain"), MsgBoxStyle.OkOnly, DIALOUGEMESSAGE)
+            MsgBox(oResManager.GetString("SearchIsCompleteThereIsNoResultToDisplay") & Environment.NewLine & oResManager.GetString("ChangeTheSearchCriteriaAndTryAgain"), MsgBoxStyle.OkOnly, DIALOGUEMESSAGE)
             ListViewHyDwExplorer.Items.Clear()
         End If
         ' The tree selection is cleared so that the listed results are not tied to any folder.
@@ -554,8 +554,8 @@ Partial Public Class SymbolLibraryUI
     Private Sub TreeViewHyDwExplorer_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeViewHyDwExplorer.NodeMouseClick
         ' The flag is cleared before loading, so each time it is set leads to at most one page
         ' load. Any load failure is shown with the parent form's title.
-        If NodeSelectedProgramatcally Then
-            NodeSelectedProgramatcally = False
+        If NodeSelectedProgrammatically Then
+            NodeSelectedProgrammatically = False
             Try
                 ViewPageDetails(e.Node.Tag)
                 tsbAddNewSymbol.Enabled = True
@@ -686,8 +686,8 @@ Partial Public Class SymbolLibraryUI
             ' is written to this property.
             Dim field As String = "ProductionTestTime"
             Using pModCom As New ComponentData("")
-                For Each name As DataGridViewRow In dgvLinkedModels.Rows
-                    Dim val As String = name.Cells(0).Value
+                For Each row As DataGridViewRow In dgvLinkedModels.Rows
+                    Dim val As String = row.Cells(0).Value
                     Dim Modelid As String = pModCom.getModelCodeIDbyModelCode(val)
                     Call pModCom.UpdatePropertyValue(field, Modelid, 180)
                 Next

@@ -63,9 +63,9 @@ Partial Public Class SymbolLibraryUI
             mvarCurrentLibraryID = oGen.GetLibraryID(mvarCurrentLibraryName)
             mvarParentLibraryID = oGen.GetParentLibraryID(mvarCurrentLibraryID)
             mvarParentLibraryName = oGen.GetLibraryName(mvarParentLibraryID)
-            ' SymbolUsedInChildLibraries reads ChildLibrarygNames, so the list is refreshed every
+            ' SymbolUsedInChildLibraries reads ChildLibraryNames, so the list is refreshed every
             ' time the library changes.
-            ChildLibrarygNames = oGen.GetChildLibraryNames(mvarCurrentLibraryID)
+            ChildLibraryNames = oGen.GetChildLibraryNames(mvarCurrentLibraryID)
             ' The data object is disposed as soon as the four lookups finish, before any UI work
             ' starts.
             oGen.Dispose()
@@ -183,7 +183,7 @@ Partial Public Class SymbolLibraryUI
         End If
     End Sub
     ''' <summary>
-    ''' Checks each child library's database, in the order of ChildLibrarygNames, for the drawing
+    ''' Checks each child library's database, in the order of ChildLibraryNames, for the drawing
     ''' name and returns True at the first hit. A child whose database file does not exist is
     ''' skipped rather than treated as an error. An empty child list gives False. Each LibrariesData
     ''' is disposed before the next one is opened.
@@ -191,7 +191,7 @@ Partial Public Class SymbolLibraryUI
     Public Function SymbolUsedInChildLibraries(ByVal DrawingName As String) As Boolean
         Dim BDPath As String = String.Empty
         Dim BDName As String = String.Empty
-        For Each ChildlibraryName As String In ChildLibrarygNames
+        For Each ChildlibraryName As String In ChildLibraryNames
             ' BDPath is read right after this call, so the call fills it through its arguments;
             ' BDName is not used.
             MExplorer.GetDatabaseNamebyLibraryName(ChildlibraryName, BDName, BDPath)
@@ -257,7 +257,7 @@ Partial Public Class SymbolLibraryUI
     Private Sub ShowSymbols(ByVal SymbolsDataTable As DataTable, Optional ByVal numberofSymbolsToShow As Integer = 0)
         Dim DrawingName As String
         Dim DrawingPath As String
-        Dim intDisplayOder As Integer
+        Dim intDisplayOrder As Integer
         Dim lvItemCounter As Integer = -1
         Dim oDwSearchList As New CSymbolList
         Dim DwDescription As String = String.Empty
@@ -279,16 +279,16 @@ Partial Public Class SymbolLibraryUI
                     DrawingPath = ""
                 End Try
                 Try
-                    intDisplayOder = SymbolsDataTable.Rows(i)("DisplayOrder")
+                    intDisplayOrder = SymbolsDataTable.Rows(i)("DisplayOrder")
                 Catch ex As Exception
-                    intDisplayOder = 0
+                    intDisplayOrder = 0
                 End Try
                 ' The counter starts at -1, so the first row lands at index 0 of the symbol list
                 ' and stays aligned with the row index.
                 lvItemCounter += 1
                 oDwSearchList.DrawingName(lvItemCounter) = DrawingName
                 oDwSearchList.DrawingPath(lvItemCounter) = DrawingPath
-                oDwSearchList.DisplayOrder(lvItemCounter) = intDisplayOder
+                oDwSearchList.DisplayOrder(lvItemCounter) = intDisplayOrder
             Next
             MExplorer.PopulateLVWithModelCode(oDwSearchList, ListViewHyDwExplorer, mvarCurrentLibraryName, False)
             If IsVISIOVersion = True Then
@@ -330,7 +330,7 @@ Partial Public Class SymbolLibraryUI
             Else
                 tsbMoveDown.Enabled = True
             End If
-            If NodeSelectedProgramatcally = True Then
+            If NodeSelectedProgrammatically = True Then
                 Exit Sub
             End If
             ' Each node's Tag holds its folder ID as text. It is parsed here and kept in
@@ -400,18 +400,18 @@ Partial Public Class SymbolLibraryUI
         Dim BDPath As String = String.Empty
         MExplorer.GetDatabaseNamebyLibraryName(mvarCurrentLibraryName, BDPath, BDname)
         ' Search results are not tied to the selected folder, so the symbol's node ID is looked up
-        ' and the matching tree node is selected. NodeSelectedProgramatcally is raised first so
+        ' and the matching tree node is selected. NodeSelectedProgrammatically is raised first so
         ' AfterSelect does not reload the list and wipe the search results.
         If SearchedSymbolsViews = True Then
             Dim oClibData As New HyDrawDataManger.LibrariesData(BDname, String.Empty)
-            Dim mvarNodeID As Integer = oClibData.GetSymbolNodeID(symbolName)
+            Dim iNodeID As Integer = oClibData.GetSymbolNodeID(symbolName)
             oClibData.Dispose()
             oClibData = Nothing
             ' Top-level nodes are compared directly; any other branch is searched by
             ' SelectNodeByTag.
             For Each mainNode As TreeNode In TreeViewHyDwExplorer.Nodes
-                If mainNode.Tag = mvarNodeID Then
-                    NodeSelectedProgramatcally = True
+                If mainNode.Tag = iNodeID Then
+                    NodeSelectedProgrammatically = True
                     If TreeViewHyDwExplorer.SelectedNode Is Nothing Then
                         mainNode.TreeView.SelectedNode = mainNode
                         Exit For
@@ -422,7 +422,7 @@ Partial Public Class SymbolLibraryUI
                         Exit For
                     End If
                 Else
-                    SelectNodeByTag(mainNode, mvarNodeID)
+                    SelectNodeByTag(mainNode, iNodeID)
                 End If
             Next
         End If
@@ -457,13 +457,13 @@ Partial Public Class SymbolLibraryUI
     End Sub
     ''' <summary>
     ''' Searches node and then its descendants, depth first, for the node whose Tag equals the given
-    ''' tag. It selects that node unless it is already selected. NodeSelectedProgramatcally is set
+    ''' tag. It selects that node unless it is already selected. NodeSelectedProgrammatically is set
     ''' first so AfterSelect only updates the move buttons. Returns True when node itself matches.
     ''' </summary>
     Private Function SelectNodeByTag(ByVal node As TreeNode, ByVal Tag As String) As Boolean
 
         If node.Tag = Tag Then
-            NodeSelectedProgramatcally = True
+            NodeSelectedProgrammatically = True
             If TreeViewHyDwExplorer.SelectedNode Is Nothing Then
                 node.TreeView.SelectedNode = node
             ElseIf TreeViewHyDwExplorer.SelectedNode.Equals(node) = False Then
@@ -550,7 +550,7 @@ Partial Public Class SymbolLibraryUI
     ''' The insertion mark set in DragOver gives the drop position; -1 means no item was near, and
     ''' the drop is ignored, as is a drop of anything but a list item (a folder, a file or text).
     ''' A mark after the item moves the index one right. A clone is inserted
-    ''' before the original is removed, then UpdateDispalyOrder saves the positions. For example,
+    ''' before the original is removed, then UpdateDisplayOrder saves the positions. For example,
     ''' dragging item 0 to after item 2 inserts at 3, and removing the original leaves the item at
     ''' 2.
     ''' </summary>
@@ -567,14 +567,14 @@ Partial Public Class SymbolLibraryUI
         Dim draggedItem As ListViewItem = e.Data.GetData(GetType(ListViewItem))
         ListViewHyDwExplorer.Items.Insert(insertIndex, CType(draggedItem.Clone, ListViewItem))
         ListViewHyDwExplorer.Items.Remove(draggedItem)
-        UpdateDispalyOrder()
+        UpdateDisplayOrder()
     End Sub
     ''' <summary>
     ''' Writes each item's list position as its display order, starting at 0. The drawing name is
     ''' the last path segment of the Tag up to its first dot, so a tag ending in Valve.gif updates
     ''' Valve. Every item is rewritten on each drop, not only the moved one.
     ''' </summary>
-    Private Sub UpdateDispalyOrder()
+    Private Sub UpdateDisplayOrder()
         Dim BDPath As String = String.Empty
         Dim BDname As String = String.Empty
         MExplorer.GetDatabaseNamebyLibraryName(mvarCurrentLibraryName, BDname, BDPath)
@@ -582,8 +582,8 @@ Partial Public Class SymbolLibraryUI
         For i As Integer = 0 To ListViewHyDwExplorer.Items.Count - 1
             Dim DrawingPath As String = ListViewHyDwExplorer.Items(i).Tag
             Dim lvTagI() As String = DrawingPath.Split("\")
-            Dim Imagenmae() As String = lvTagI(lvTagI.Length - 1).Split(".")
-            Dim DrawingName As String = Imagenmae(0)
+            Dim ImageName() As String = lvTagI(lvTagI.Length - 1).Split(".")
+            Dim DrawingName As String = ImageName(0)
             oLibData.UpdateDisplayOrder(i, DrawingName)
         Next
         oLibData.Dispose()

@@ -75,7 +75,7 @@ Partial Public Class SymbolLibraryUI
     ''' Despite the upper-case name, this is a private instance field and not a constant, so each
     ''' control instance keeps its own value and the value can be reassigned at any time.
     ''' </summary>
-    Private DIALOUGEMESSAGE As String
+    Private DIALOGUEMESSAGE As String
 
     ''' <summary>
     ''' Stays Nothing until a TreeNode is stored here, so any code that reads it must allow for that
@@ -83,14 +83,14 @@ Partial Public Class SymbolLibraryUI
     ''' </summary>
     Private DragSelectedNode As TreeNode
 
-    Private NodeSelectedProgramatcally As Boolean ' is set true when the window is open the first time as a trick for to skip  one if statement initially 
+    Private NodeSelectedProgrammatically As Boolean ' is set true when the window is open the first time as a trick for to skip  one if statement initially 
 
     Private SearchedSymbolsViews As Boolean 'To check wheather search in done and showing ListOf symbols on ListView
 
     Private ParentLibraryDrawingNames As Collection ' A collection of the ComponentName in the Parent Library of the current visible library 
 
     ' A collection of the ComponentName in all non parents Libraries below the current Library If empty parent is the lowest library and has no child
-    Private ChildLibrarygNames As Collection
+    Private ChildLibraryNames As Collection
     'Var for tracking changes in the list of deleted symbols.
     Private oIsDeleted As Boolean
     ''' <summary>
