@@ -52,7 +52,7 @@ Public Class ComponentLibraryManager
         SymbolLibraryUI1.ShowTreview()
 
     End Sub
-    Private Sub ComonentLibraryManager_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub ComponentLibraryManager_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' A False result from the save step sets Cancel, so the window stays open and the user
         ' remains in the manager.
         If SymbolLibraryUI1.SaveModelDataChanges = False Then

@@ -61,7 +61,7 @@ Public Class ImportSymbol
         lblParentLibrary.Text = mvarLibraryName
         'populate libraries and folders
         '------------------------------------
-        PupulateLibrary()
+        PopulateLibrary()
         tsbAddSymbols.Enabled = False
         tsmAddSymbols.Enabled = False
         tsbRemove.Enabled = False
@@ -69,7 +69,7 @@ Public Class ImportSymbol
     End Sub
 
     ''' <summary>
-    ''' ParentLibrary must not be Nothing, because PupulateLibrary calls Trim on it. Control texts,
+    ''' ParentLibrary must not be Nothing, because PopulateLibrary calls Trim on it. Control texts,
     ''' including context menu items, are localised right after InitializeComponent so the resource
     ''' lookup sees the designer-created controls.
     ''' </summary>
@@ -82,7 +82,7 @@ Public Class ImportSymbol
         oResManager.UpdateContexControls(ContextMenuSymbols)
     End Sub
 
-    Public Sub PupulateLibrary()
+    Public Sub PopulateLibrary()
         Dim LibraryId As Integer
         Dim GenDB As New HyDrawDataManger.HyDrawGenData("")
         LibraryId = GenDB.GetLibraryID(mvarLibraryName)
@@ -112,11 +112,11 @@ Public Class ImportSymbol
     ''' disabled again.
     ''' </summary>
     Public Sub ViewPageDetails(ByVal NodeID As Integer)
+        Dim tmpDataLibrary As String = String.Empty
         Dim tmpDBPath As String = String.Empty
-        Dim tmpCatalogueName As String = String.Empty
-        GetDatabaseNamebyLibraryName(mvarLibraryName, tmpDBPath, tmpCatalogueName)
+        GetDatabaseNamebyLibraryName(mvarLibraryName, tmpDataLibrary, tmpDBPath)
         Dim MLibHyDraw As HyDrawDataManger.LibrariesData
-        MLibHyDraw = New HyDrawDataManger.LibrariesData(tmpCatalogueName, String.Empty)
+        MLibHyDraw = New HyDrawDataManger.LibrariesData(tmpDBPath, String.Empty)
         Dim MyDTable As DataTable
         MyDTable = MLibHyDraw.GetSymbolListForNodeID(NodeID)
         ShowSymbols(MyDTable)
@@ -133,7 +133,7 @@ Public Class ImportSymbol
     Private Sub ShowSymbols(ByVal SymbolsDataTable As DataTable, Optional ByVal numberofSymbolsToShow As Integer = 0)
         Dim Item As Integer = -1
         Dim MSymbolList As CSymbolList = New CSymbolList
-        Dim ModelCode As String
+        Dim DrawingName As String
         Dim DisplayName As String = String.Empty
         Dim DisplayOrder As Integer
         If numberofSymbolsToShow = 0 Then numberofSymbolsToShow = SymbolsDataTable.Rows.Count
@@ -142,16 +142,16 @@ Public Class ImportSymbol
             For I = 0 To numberofSymbolsToShow - 1
 
                 Try
-                    ModelCode = SymbolsDataTable.Rows(I)("DrawingName")
+                    DrawingName = SymbolsDataTable.Rows(I)("DrawingName")
                 Catch ex As Exception
-                    ModelCode = ""
+                    DrawingName = ""
                 End Try
 
-                Dim ModelCodePath As String
+                Dim DrawingPath As String
                 Try
-                    ModelCodePath = SymbolsDataTable.Rows(I)("Path")
+                    DrawingPath = SymbolsDataTable.Rows(I)("Path")
                 Catch ex As Exception
-                    ModelCodePath = ""
+                    DrawingPath = ""
                 End Try
 
                 Try
@@ -161,8 +161,8 @@ Public Class ImportSymbol
                 End Try
                 ' Item runs 0, 1, 2 and so on, giving each row its own slot in the CSymbolList.
                 Item = Item + 1
-                MSymbolList.DrawingName(Item) = ModelCode
-                MSymbolList.DrawingPath(Item) = ModelCodePath
+                MSymbolList.DrawingName(Item) = DrawingName
+                MSymbolList.DrawingPath(Item) = DrawingPath
                 MSymbolList.DisplayOrder(Item) = DisplayOrder
 
             Next

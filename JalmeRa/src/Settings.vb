@@ -58,7 +58,7 @@ Public Class Settings
 
         ' Internet settings are checked first, so a bad proxy entry stops the OK action before any
         ' library folder is inspected or migrated.
-        If ValidateInternetConSettinsData() = False Then
+        If ValidateInternetConSettingsData() = False Then
             Exit Sub
         End If
 
@@ -572,7 +572,7 @@ Public Class Settings
     ''' and a port needs a host, so host "proxy" with port "80a" fails the IsNumeric test. With
     ''' authentication on, both user name and password are required.
     ''' </summary>
-    Private Function ValidateInternetConSettinsData() As Boolean
+    Private Function ValidateInternetConSettingsData() As Boolean
         If Me.RadProxy.Checked = True Then
             'host and port validation
             If Me.TxtHost.Text.Trim = "" Then

@@ -261,7 +261,7 @@ Public Class fManageSymbolLibrary
     ''' The designer gives this button DialogResult OK, so the dialog ends with OK. FormClosed then
     ''' disposes the data object.
     ''' </summary>
-    Private Sub ButtonOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonCancel.Click
+    Private Sub ButtonCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonCancel.Click
         Me.Close()
     End Sub
 

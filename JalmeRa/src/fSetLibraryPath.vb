@@ -209,7 +209,7 @@ Public Class fSetLibraryPath
     ''' Any exception from CUtility is swallowed, so boxes filled before the failure keep their
     ''' values and the rest stay empty.
     ''' </summary>
-    Private Sub fOptions_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub fSetLibraryPath_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Dim utility As CUtility = New CUtility
             TextCompDataPath.Text = utility.DataPath
