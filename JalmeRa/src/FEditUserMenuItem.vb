@@ -82,7 +82,7 @@ Public Class FEditUserMenuItem
         Dim mLibraryDataBase As String
         ' Trimmed, so a name of only spaces counts as empty.
         FolderName = TextBoxName.Text.Trim()
-        Dim Libdate As LibrariesData
+        Dim LibData As LibrariesData
         If FolderName = "" Then
             MsgBox(oResManager.GetString("EnterFolderName"), MsgBoxStyle.OkOnly, Me.Text)
             TextBoxName.Focus()
@@ -96,33 +96,33 @@ Public Class FEditUserMenuItem
         mLibraryDataBase = String.Empty
         ' The mLibraryDataBase left by this call is the database that LibrariesData opens below.
         GetDatabaseNamebyLibraryName(mvarLibraryName, mLibraryPath, mLibraryDataBase)
-        Libdate = New LibrariesData(mLibraryDataBase, String.Empty)
+        LibData = New LibrariesData(mLibraryDataBase, String.Empty)
         'Check whether the folder name already exists
         ErrorStr = String.Empty
 
         ' A clash ends with Abort, like the empty-name case, so the caller can tell a rejected
         ' name apart.
-        If Libdate.IsMenuItemExist(mvarParentNodeID, mvarNodeID, FolderName) Then
+        If LibData.IsMenuItemExist(mvarParentNodeID, mvarNodeID, FolderName) Then
             MsgBox(oResManager.GetString("FolderNameAlreadyExists"),
                     MsgBoxStyle.OkOnly, Me.Text)
             TextBoxName.Focus()
-            Libdate.Dispose()
+            LibData.Dispose()
             Me.DialogResult = System.Windows.Forms.DialogResult.Abort
-            Libdate = Nothing
+            LibData = Nothing
             Exit Sub
         End If
 
         ' On failure DialogResult is not changed, so the button's OK result still closes the form
         ' while IsButtonOKClicked stays False.
-        If Not Libdate.EditMenuItem(mvarNodeID, FolderName) Then
+        If Not LibData.EditMenuItem(mvarNodeID, FolderName) Then
             MsgBox(ErrorStr, MsgBoxStyle.OkOnly, Me.Text)
-            Libdate.Dispose()
-            Libdate = Nothing
+            LibData.Dispose()
+            LibData = Nothing
             Exit Sub
         End If
 
-        Libdate.Dispose()
-        Libdate = Nothing
+        LibData.Dispose()
+        LibData = Nothing
         IsButtonOKClicked = True
         Me.Close()
     End Sub

@@ -65,8 +65,8 @@ Public Class FNewUserMenuItem
     Private Sub ButtonOK_Click(ByVal sender As System.Object, _
        ByVal e As System.EventArgs) Handles ButtonOK.Click
         Dim strMsg As String
-        Dim strDatabaseName As String
-        Dim strFirstPartOfProjectManagerName As String
+        Dim strDataLibrary As String
+        Dim strDatabasePath As String
         ' Trimming makes a name made only of spaces count as empty and keeps surrounding spaces
         ' out of the stored name.
         Dim strNodeName As String = Me.TextBoxNodeName.Text.Trim
@@ -77,35 +77,35 @@ Public Class FNewUserMenuItem
             TextBoxNodeName.Focus()
             Exit Sub
         End If
-        strDatabaseName = String.Empty
-        strFirstPartOfProjectManagerName = String.Empty
+        strDataLibrary = String.Empty
+        strDatabasePath = String.Empty
         ' Resolves the library name to the prefix that LibrariesData is built with; both strings
         ' start empty before the call.
         Call MExplorer.GetDatabaseNamebyLibraryName(mvarLibraryName, _
-                                                   strDatabaseName, _
-                                                   strFirstPartOfProjectManagerName)
-        Dim ole1LDataManger As New HyDrawDataManger.LibrariesData(strFirstPartOfProjectManagerName, String.Empty)
+                                                   strDataLibrary, _
+                                                   strDatabasePath)
+        Dim oLibData As New HyDrawDataManger.LibrariesData(strDatabasePath, String.Empty)
          strMsg = String.Empty
         ' Checked before adding, so a clash shows a message and leaves the dialog open for another
         ' name.
-        If ole1LDataManger.IsMenuItemExist(mvarParentNodeID, strNodeName) Then
+        If oLibData.IsMenuItemExist(mvarParentNodeID, strNodeName) Then
             MsgBox(oResManager.GetString("FolderNameAlreadyExistsEnterADifferentName"), , Me.Text)
             TextBoxNodeName.Focus()
-            ole1LDataManger.Dispose()
-            ole1LDataManger = Nothing
+            oLibData.Dispose()
+            oLibData = Nothing
             Exit Sub
         End If
-        If ole1LDataManger.AddMenuItem(mvarParentNodeID, strNodeName) = False Then
+        If oLibData.AddMenuItem(mvarParentNodeID, strNodeName) = False Then
             MsgBox(strMsg, , Me.Text)
-            ole1LDataManger.Dispose()
-            ole1LDataManger = Nothing
+            oLibData.Dispose()
+            oLibData = Nothing
             Exit Sub
         End If
         ' AddMenuItem gives back no ID, so the folder is looked up again by parent and name, which
         ' the duplicate check above keeps unambiguous.
-        mvarNodeID = ole1LDataManger.GetMenuItemID(mvarParentNodeID, strNodeName)
-        ole1LDataManger.Dispose()
-        ole1LDataManger = Nothing
+        mvarNodeID = oLibData.GetMenuItemID(mvarParentNodeID, strNodeName)
+        oLibData.Dispose()
+        oLibData = Nothing
 
         ' The caller reads NodeID only after an OK result; closing with Cancel leaves it at 0.
         Me.DialogResult = Windows.Forms.DialogResult.OK
