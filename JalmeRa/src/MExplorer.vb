@@ -334,11 +334,7 @@ Module MExplorer
     ''' only the Data Source.
     ''' </summary>
     Public Function GetAccessConnectionStringOleDb(LibraryPath As String) As String
-        Dim ConnectionString As String
-
-        ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & LibraryPath & ";"
-
-        Return ConnectionString
+        Return "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & LibraryPath & ";"
     End Function
 
     ''' <summary>
