@@ -317,7 +317,7 @@ Public Class CLibraryList
     ''' Returns the full menu-data database path built in AddMenuData for the first row whose ID
     ''' matches.
     ''' </summary>
-    Public ReadOnly Property GetDatatPathByLibraryID(ByVal LibraryID As Integer) As String
+    Public ReadOnly Property GetDataPathByLibraryID(ByVal LibraryID As Integer) As String
         Get
             For i = 0 To mvarLibraryId.Count - 1
                 If mvarLibraryId(i) = LibraryID Then

@@ -152,7 +152,7 @@ Partial Public Class SymbolLibraryUI
     ''' <summary>
     ''' Display link existing model window.
     ''' </summary>
-    Private Sub tsbLinksModel_ButtonClick(sender As Object, e As EventArgs) Handles tsbLinkModel.ButtonClick, tsmLinkExistingModel.Click, LinkAnExistingModeldropdwn.Click
+    Private Sub tsbLinkModel_ButtonClick(sender As Object, e As EventArgs) Handles tsbLinkModel.ButtonClick, tsmLinkExistingModel.Click, LinkAnExistingModeldropdwn.Click
         ' When the current library has a parent library (mvarParentLibraryID > 0), links are made
         ' against the parent's name, because models are linked at the parent level.
         Dim strSelectedLibrary As String = mvarCurrentLibraryName

@@ -110,12 +110,12 @@ Public Class fManageSymbolLibrary
     ''' The trimmed name must be non-blank and not already known to isLibraryExist. Otherwise a
     ''' message is shown and focus returns to the name box.
     ''' </summary>
-    Private Sub ButtAddNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAddNew.Click
+    Private Sub ButtonAddNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAddNew.Click
         If (Me.TextBoxLibraryName.Text.Trim <> String.Empty) Then
             If (oJalnoVikGenData.isLibraryExist(Me.TextBoxLibraryName.Text.Trim) = False) Then
                 Dim lParentLibID As Integer = MExplorer.myLibrary.GetLibraryIDByName(Me.comboParentLibrary.Text)
                 Dim sParentDirPath As String = MExplorer.myLibrary.GetLibraryPathByLibraryID(lParentLibID)
-                Dim sDataPath As String = MExplorer.myLibrary.GetDatatPathByLibraryID(lParentLibID)
+                Dim sDataPath As String = MExplorer.myLibrary.GetDataPathByLibraryID(lParentLibID)
                 Dim sMfg As String = String.Empty
                 If Me.comboManufacturers.Text Is Nothing Then
                     sMfg = Me.comboManufacturers.Text.Trim
@@ -310,7 +310,7 @@ Public Class fManageSymbolLibrary
             ' library.
             lParentLibraryID = MExplorer.myLibrary.GetLibraryIDByName(ParentLibrary)
             sNewLibraryPath = MExplorer.myLibrary.GetLibraryPathByLibraryID(lParentLibraryID)
-            sSrcDBPath = MExplorer.myLibrary.GetDatatPathByLibraryID(lParentLibraryID)
+            sSrcDBPath = MExplorer.myLibrary.GetDataPathByLibraryID(lParentLibraryID)
 
             sMfg = String.Empty
             If Me.comboManufacturers.Text Is Nothing = Nothing Then
