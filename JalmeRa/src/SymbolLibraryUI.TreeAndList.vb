@@ -233,16 +233,16 @@ Partial Public Class SymbolLibraryUI
     ''' </summary>
     Public Sub ViewPageDetails(ByVal NodeID As Integer)
         'initializations
-        Dim BDtabelFolder As String = String.Empty
-        Dim BDname As String = String.Empty
-        Dim BDName2 As String = MExplorer.GetDatabaseNamebyLibraryName(mvarCurrentLibraryName, BDtabelFolder, BDname)
+        Dim BDLibrary As String = String.Empty
+        Dim BDPath As String = String.Empty
+        Dim BDName As String = MExplorer.GetDatabaseNamebyLibraryName(mvarCurrentLibraryName, BDLibrary, BDPath)
         If mvarCurrentLibraryName = "SubSystems" Then
             Dim oUtility As New HyDrawLibraryManager_Utility.CUtility
             Dim SubDataPath As String = oUtility.SubSystemDataPath
             oUtility = Nothing
-            BDname = SubDataPath & "\MenuData\" & BDName2
+            BDPath = SubDataPath & "\MenuData\" & BDName
         End If
-        Using oCLibData As New HyDrawDataManger.LibrariesData(BDname, String.Empty)
+        Using oCLibData As New HyDrawDataManger.LibrariesData(BDPath, String.Empty)
             Dim dt As DataTable = oCLibData.GetSymbolListForNodeID(NodeID)
             SearchedSymbolsViews = False
             ShowSymbols(dt)
@@ -396,14 +396,14 @@ Partial Public Class SymbolLibraryUI
         ' C:\Lib\Valve.gif. It keys both the node lookup and the linked-model query.
         symbolName = MExplorer.oUtility.GetFileName(lvItem.Tag)
         symbolName = MExplorer.oUtility.GetFileNameWithOutExt(symbolName)
-        Dim BDname As String = String.Empty
         Dim BDPath As String = String.Empty
-        MExplorer.GetDatabaseNamebyLibraryName(mvarCurrentLibraryName, BDPath, BDname)
+        Dim BDname As String = String.Empty
+        MExplorer.GetDatabaseNamebyLibraryName(mvarCurrentLibraryName, BDname, BDPath)
         ' Search results are not tied to the selected folder, so the symbol's node ID is looked up
         ' and the matching tree node is selected. NodeSelectedProgrammatically is raised first so
         ' AfterSelect does not reload the list and wipe the search results.
         If SearchedSymbolsViews = True Then
-            Dim oClibData As New HyDrawDataManger.LibrariesData(BDname, String.Empty)
+            Dim oClibData As New HyDrawDataManger.LibrariesData(BDPath, String.Empty)
             Dim iNodeID As Integer = oClibData.GetSymbolNodeID(symbolName)
             oClibData.Dispose()
             oClibData = Nothing
