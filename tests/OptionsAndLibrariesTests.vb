@@ -3,7 +3,7 @@ Imports HyDrawDataManger
 Imports HyDrawLibraryManager_Utility
 Imports HyDrawSystem.Utilities
 
-''' <summary>Issue 6: managing and renaming libraries, and the Options dialog.</summary>
+''' <summary>Managing and renaming libraries, and the Options dialog.</summary>
 Public Class OptionsAndLibrariesTests
 
     ''' <summary>
